@@ -12,7 +12,25 @@ Module modDB_PHYSICIANS
     ''' through sV.PHYSICIAN_EVENTS.PHYSICIAN_UPDATE_SUCCESS instead, which is False after any
     ''' failure.
     ''' </summary>
-    Public WriteOnly Property dbPhysician(ByVal pGUID As Guid) As sPHYSICIAN_TYPE
+    Public Property dbPhysician(ByVal pGUID As Guid) As sPHYSICIAN_TYPE
+        Get
+            ' Read by GUID; a record with an empty GUID when no row is found.
+            Dim REC As sPHYSICIAN_TYPE
+            Dim R As DataRow = dbRecord_Get("PHYSICIANS", pGUID)
+            If R Is Nothing Then Return REC
+            With REC
+                .GUID = pGUID
+                .PERSON_GUID = CType(R("PERSON_GUID"), Guid)
+                .NAME = dbField_Decrypt(R("NAME"))
+                .SPECIALIZATION = dbField_Decrypt(R("SPECIALIZATION"))
+                .MEDINSTITUTE = dbField_Decrypt(R("MEDINSTITUTE_NAME"))
+                .ADDRESS = dbField_Decrypt(R("ADDRESS"))
+                .TEL = dbField_Decrypt(R("TEL"))
+                .EMAIL = dbField_Decrypt(R("EMAIL"))
+                .COMMENTS = dbField_Decrypt(R("COMMENTS"))
+            End With
+            Return REC
+        End Get
         Set(ByVal value As sPHYSICIAN_TYPE)
             Try
                 Dim PCMD As New SqlCeCommand

@@ -98,7 +98,7 @@ Public Class frmDB_IMPORT
                 End If
             Next
             lbl_1.Text = ct.ToString
-            lblP.Text = get_dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID).NAME
+            lblP.Text = dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID).NAME
 
             pnl3.Visible = True
             btnNEXT.Visible = True

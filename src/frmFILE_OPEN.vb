@@ -128,7 +128,7 @@ Public Class frmFILE_OPEN
             ' Stays hidden until a delete attempt has failed.
             btnC.Visible = False
 
-            uFL = get_dbFile(sV.CUR_GUID.SELECTED_FILE_GUID)
+            uFL = dbFile(sV.CUR_GUID.SELECTED_FILE_GUID)
             lblFILE.Text = pDisplayText("Opening file", 63) & ": '" & uFL.FILENAME & "'"
 
             Application.DoEvents()

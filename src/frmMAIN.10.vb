@@ -77,7 +77,7 @@ Partial Public Class frmMAIN
                                 If lstENTRYCHILDREN.Items(i).Selected Then
 
                                     Dim tFLDT As sFILE_TYPE = Nothing
-                                    tFLDT = get_dbFile(New Guid(lstENTRYCHILDREN.Items(i).Tag.ToString))
+                                    tFLDT = dbFile(New Guid(lstENTRYCHILDREN.Items(i).Tag.ToString))
                                     Dim bin_DATA() As Byte = dbFile_OpenBINDATA(New Guid(lstENTRYCHILDREN.Items(i).Tag.ToString))
                                     ' The folder and stored file name are joined with "\". The
                                     ' name from pGet_UNIQUE_FILENAME is joined to the folder again
@@ -174,7 +174,7 @@ Partial Public Class frmMAIN
 
             End If
 
-            lblMEDINST.Text = get_dbPhysician(New Guid(cboPHYSICIAN.SelectedValue.ToString)).MEDINSTITUTE
+            lblMEDINST.Text = dbPhysician(New Guid(cboPHYSICIAN.SelectedValue.ToString)).MEDINSTITUTE
 
             ' Set only for changes that pass the loading guard, so a programmatic fill does not
             ' count as an edit.
@@ -395,7 +395,7 @@ Partial Public Class frmMAIN
                     gGUID = New Guid(lstCOND_ITEMS.Items(iINDEX).Tag.ToString)
                     ' The file record is read before deleting it, because its ENTRY_GUID is needed
                     ' afterwards to decide whether the open entry's children must be reloaded.
-                    FLDT = get_dbFile(gGUID)
+                    FLDT = dbFile(gGUID)
 
                     If FLDT.GUID = Nothing Then Exit Sub
 

@@ -230,13 +230,13 @@ Partial Public Class frmMAIN
         'This processes the column layout, taking the optional columns into account
         'get settings from db
 
-        Dim ThisSettings As sPERSON_TYPE = get_dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
+        Dim ThisSettings As sPERSON_TYPE = dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
         ' With no stored setting, or a count other than 25, the visibility of all columns is left
         ' unchanged.
         If Not String.IsNullOrEmpty(ThisSettings.ADVVIEW_COLS) Then
 
             'split based on comma
-            Dim SplitData() As String = get_dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID).ADVVIEW_COLS.Split(","c)
+            Dim SplitData() As String = dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID).ADVVIEW_COLS.Split(","c)
 
             'this must equal 25 since we are passing the actual columns not the overview specials
             If SplitData.GetUpperBound(0) = 24 Then

@@ -387,7 +387,7 @@ Partial Public Class frmMAIN
                 Next
                 ' The image Tag must hold the file GUID as a string. The entry GUID is taken from
                 ' the stored file record rather than from the list selection.
-                Dim dbFILEINFO As sFILE_TYPE = modDB_FILES.get_dbFile(New System.Guid(picIMAGE.Tag.ToString))
+                Dim dbFILEINFO As sFILE_TYPE = modDB_FILES.dbFile(New System.Guid(picIMAGE.Tag.ToString))
                 sV.CUR_GUID.SELECTED_ENTRY_GUID = dbFILEINFO.ENTRY_GUID
 
                 pENTRIES_LOAD_ITEM()

@@ -457,10 +457,10 @@ Partial Public Class frmMAIN
         Dim sExt As String
 
         Try
-            sFT = get_dbFile(GUID:=fGUID)
+            sFT = dbFile(fGUID)
 
 
-            sExt = GetFileExtension(sFilename:=sFT.FILENAME)
+            sExt = GetFileExtension(sFT.FILENAME)
 
             With oSAVE
                 ' The filter pairs label and pattern as "label|*ext|All Files|*.*", with the first

@@ -110,8 +110,8 @@ Public Class frmMEDICINE_AE
           Exit Try
         End If
       ElseIf sV.MEDICINE_EVENTS.MEDICINE_EVENT = eEVENT_TYPE.EDIT Then
-        set_dbMedicine(sV.MEDICINE_EVENTS.MEDICINE_CUR_GUID, MEDICINE)
-        ' set_dbMedicine reports its result only through MEDICINE_UPDATE_SUCCESS.
+        dbMedicine(sV.MEDICINE_EVENTS.MEDICINE_CUR_GUID) = MEDICINE
+        ' dbMedicine reports its result only through MEDICINE_UPDATE_SUCCESS.
         If Not sV.MEDICINE_EVENTS.MEDICINE_UPDATE_SUCCESS Then
           MEDICINE = Nothing
           Exit Try
@@ -165,7 +165,7 @@ Public Class frmMEDICINE_AE
       ElseIf sV.MEDICINE_EVENTS.MEDICINE_EVENT = eEVENT_TYPE.EDIT Then
         Me.btnADDUPDATE.Text = pDisplayText("&Save", 49)
         Me.lblINFO.Text = pDisplayText("Edit medicine details", 106)
-        MEDICINE = get_dbMedicine(sV.MEDICINE_EVENTS.MEDICINE_CUR_GUID)
+        MEDICINE = dbMedicine(sV.MEDICINE_EVENTS.MEDICINE_CUR_GUID)
         Me.txtNAME.Text = MEDICINE.NAME
         Me.txtCONC.Text = MEDICINE.CONCENTRATION
         Me.txtCOMMENTS.Text = MEDICINE.COMMENTS

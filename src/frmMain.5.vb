@@ -236,7 +236,7 @@ Partial Public Class frmMAIN
                     ' ends the whole overview load in the Catch below, so nothing is added to the
                     ' list.
                     Dim gCondGuid As Guid = New Guid(sV.DATA.DB_DataSet.Item("CONDITION_GUID").ToString)
-                    sTOPIC = get_dbCondition(gCondGuid)
+                    sTOPIC = dbCondition(gCondGuid)
 
                     If sV.DATA.DB_DataSet.Item("UNIT") IsNot DBNull.Value Then
                         sMEDNAME = sTOPIC.CONDITION_NAME &

@@ -416,7 +416,7 @@ Public Class frmPIT_AE
                 btnADDUPDATE.Text = pDisplayText("&Save", 49)
                 lbl1.Text = pDisplayText("Edit point in time", 338)
 
-                s_PIT = get_dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID)
+                s_PIT = dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID)
                 txtNAME.Text = s_PIT.PIT_NAME
                 ' The unit must be in txtUNIT before pLOAD_VALUES, which copies it into each row.
                 txtUNIT.Text = s_PIT.PIT_UNIT.ToString
@@ -500,7 +500,7 @@ Public Class frmPIT_AE
             s_PIT = Nothing
 
             ' From here on, Cancel and Escape return OK. Switching to EDIT below makes the next
-            ' save call set_dbPIT instead of creating a second record. It also stops the save
+            ' save call dbPIT instead of creating a second record. It also stops the save
             ' prompt on tab change.
             bADDNEW_RECWASSAVED = True
 
@@ -556,8 +556,8 @@ Public Class frmPIT_AE
                 s_PIT.PIT_ACTIVE = chkPITACTIVE.Checked
                 s_PIT.PIT_COMMENTS = txtCOMMENTS.Text
 
-                set_dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID, s_PIT)
-                ' set_dbPIT reports its result through sV.PIT_EVENTS.PIT_UPDATE_SUCCESS, not
+                dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID) = s_PIT
+                ' dbPIT reports its result through sV.PIT_EVENTS.PIT_UPDATE_SUCCESS, not
                 ' through a return value.
                 If sV.PIT_EVENTS.PIT_UPDATE_SUCCESS = False Then
                     s_PIT = Nothing
@@ -1081,12 +1081,12 @@ Public Class frmPIT_AE
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     My.Settings.LastOpenFilePath = DoRemoveFilenameRetPath(ofd.FileName)
                     'GET THE PIT GUID!!!, IF SOMETHING GOES WRONG, REVERT TO A BLANK PIT_ENTRY (emptied CLASS)
-                    s_PIT = get_dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID)
+                    s_PIT = dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID)
                     s_PIT_ENTRY.PERSON_GUID = s_PIT.PERSON_GUID
                     s_PIT_ENTRY.CONDITION_GUID = s_PIT.CONDITION_GUID
                     s_PIT_ENTRY.ENTRY_GUID = s_PIT.ENTRY_GUID
                     s_PIT_ENTRY.PIT_GUID = s_PIT.GUID
-                    ' A zero GUID means get_dbPIT found no record, and nothing is imported.
+                    ' A zero GUID means dbPIT found no record, and nothing is imported.
                     If s_PIT.GUID = Nothing Then
                         s_PIT = Nothing
                         s_PIT_ENTRY = Nothing

@@ -252,9 +252,9 @@ Partial Public Class frmPIT_AE_EXT
                     ' child.
                     If sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(f).PIT_GUID <> sV.PIT_EVENTS.PIT_CUR_GUID Then
                         PIT_ENTRIES.PIT_GUID = sV.PIT_EVENTS.PIT_CUR_GUID
-                        PIT_ENTRIES.PERSON_GUID = get_dbPIT(sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(f).PIT_GUID).PERSON_GUID
-                        PIT_ENTRIES.ENTRY_GUID = get_dbPIT(sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(f).PIT_GUID).ENTRY_GUID
-                        PIT_ENTRIES.CONDITION_GUID = get_dbPIT(sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(f).PIT_GUID).CONDITION_GUID
+                        PIT_ENTRIES.PERSON_GUID = dbPIT(sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(f).PIT_GUID).PERSON_GUID
+                        PIT_ENTRIES.ENTRY_GUID = dbPIT(sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(f).PIT_GUID).ENTRY_GUID
+                        PIT_ENTRIES.CONDITION_GUID = dbPIT(sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(f).PIT_GUID).CONDITION_GUID
                         PIT_ENTRIES.CHILD_PIT_GUID = sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(f).PIT_GUID
                         PIT_ENTRIES.CHILD_ENTRY_GUID = System.Guid.Empty
 
@@ -266,9 +266,9 @@ Partial Public Class frmPIT_AE_EXT
                 If Not sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_EVENTS Is Nothing Then
                     For f = 0 To sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_EVENTS.Count - 1
                         PIT_ENTRIES.PIT_GUID = sV.PIT_EVENTS.PIT_CUR_GUID
-                        PIT_ENTRIES.PERSON_GUID = get_dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID).PERSON_GUID
-                        PIT_ENTRIES.ENTRY_GUID = get_dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID).ENTRY_GUID
-                        PIT_ENTRIES.CONDITION_GUID = get_dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID).CONDITION_GUID
+                        PIT_ENTRIES.PERSON_GUID = dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID).PERSON_GUID
+                        PIT_ENTRIES.ENTRY_GUID = dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID).ENTRY_GUID
+                        PIT_ENTRIES.CONDITION_GUID = dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID).CONDITION_GUID
                         ' Event rows store the condition topic as the child entry and leave the
                         ' child PIT empty.
                         PIT_ENTRIES.CHILD_PIT_GUID = System.Guid.Empty

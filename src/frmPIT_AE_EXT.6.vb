@@ -72,7 +72,7 @@ Partial Public Class frmPIT_AE_EXT
         Me.chartPIT.Legends.Clear()
 
         'get associated PIT
-        oPIT_EVENTS = get_dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID)
+        oPIT_EVENTS = dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID)
 
         'set the view
         ReDim sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(0)
@@ -82,7 +82,7 @@ Partial Public Class frmPIT_AE_EXT
         sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(0).PIT_NAME = oPIT_EVENTS.PIT_NAME
         sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(0).PIT_UNIT = oPIT_EVENTS.PIT_UNIT
 
-        oPERS = get_dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
+        oPERS = dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
         sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS(0).PERSON_OWNER_NAME = oPERS.NAME
         oPERS = Nothing
 
@@ -445,7 +445,7 @@ Partial Public Class frmPIT_AE_EXT
             For x = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS.GetUpperBound(0)
                 With sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_EVENTS(x)
                     Dim tmpGUID As Guid = New Guid(sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS(x).ToString)
-                    .oTOPIC = get_dbCondition(tmpGUID)
+                    .oTOPIC = dbCondition(tmpGUID)
                 End With
             Next
 

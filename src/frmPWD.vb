@@ -52,7 +52,7 @@ Public Class frmPWD
                 lblUSRNAME.Text = DoRemovePathRetFileName(sV.AUTHENTICATION.DB_AUTH.TOOPEN_PATH)
             Else
                 'get current user name
-                SCR_PERSON = get_dbPerson(sV.AUTHENTICATION.PERSON_GUID)
+                SCR_PERSON = dbPerson(sV.AUTHENTICATION.PERSON_GUID)
                 lblUSRNAME.Text = SCR_PERSON.NAME
             End If
 
@@ -86,7 +86,7 @@ Public Class frmPWD
                 sV.AUTHENTICATION.DB_AUTH.PWDPOPUP = False
             Else
                 'get current user hashed password
-                SCR_PERSON = get_dbPerson(sV.AUTHENTICATION.PERSON_GUID)
+                SCR_PERSON = dbPerson(sV.AUTHENTICATION.PERSON_GUID)
 
                 'validate password
                 VALUE = CRYPT.ValidatePassword(txtPWD.Text, SCR_PERSON.HASHEDPWD)

@@ -245,7 +245,7 @@ Public Class frmPerson
 
             If dlgRESULT = Windows.Forms.DialogResult.Yes Then
                 Dim PERSON_GUID As New Guid(lstPERSONS.Items.Item(iLoop).Tag.ToString)
-                sPERSON = get_dbPerson(PERSON_GUID)
+                sPERSON = dbPerson(PERSON_GUID)
 
                 ' A password check is done only when a hashed password is stored; a person without
                 ' one is deleted after the Yes alone.

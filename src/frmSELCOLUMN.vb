@@ -98,7 +98,7 @@ Public Class frmSELCOLUMN
         Dim fnd As Boolean
         Dim strINCLUDED As String
         Try
-            strINCLUDED = modDB_PERSON.get_dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID).ADVVIEW_COLS
+            strINCLUDED = modDB_PERSON.dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID).ADVVIEW_COLS
             If Not String.IsNullOrEmpty(strINCLUDED) Then
                 strAr = strINCLUDED.Split(",")
                 For indx2 = 0 To strAr.Count - 1

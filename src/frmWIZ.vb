@@ -45,7 +45,7 @@ Public Class frmWIZ
                     dbPerson_SetDefault(iNewPersonGuid)
 
                     'get the new person
-                    X = get_dbPerson(iNewPersonGuid)
+                    X = dbPerson(iNewPersonGuid)
 
 
                     'extend cache
@@ -162,7 +162,7 @@ Public Class frmWIZ
 
         'get new condition
         If sV.CUR_OTHER.CONDITION_NEW_GUID <> Guid.Empty Then
-            MessageBox.Show(pDisplayText("A new topic named '%' was created!", 459).Replace("%", get_dbCondition(sV.CUR_OTHER.CONDITION_NEW_GUID).CONDITION_NAME), "MedRec", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(pDisplayText("A new topic named '%' was created!", 459).Replace("%", dbCondition(sV.CUR_OTHER.CONDITION_NEW_GUID).CONDITION_NAME), "MedRec", MessageBoxButtons.OK, MessageBoxIcon.Information)
             grp2.Visible = False
             grp3.Visible = True
             Me.Invalidate()

@@ -918,4 +918,46 @@ Module modDB
 
     End Function
 
+    ''' <summary>
+    ''' Reads one row of TABLE by its GUID for the Get side of the dbX record properties. It uses a
+    ''' reader of its own, not sV.DATA.DB_DataSet, which callers may still be iterating. Returns
+    ''' Nothing when no row is found or on an error.
+    ''' </summary>
+    Friend Function dbRecord_Get(ByVal TABLE As String, ByVal GUID As Guid) As DataRow
+        Try
+            Dim SQLCMD As New SqlServerCe.SqlCeCommand
+            Dim dTable As New DataTable
+            With SQLCMD
+                .Connection = sV.DATA.DBCONN
+                .Parameters.Add("@GUID", SqlDbType.UniqueIdentifier).Value = GUID
+                .CommandText = "SELECT * FROM " & TABLE & " WHERE GUID=@GUID"
+                dTable.Load(.ExecuteReader())
+                .Dispose()
+            End With
+            If dTable.Rows.Count = 0 Then Return Nothing
+            Return dTable.Rows(0)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & ControlChars.NewLine & ControlChars.NewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", _
+                Reflection.MethodInfo.GetCurrentMethod.DeclaringType.Name & "." & Reflection.MethodInfo.GetCurrentMethod.Name, _
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Decrypts a VARBINARY field of a row; a NULL field gives an empty string.
+    ''' </summary>
+    Friend Function dbField_Decrypt(ByVal value As Object) As String
+        If value Is DBNull.Value Then Return String.Empty
+        Return Decrypt(value)
+    End Function
+
+    ''' <summary>
+    ''' A UNIQUEIDENTIFIER field of a row; a NULL field gives Guid.Empty.
+    ''' </summary>
+    Friend Function dbField_Guid(ByVal value As Object) As Guid
+        If value Is DBNull.Value Then Return Guid.Empty
+        Return CType(value, Guid)
+    End Function
+
 End Module

@@ -1,7 +1,21 @@
 Module modDB_COND
 
 
-    Public WriteOnly Property dbCondition(ByVal cGUID As Guid) As sTOPIC_TYPE
+    Public Property dbCondition(ByVal cGUID As Guid) As sTOPIC_TYPE
+        Get
+            ' Read by GUID; a record with an empty GUID when no row is found.
+            Dim REC As sTOPIC_TYPE
+            Dim R As DataRow = dbRecord_Get("CONDITIONS", cGUID)
+            If R Is Nothing Then Return REC
+            With REC
+                .GUID = cGUID
+                .PERSON_GUID = CType(R("PERSON_GUID"), Guid)
+                .GROEP_GUID = dbField_Guid(R("GROUP_GUID"))
+                .CONDITION_NAME = dbField_Decrypt(R("CONDITION"))
+                If .GROEP_GUID <> Guid.Empty Then .GROUP_NAME = dbTopicGroup(.GROEP_GUID).GROUP_NAME
+            End With
+            Return REC
+        End Get
         Set(ByVal value As sTOPIC_TYPE)
             Try
                 Dim CMD As New SqlServerCe.SqlCeCommand

@@ -12,7 +12,23 @@ Module modDB_Entries
     ''' Saves changes to an existing entry. The result is reported through
     ''' sV.ENTRY_EVENTS.ENTRY_UPDATE_SUCCESS rather than a return value.
     ''' </summary>
-    WriteOnly Property dbEntry(ByVal eGUID As Guid) As sENTRY_TYPE
+    Property dbEntry(ByVal eGUID As Guid) As sENTRY_TYPE
+        Get
+            ' Read by GUID; a record with an empty GUID when no row is found.
+            Dim REC As sENTRY_TYPE
+            Dim R As DataRow = dbRecord_Get("ENTRIES", eGUID)
+            If R Is Nothing Then Return REC
+            With REC
+                .GUID = eGUID
+                .CONDITION_GUID = CType(R("CONDITION_GUID"), Guid)
+                .PERSON_GUID = CType(R("PERSON_GUID"), Guid)
+                .PHYSICIAN_GUID = CType(R("PHYSICIAN_GUID"), Guid)
+                .TITLE = dbField_Decrypt(R("TITLE"))
+                .eDATE = Convert.ToDateTime(R("DATE"))
+                .CONTENT = dbField_Decrypt(R("CONTENT"))
+            End With
+            Return REC
+        End Get
         Set(ByVal value As sENTRY_TYPE)
             '---Update an UNCLOSED entry, save it to the database.
             Try

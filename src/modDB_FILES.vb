@@ -54,7 +54,24 @@ Module modDB_FILES
     ''' sV.FILE_EVENTS.FILE_UPDATE_SUCCESS. value.ENTRY_GUID is used only for the duplicate check
     ''' and is not written.
     ''' </summary>
-    Public WriteOnly Property dbFile(ByVal fGUID As Guid) As sFILE_TYPE
+    Public Property dbFile(ByVal fGUID As Guid) As sFILE_TYPE
+        Get
+            ' Read by GUID; a record with an empty GUID when no row is found.
+            Dim REC As sFILE_TYPE
+            Dim R As DataRow = dbRecord_Get("FILES", fGUID)
+            If R Is Nothing Then Return REC
+            With REC
+                .GUID = fGUID
+                .ENTRY_GUID = CType(R("ENTRY_GUID"), Guid)
+                .CONDITION_GUID = CType(R("CONDITION_GUID"), Guid)
+                .PERSON_GUID = CType(R("PERSON_GUID"), Guid)
+                .FILENAME = dbField_Decrypt(R("FILENAME"))
+                .FILESIZE = Convert.ToInt64(R("FILESIZE"))
+                .FILEDATE = Convert.ToDateTime(R("FILEDATE"))
+                .COMMENTS = dbField_Decrypt(R("COMMENTS"))
+            End With
+            Return REC
+        End Get
         Set(ByVal value As sFILE_TYPE)
             Try
                 Dim _CMD As SqlCeCommand = New SqlCeCommand

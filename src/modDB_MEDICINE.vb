@@ -221,7 +221,23 @@ Module modDB_MEDICINE
   ''' A setter cannot return a value, so the result goes to
   ''' sV.MEDICINE_EVENTS.MEDICINE_UPDATE_SUCCESS.
   ''' </summary>
-  Public WriteOnly Property dbMedicine(ByVal mGUID As Guid) As sMEDICINE_TYPE
+  Public Property dbMedicine(ByVal mGUID As Guid) As sMEDICINE_TYPE
+      Get
+          ' Read by GUID; a record with an empty GUID when no row is found.
+          Dim REC As sMEDICINE_TYPE
+          Dim R As DataRow = dbRecord_Get("MEDICINE", mGUID)
+          If R Is Nothing Then Return REC
+          With REC
+              .GUID = mGUID
+              .PERSON_GUID = CType(R("PERSON_GUID"), Guid)
+              .NAME = dbField_Decrypt(R("NAME"))
+              .CONCENTRATION = dbField_Decrypt(R("CONCENTRATION"))
+              .MEDTYPE = dbField_Decrypt(R("MEDTYPE"))
+              .MEDCLASS = dbField_Decrypt(R("MEDCLASS"))
+              .COMMENTS = dbField_Decrypt(R("COMMENTS"))
+          End With
+          Return REC
+      End Get
     Set(ByVal value As sMEDICINE_TYPE)
 
       Try

@@ -5,7 +5,28 @@ Module modDB_MEDICINE_ENTRY
     ''' Updates the entry with key meGUID from the given record. Outcome is reported only through
     ''' MEDICINEENTRY_UPDATE_SUCCESS; errors are shown in a message box and not passed on.
     ''' </summary>
-    Public WriteOnly Property dbMedicineEntry(ByVal meGUID As Guid) As sMEDICINEENTRY_TYPE
+    Public Property dbMedicineEntry(ByVal meGUID As Guid) As sMEDICINEENTRY_TYPE
+        Get
+            ' Read by GUID; a record with an empty GUID when no row is found.
+            Dim REC As sMEDICINEENTRY_TYPE
+            Dim R As DataRow = dbRecord_Get("MEDICINE_ENTRIES", meGUID)
+            If R Is Nothing Then Return REC
+            With REC
+                .GUID = meGUID
+                .MEDICINE_GUID = CType(R("MEDICINE_GUID"), Guid)
+                .ENTRY_GUID = CType(R("ENTRY_GUID"), Guid)
+                .PERSON_GUID = CType(R("PERSON_GUID"), Guid)
+                .CONDITION_GUID = CType(R("CONDITION_GUID"), Guid)
+                .STARTDATE = Convert.ToDateTime(R("START_DATE"))
+                .ENDDATE = Convert.ToDateTime(R("END_DATE"))
+                .NOENDDATE = Convert.ToBoolean(R("NO_END_DATE"))
+                .QUANTITY = dbField_Decrypt(R("QUANTITY"))
+                .UNIT = dbField_Decrypt(R("UNIT"))
+                .SCHEDULE = dbField_Decrypt(R("SCHEDULE"))
+                .COMMENTS = dbField_Decrypt(R("COMMENTS"))
+            End With
+            Return REC
+        End Get
         Set(value As sMEDICINEENTRY_TYPE)
             Try
                 Dim cmd As New SqlCeCommand
@@ -526,7 +547,7 @@ Module modDB_MEDICINE_ENTRY
                 Select Case BY_GUID
                     Case eTABLETYPE_GUIDS.BY_ENTRY
                         SQLstr &= "ENTRY_GUID=@GUID"
-                    Case eTABLETYPE_GUIDS.BY_TABLE_GUID
+                    Case eTABLETYPE_GUIDS.BY_TABLE_GUID, eTABLETYPE_GUIDS.MEDICINE_ENTRY
                         SQLstr &= "GUID=@GUID"
                     Case eTABLETYPE_GUIDS.BY_MEDICINE
                         SQLstr &= "MEDICINE_GUID=@GUID"

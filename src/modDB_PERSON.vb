@@ -60,7 +60,21 @@ Dim strAdvView_Cols As String
     End Try
 End Sub
 
-Public WriteOnly Property dbPerson(ByVal pGUID As Guid) As sPERSON_TYPE
+Public Property dbPerson(ByVal pGUID As Guid) As sPERSON_TYPE
+    Get
+        ' Read by GUID; a record with an empty GUID when no row is found.
+        Dim REC As sPERSON_TYPE
+        Dim R As DataRow = dbRecord_Get("PERSONS", pGUID)
+        If R Is Nothing Then Return REC
+        With REC
+            .GUID = pGUID
+            .NAME = dbField_Decrypt(R("NAME"))
+            .HASHEDPWD = R("NAME_P").ToString
+            .ISDEFAULT = R("DEFAULTUSR") IsNot DBNull.Value AndAlso Convert.ToBoolean(R("DEFAULTUSR"))
+            .ADVVIEW_COLS = dbField_Decrypt(R("ADVVIEW_COLS"))
+        End With
+        Return REC
+    End Get
     Set(ByVal value As sPERSON_TYPE)
     Dim iResult As Integer
     Dim sqlcmd As SqlCeCommand

@@ -15,7 +15,24 @@ Module modDB_PIT
     ''' used only in the duplicate test; the item's entry, condition and person are never changed
     ''' here.
     ''' </summary>
-    Public WriteOnly Property dbPIT(ByVal GUID As System.Guid) As modVAR.sPIT_TYPE
+    Public Property dbPIT(ByVal GUID As System.Guid) As modVAR.sPIT_TYPE
+        Get
+            ' Read by GUID; a record with an empty GUID when no row is found.
+            Dim REC As modVAR.sPIT_TYPE
+            Dim R As DataRow = dbRecord_Get("PIT", GUID)
+            If R Is Nothing Then Return REC
+            With REC
+                .GUID = GUID
+                .ENTRY_GUID = CType(R("ENTRY_GUID"), Guid)
+                .PERSON_GUID = CType(R("PERSON_GUID"), Guid)
+                .CONDITION_GUID = CType(R("CONDITION_GUID"), Guid)
+                .PIT_NAME = dbField_Decrypt(R("PIT_NAME"))
+                .PIT_UNIT = dbField_Decrypt(R("PIT_UNIT"))
+                .PIT_COMMENTS = dbField_Decrypt(R("PIT_COMMENTS"))
+                .PIT_ACTIVE = Convert.ToBoolean(R("PIT_ACTIVE"))
+            End With
+            Return REC
+        End Get
         Set(ByVal value As modVAR.sPIT_TYPE)
             Try
                 Dim cmd As New SqlCeCommand

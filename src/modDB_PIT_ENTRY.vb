@@ -12,7 +12,23 @@ Module modDB_PIT_ENTRY
     ''' sV.PIT_ENTRIES_EVENTS.PIT_ENTRY_UPDATE_SUCCESS to learn the outcome. The GUID argument is
     ''' the row key, and only the value and its date/time are written.
     ''' </summary>
-    WriteOnly Property dbPIT_ENTRY(ByVal GUID As Guid) As sPIT_ENTRY_TYPE
+    Property dbPIT_ENTRY(ByVal GUID As Guid) As sPIT_ENTRY_TYPE
+        Get
+            ' Read by GUID; a record with an empty GUID when no row is found.
+            Dim REC As sPIT_ENTRY_TYPE
+            Dim R As DataRow = dbRecord_Get("PIT_ENTRIES", GUID)
+            If R Is Nothing Then Return REC
+            With REC
+                .GUID = GUID
+                .PIT_GUID = CType(R("PIT_GUID"), Guid)
+                .ENTRY_GUID = CType(R("ENTRY_GUID"), Guid)
+                .PERSON_GUID = CType(R("PERSON_GUID"), Guid)
+                .CONDITION_GUID = CType(R("CONDITION_GUID"), Guid)
+                .PIT_VALUE = Convert.ToDouble(R("PIT_VALUE"))
+                .PIT_DATETIME = Convert.ToDateTime(R("PIT_VALUE_DATETIME"))
+            End With
+            Return REC
+        End Get
         Set(ByVal value As sPIT_ENTRY_TYPE)
             Try
                 Dim CMD As New SqlCeCommand

@@ -2,7 +2,19 @@ Imports System.Data.SqlServerCe
 
 Module modDB_TOPICGROUPS
 
-    WriteOnly Property dbTopicGroup(ByVal mGUID As Guid) As sTOPICGROUP_TYPE
+    Property dbTopicGroup(ByVal mGUID As Guid) As sTOPICGROUP_TYPE
+        Get
+            ' Read by GUID; a record with an empty GUID when no row is found.
+            Dim REC As sTOPICGROUP_TYPE
+            Dim R As DataRow = dbRecord_Get("TOPIC_GROUPS", mGUID)
+            If R Is Nothing Then Return REC
+            With REC
+                .GUID = mGUID
+                .PERSON_GUID = CType(R("PERSON_GUID"), Guid)
+                .GROUP_NAME = dbField_Decrypt(R("GROUP_NAME"))
+            End With
+            Return REC
+        End Get
         Set(ByVal value As sTOPICGROUP_TYPE)
             Try
                 Dim SQLCMD As New SqlCeCommand

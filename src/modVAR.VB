@@ -23,6 +23,7 @@ Module modVAR
         BY_PIT
         BY_DATE
         BY_MEDICINE_ENTRIES
+        MEDICINE_ENTRY
     End Enum
 
     Public Enum eEVENT_DATESELECTIONTYPE
@@ -470,6 +471,7 @@ Module modVAR
         Dim PIT_NAME As String
         Dim PIT_UNIT As String
         Dim PERSON_OWNER_NAME As String
+        Dim PERSON_OWNER_GUID As Guid
     End Structure
 
 #Region "Outlook Calendar communication"
