@@ -120,10 +120,10 @@ Public Class frmFILES_AE
                 .InitialDirectory = GetValidFolder(My.Settings.LastOpenFilePath)
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     txtPATH.Text = .FileName
-                    ' Keeps the part after the last backslash, e.g. "C:\scans\xray.png" gives
-                    ' "xray.png". With no backslash, LastIndexOf is -1 and the whole string is
-                    ' kept.
-                    txtNAME.Text = .FileName.Substring(.FileName.LastIndexOf("\") + 1)
+                    ' Keeps the part after the last folder separator, e.g. "C:\scans\xray.png"
+                    ' gives "xray.png". With no separator, LastIndexOf is -1 and the whole string
+                    ' is kept.
+                    txtNAME.Text = .FileName.Substring(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                     txtFILESIZE.Text = FormatFileSize(GetFileSize(.FileName))
                     My.Settings.LastOpenFilePath = DoRemoveFilenameRetPath(.FileName)
                 End If
@@ -262,7 +262,7 @@ Public Class frmFILES_AE
                         sREC.ENTRY_GUID = sV.CUR_GUID.SELECTED_ENTRY_GUID
                         sREC.CONDITION_GUID = sV.CUR_GUID.SELECTED_CONDITION_GUID
                         sREC.PERSON_GUID = sV.CUR_GUID.SELECTED_PERSON_GUID
-                        sREC.FILENAME = sFILE.Substring(.FileName.LastIndexOf("\") + 1)
+                        sREC.FILENAME = sFILE.Substring(.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                         ' The record date is the import time, not a date taken from the file.
                         sREC.FILEDATE = Date.Now
                         sREC.COMMENTS = String.Empty
