@@ -1,0 +1,32 @@
+''' <summary>The database jobs of modDB and the record functions, on the SQL Server Compact stand-in.</summary>
+Public Class DatabaseTests
+
+    <Fact>
+    Public Sub NewDatabaseHasTheRequiredVersion()
+        OnUI(Sub()
+                 Dim file As String = NewDatabase()
+                 Assert.True(IO.File.Exists(file))
+                 Assert.Equal(1, pGetDBVersion())
+                 Assert.Equal(file, MedRec.My.Settings.CurrentDBFullPath)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RecordIsCreatedReadBackAndUpdated()
+        OnUI(Sub()
+                 NewDatabase()
+                 Dim person As Guid = NewPerson("Alice")
+                 Dim topic As Guid = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = person, .CONDITION_NAME = "Knee"}, True)
+                 Dim rec As sTOPIC_TYPE = dbCondition(topic)
+                 Assert.Equal("Knee", rec.CONDITION_NAME)
+                 Assert.Equal(person, rec.PERSON_GUID)
+                 rec.CONDITION_NAME = "Left knee"
+                 dbCondition(topic) = rec
+                 Assert.True(sV.CUR_OTHER.CONDITION_UPDATE_SUCCESS)
+                 Assert.Equal("Left knee", dbCondition(topic).CONDITION_NAME)
+                 ' a duplicate name for the same person is refused by the NOT EXISTS guard
+                 Assert.Equal(Guid.Empty, dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = person, .CONDITION_NAME = "Left knee"}, True))
+                 Assert.Equal(Guid.Empty, dbCondition(Guid.NewGuid).GUID)
+             End Sub)
+    End Sub
+End Class
