@@ -16,10 +16,10 @@ Public Class frmABOUT
 
     ''' <summary>
     ''' KeyPreview is True in the designer, so Escape reaches this handler even when a child control
-    ''' has focus. The form is disposed directly instead of closed.
+    ''' has focus.
     ''' </summary>
     Private Sub frmABOUT_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
-        If (e.KeyCode = Keys.Escape) Then Me.Dispose()
+        If (e.KeyCode = Keys.Escape) Then Me.Close()
     End Sub
 
     Private Sub frmABOUT_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -124,11 +124,11 @@ Public Class frmABOUT
     End Sub
 
     ''' <summary>
-    ''' e.LinkText is the link as it appears in the text. Process.Start hands it to the shell, which
+    ''' e.LinkText is the link as it appears in the text. ShellOpen hands it to the desktop, which
     ''' opens http addresses in the default browser.
     ''' </summary>
     Private Sub txtINFO_LinkClicked(sender As Object, e As System.Windows.Forms.LinkClickedEventArgs) Handles txtINFO.LinkClicked
-        System.Diagnostics.Process.Start(e.LinkText)
+        ShellOpen(e.LinkText)
     End Sub
 
     ''' <summary>
@@ -153,7 +153,7 @@ Public Class frmABOUT
     ''' </summary>
     Private Sub lnkWWW_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkWWW.LinkClicked
         Try
-            System.Diagnostics.Process.Start("http://projects.example/medrec/")
+            ShellOpen("http://projects.example/medrec/")
         Catch ex As Exception
             ' The error shows the message, source and failing method, with the form name and
             ' handler name as caption.
@@ -179,7 +179,7 @@ Public Class frmABOUT
                     'Ask the user if they would like to update
                     If DialogResult.Yes = MessageBox.Show(pDisplayText("Download the new version (opens MedRec website)?", 503), pDisplayText("A new version of MedRec is available.", 502), MessageBoxButtons.YesNo, MessageBoxIcon.Question) Then
                         'Open the browser
-                        System.Diagnostics.Process.Start(AppUpdate.UpdateURL)
+                        ShellOpen(AppUpdate.UpdateURL)
                     End If
                 Else
                     'Current version running

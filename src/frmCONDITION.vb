@@ -16,7 +16,7 @@ Public Class frmCONDITION
 	Private Sub frmCONDITION_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 		If e.KeyCode = Keys.Escape Then
 			' KeyPreview lets the form see Escape even when a control has focus.
-			Me.Dispose()
+			Me.Close()
 		End If
 	End Sub
 
@@ -107,6 +107,34 @@ Public Class frmCONDITION
                 End If
             End If
 
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub btnADD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim typTOPIC As New sTOPIC_TYPE
+        Try
+            If txtCOND.Text.Length < 2 Then
+                MessageBox.Show(pDisplayText("Minimum topic name length is % characters", 82).Replace("%", "2"), "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Exit Sub
+            End If
+            typTOPIC.PERSON_GUID = sV.CUR_GUID.SELECTED_PERSON_GUID
+            typTOPIC.CONDITION_NAME = txtCOND.Text
+            ' No group, or the "add new group" row left selected after a cancelled dialog, stores
+            ' the topic without a group.
+            If cboGROUPS.SelectedValue IsNot Nothing Then
+                typTOPIC.GROEP_GUID = New Guid(cboGROUPS.SelectedValue.ToString)
+                If typTOPIC.GROEP_GUID = New Guid("{291b769f-18c6-4596-956b-dd96743ae8de}") Then typTOPIC.GROEP_GUID = Guid.Empty
+            End If
+            ' Guid.Empty means a duplicate name or an error; the dialog stays open.
+            sV.CUR_OTHER.CONDITION_NEW_GUID = dbCondition_Create(typTOPIC, True)
+            If sV.CUR_OTHER.CONDITION_NEW_GUID = Guid.Empty Then
+                MessageBox.Show(pDisplayText("An error has occurred. Please adapt record and try again.", 89), pDisplayText("Error", 20), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
+            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -21,7 +21,7 @@ Public Class frmDB
     Private Sub frmDB_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is set in the designer, so Escape reaches the form even when a child control
         ' has focus.
-        If e.KeyCode = Keys.Escape Then Me.Dispose()
+        If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
 
     Private Sub pDBGRAPH()
@@ -293,7 +293,7 @@ Public Class frmDB
 
                 FILENAME = Nothing : Me.Cursor = Cursors.Default
                 ' A successful open closes this dialog; DATA_REFRESH is left set for the caller.
-                Me.Dispose()
+                Me.Close()
             End If
 
             FILENAME = Nothing : Me.Cursor = Cursors.Default
@@ -569,7 +569,7 @@ Public Class frmDB
                         sV.AUTHENTICATION.DB_AUTH.TOOPEN_PWD = String.Empty
                     End If
                 End If
-                sV.DATA.DATA_REFRESH = True : Me.Dispose()
+                sV.DATA.DATA_REFRESH = True : Me.Close()
             End If
             FILENAME = Nothing
             SAVE = Nothing

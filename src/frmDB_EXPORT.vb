@@ -132,7 +132,7 @@ Public Class frmDB_EXPORT
     End Sub
 
     Private Sub frmDB_EXPORT_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        If e.KeyCode = 27 Then Call Me.Dispose() 'ESC
+        If e.KeyCode = 27 Then Call Me.Close() 'ESC
     End Sub
 
     Private Sub frmDB_EXPORT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -209,7 +209,7 @@ Public Class frmDB_EXPORT
         Call pUPDATE_PANELS()
     End Sub
 
-    Private Sub lstTABLES_ItemChecked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lstTABLES.ItemChecked, lstTABLES.ItemChecked
+    Private Sub lstTABLES_ItemChecked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lstTABLES.ItemChecked
         Dim i As Integer
 
         ' Next is enabled only while at least one table is checked. Every change rewrites eCHECKED

@@ -147,7 +147,7 @@ Public Class frmDB_IMPORT
     Private Sub frmDB_IMPORT_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             ' KeyPreview is set, so Escape reaches the form even when a child control has focus.
-            Dispose()
+            Close()
         End If
     End Sub
     Private Sub frmDB_IMPORT_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
@@ -227,7 +227,7 @@ Public Class frmDB_IMPORT
         arrTABLES(8) = pDisplayText("Points In Time", 54) & " - " & pDisplayText("Entries", 12)
 
 
-        For x = 0 To arrTABLES.GetUpperBound(0) - 1
+        For x = 0 To arrTABLES.GetUpperBound(0)
             cboTABLE.Items.Add(arrTABLES(x))
         Next
 
@@ -819,9 +819,9 @@ Public Class frmDB_IMPORT
             If sIMP_RPT_STRUC(IDX).ROWS_BAD_CREATE > 0 Then bIMPORT_SUCCESS = False
 
             If sIMP_RPT_STRUC(IDX).ERR Then
-                LVI.SubItems.Add(String.Empty)
-            Else
                 LVI.SubItems.Add(sIMP_RPT_STRUC(IDX).ERR_MSG)
+            Else
+                LVI.SubItems.Add(String.Empty)
             End If
 
             If bIMPORT_SUCCESS Then

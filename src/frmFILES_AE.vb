@@ -16,7 +16,7 @@ Public Class frmFILES_AE
     Private Sub frmFILES_AE_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         'allow escape key to close the form
         If e.KeyCode = Keys.Escape Then
-            Dispose()
+            Close()
         End If
     End Sub
 

@@ -81,7 +81,7 @@ Public Class frmFILE_OPEN
                         Application.DoEvents()
                         ' Opens the file with its associated program and does not wait for it to
                         ' exit.
-                        System.Diagnostics.Process.Start(strTMP_FILENAME)
+                        ShellOpen(strTMP_FILENAME)
                     End If
                 End If
                 ' True is also returned when the user declined or the old file stayed; Close has
@@ -137,10 +137,10 @@ Public Class frmFILE_OPEN
                 blnFILESDEL = False
                 Me.Cursor = Cursors.Default
             Else
-                ' Set before Dispose so the closing handler does not ask about a temporary file.
+                ' Set before Close so the closing handler does not ask about a temporary file.
                 blnFILESDEL = True
                 Me.Cursor = Cursors.Default
-                Me.Dispose()
+                Me.Close()
             End If
         Catch ex As Exception
             Me.Cursor = Cursors.Default

@@ -32,6 +32,8 @@ Partial Public Class frmMAIN
 
 #Region "variables"
 
+    ' Shows a row's stored comment while the pointer is over its comment icon.
+    Private ttENTRYCHILDREN As New ToolTip
 
 #End Region
 
@@ -484,13 +486,16 @@ Partial Public Class frmMAIN
     Private Sub lstENTRYCHILDREN_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lstENTRYCHILDREN.KeyDown
 
         If e.KeyCode = Keys.Delete Then
-            ' The focused item only gates the call. pCHILDITEM_DELETE works on the selection in
-            ' whichever list ENTRYCHILDREN_FILES_CALLER names, and this handler does not set it.
+            ' The focused item only gates the call. pCHILDITEM_DELETE and pCHILDITEM_EDIT work
+            ' on the selection of the list ENTRYCHILDREN_FILES_CALLER names, here this one; a
+            ' file menu opened on lstCOND_ITEMS before may have named that list.
             If Not lstENTRYCHILDREN.FocusedItem Is Nothing Then
+                ENTRYCHILDREN_FILES_CALLER = eFILES_MNU_CALLER.eLSTENTRYCHILDREN
                 pCHILDITEM_DELETE()
             End If
         ElseIf e.KeyCode = Keys.F2 Then
             If Not lstENTRYCHILDREN.FocusedItem Is Nothing Then
+                ENTRYCHILDREN_FILES_CALLER = eFILES_MNU_CALLER.eLSTENTRYCHILDREN
                 pCHILDITEM_EDIT()
             End If
         End If
@@ -643,6 +648,24 @@ Partial Public Class frmMAIN
         End Try
 
 
+    End Sub
+
+    ''' <summary>
+    ''' A hand over the add-new rows, which act on a single click. Over the comment icon (column 3
+    ''' of a file or point-in-time row with a comment) the row's comment, kept in ToolTipText, is
+    ''' shown; the list's own item tooltips are off so that they do not cover whole rows.
+    ''' </summary>
+    Private Sub lstENTRYCHILDREN_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstENTRYCHILDREN.MouseMove
+        Dim LV_HIT As ListViewHitTestInfo = lstENTRYCHILDREN.HitTest(e.X, e.Y)
+        Dim sTIP As String = ""
+
+        If LV_HIT.Item IsNot Nothing AndAlso (LV_HIT.Item.Name = "RCTAF0001" Or LV_HIT.Item.Name = "RCTAPT0001" Or LV_HIT.Item.Name = "RCTAFM0001") Then
+            lstENTRYCHILDREN.Cursor = Cursors.Hand
+        Else
+            lstENTRYCHILDREN.Cursor = Cursors.Default
+            If LV_HIT.SubItem IsNot Nothing AndAlso LV_HIT.Item.SubItems.IndexOf(LV_HIT.SubItem) = 3 Then sTIP = LV_HIT.Item.ToolTipText
+        End If
+        If ttENTRYCHILDREN.GetToolTip(lstENTRYCHILDREN) <> sTIP Then ttENTRYCHILDREN.SetToolTip(lstENTRYCHILDREN, sTIP)
     End Sub
 
 #End Region

@@ -490,6 +490,69 @@ Partial Public Class frmMAIN
         pSEARCHDB()
     End Sub
 
+    ''' <summary>
+    ''' A double click opens the result by its Name, with the record GUID in its Tag: a topic is
+    ''' selected, an entry is opened in its topic, a physician, medicine or point in time opens in
+    ''' its editor, a file opens. A medicine row with related records (MEDICINE_RELS) is a medicine
+    ''' entry; without them it is a medicine no entry uses.
+    ''' </summary>
+    Private Sub lstSEARCH_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lstSEARCH.MouseDown
+        Try
+            If e.Clicks <> 2 Then Exit Sub
+            Dim LV_ITEM As ListViewItem = lstSEARCH.GetItemAt(e.X, e.Y)
+            If LV_ITEM Is Nothing Then Exit Sub
+            Dim gITEM As New Guid(LV_ITEM.Tag.ToString)
+
+            Select Case LV_ITEM.Name
+                Case "CONDITION"
+                    pSELECT_TOPIC_ENTRY(gITEM, Guid.Empty)
+                Case "TOPIC"
+                    pSELECT_TOPIC_ENTRY(dbEntry(gITEM).CONDITION_GUID, gITEM)
+                Case "PHYSICIAN"
+                    Dim frm As New frmPHYSICIAN_AE
+                    sV.PHYSICIAN_EVENTS.PHYSICIAN_CUR_GUID = gITEM
+                    sV.PHYSICIAN_EVENTS.PHYSICIAN_EVENT = eEVENT_TYPE.EDIT
+                    frm.ShowDialog(Me)
+                    If Not frm.IsDisposed Then frm.Dispose()
+                Case "MEDICINE"
+                    If LV_ITEM.SubItems("MEDICINE_RELS").Text <> "" Then
+                        pMEDICINE_SELECT_EDIT(gITEM)
+                    Else
+                        Dim frm As New frmMEDICINE_AE
+                        sV.MEDICINE_EVENTS.MEDICINE_CUR_GUID = gITEM
+                        sV.MEDICINE_EVENTS.MEDICINE_EVENT = eEVENT_TYPE.EDIT
+                        frm.ShowDialog(Me)
+                        If Not frm.IsDisposed Then frm.Dispose()
+                    End If
+                Case "FILES"
+                    pFILES_OPENFILE(gITEM)
+                Case "PITS"
+                    pPIT_SELECT_EDIT(gITEM, dbPIT(gITEM).ENTRY_GUID)
+            End Select
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Selects the topic whose Tag is gCOND, which lists its entries, then the entry row whose Tag
+    ''' is gENTRY, which opens that entry. Used to open records from the overview and the search.
+    ''' </summary>
+    Private Sub pSELECT_TOPIC_ENTRY(ByVal gCOND As Guid, ByVal gENTRY As Guid)
+        For Each LI As ListViewItem In lstCONDITIONS.Items
+            If New Guid(LI.Tag.ToString) = gCOND Then
+                LI.Selected = True
+                LI.EnsureVisible()
+            End If
+        Next
+        For Each LI As ListViewItem In lstCOND_ITEMS.Items
+            If New Guid(LI.Tag.ToString) = gENTRY Then
+                LI.Selected = True
+                LI.EnsureVisible()
+            End If
+        Next
+    End Sub
+
     Private Sub tst_MAN_SEARCH_Click(sender As Object, e As System.EventArgs) Handles tst_MAN_SEARCH.Click
         ' The search panel opens only after the selected person passes pAuthenticate.
         If pAuthenticate(sV.CUR_GUID.SELECTED_PERSON_GUID, Me) Then

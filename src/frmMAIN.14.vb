@@ -141,18 +141,20 @@ Partial Public Class frmMAIN
                                     oNOD.Nodes(3).Checked = False
                                 Else
                                     sCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1
+                                    ' Times of day count: the end of a day is the start of the next one.
+                                    sCMD.Parameters.Add("@DATE1END", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.Date.AddDays(1)
                                     ' If the selection type matches none of the four cases, @DATE1
                                     ' is still added but no date condition is appended.
                                     If sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_STARTING Then
                                         insSQL &= " AND ENTRIES.DATE>=@DATE1"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING Then
-                                        insSQL &= " AND ENTRIES.DATE<=@DATE1"
+                                        insSQL &= " AND ENTRIES.DATE<@DATE1END"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
-                                        insSQL &= " AND ENTRIES.DATE=@DATE1"
+                                        insSQL &= " AND ENTRIES.DATE>=@DATE1 AND ENTRIES.DATE<@DATE1END"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
-                                        sCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2
+                                        sCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.Date.AddDays(1)
                                         ' The range includes both end dates.
-                                        insSQL &= " AND ENTRIES.DATE>=@DATE1 AND ENTRIES.DATE<=@DATE2"
+                                        insSQL &= " AND ENTRIES.DATE>=@DATE1 AND ENTRIES.DATE<@DATE2"
                                     End If
                                 End If
                             End If
@@ -279,18 +281,20 @@ Partial Public Class frmMAIN
                                     oNOD.Nodes(4).Checked = False
                                 Else
                                     sCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.ToString("yyyy-MM-dd")
+                                    ' Times of day count: the end of a day is the start of the next one.
+                                    sCMD.Parameters.Add("@DATE1END", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.AddDays(1).ToString("yyyy-MM-dd")
                                     If sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_STARTING Then
                                         insSQL &= " AND MEDICINE_ENTRIES.START_DATE>=@DATE1"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING Then
-                                        insSQL &= " AND MEDICINE_ENTRIES.START_DATE<=@DATE1"
+                                        insSQL &= " AND MEDICINE_ENTRIES.START_DATE<@DATE1END"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
-                                        insSQL &= " AND MEDICINE_ENTRIES.START_DATE=@DATE1"
+                                        insSQL &= " AND MEDICINE_ENTRIES.START_DATE>=@DATE1 AND MEDICINE_ENTRIES.START_DATE<@DATE1END"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
-                                        sCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.ToString("yyyy-MM-dd")
+                                        sCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.AddDays(1).ToString("yyyy-MM-dd")
                                         ' A medicine row matches a range only when it started on
                                         ' or after DATE1 and ended on or before DATE2, so the
                                         ' whole course must lie inside the range.
-                                        insSQL &= " AND (MEDICINE_ENTRIES.START_DATE>=@DATE1 AND MEDICINE_ENTRIES.END_DATE<=@DATE2)"
+                                        insSQL &= " AND (MEDICINE_ENTRIES.START_DATE>=@DATE1 AND MEDICINE_ENTRIES.END_DATE<@DATE2)"
                                     End If
                                 End If
                             End If
@@ -396,15 +400,17 @@ Partial Public Class frmMAIN
                                     oNOD.Nodes(3).Checked = False
                                 Else
                                     sCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.ToString("yyyy-MM-dd")
+                                    ' Times of day count: the end of a day is the start of the next one.
+                                    sCMD.Parameters.Add("@DATE1END", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.AddDays(1).ToString("yyyy-MM-dd")
                                     If sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_STARTING Then
                                         insSQL &= " AND ENTRIES.DATE>=@DATE1"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING Then
-                                        insSQL &= " AND ENTRIES.DATE<=@DATE1"
+                                        insSQL &= " AND ENTRIES.DATE<@DATE1END"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
-                                        insSQL &= " AND ENTRIES.DATE=@DATE1"
+                                        insSQL &= " AND ENTRIES.DATE>=@DATE1 AND ENTRIES.DATE<@DATE1END"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
-                                        sCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.ToString("yyyy-MM-dd")
-                                        insSQL &= " AND (ENTRIES.DATE>=@DATE1 AND ENTRIES.DATE<=@DATE2)"
+                                        sCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.AddDays(1).ToString("yyyy-MM-dd")
+                                        insSQL &= " AND (ENTRIES.DATE>=@DATE1 AND ENTRIES.DATE<@DATE2)"
                                     End If
                                 End If
                             End If
@@ -483,15 +489,17 @@ Partial Public Class frmMAIN
                                     oNOD.Nodes(2).Checked = False
                                 Else
                                     sCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.ToString("yyyy-MM-dd")
+                                    ' Times of day count: the end of a day is the start of the next one.
+                                    sCMD.Parameters.Add("@DATE1END", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.AddDays(1).ToString("yyyy-MM-dd")
                                     If sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_STARTING Then
                                         insSQL &= " AND FILES.FILEDATE>=@DATE1"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING Then
-                                        insSQL &= " AND FILES.FILEDATE<=@DATE1"
+                                        insSQL &= " AND FILES.FILEDATE<@DATE1END"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
-                                        insSQL &= " AND FILES.FILEDATE=@DATE1"
+                                        insSQL &= " AND FILES.FILEDATE>=@DATE1 AND FILES.FILEDATE<@DATE1END"
                                     ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = modVAR.eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
-                                        sCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.ToString("yyyy-MM-dd")
-                                        insSQL &= " AND (FILES.FILEDATE>=@DATE1 AND FILES.FILEDATE<=@DATE2)"
+                                        sCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.AddDays(1).ToString("yyyy-MM-dd")
+                                        insSQL &= " AND (FILES.FILEDATE>=@DATE1 AND FILES.FILEDATE<@DATE2)"
                                     End If
                                 End If
                             End If

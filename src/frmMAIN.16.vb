@@ -168,6 +168,16 @@ Partial Public Class frmMAIN
     End Sub
 
     ''' <summary>
+    ''' Same rules as the p1 handler, for trvOVERVIEW_p2 and trvOVERVIEW_p3.
+    ''' </summary>
+    Private Sub trvOVERVIEW_p2_p3_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles trvOVERVIEW_p2.NodeMouseClick, trvOVERVIEW_p3.NodeMouseClick
+        Application.DoEvents()
+        If e.Node.TreeView.Enabled = True AndAlso OP_ADV_BUSY = False Then
+            If CStr(e.Node.Tag.ToString) <> OP_ADV_LASTCHECKEDNODE Then e.Node.Checked = Not e.Node.Checked
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Same rules as the p1 handler, applied to trvOVERVIEW_p2. It clears trvOVERVIEW, p1 and p3.
     ''' </summary>
     Private Sub trvOVERVIEW_p2_AfterCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trvOVERVIEW_p2.AfterCheck
@@ -433,6 +443,8 @@ Partial Public Class frmMAIN
     Private Sub tst_OV_PRINT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tst_OV_PRINT.Click
         Try
             If OP_ADV_SetupThePrinting() = True Then
+                ' A preview leaves Mono's preview controller on the document; this one prints.
+                OP_ADV_MyPrintDocument.PrintController = New clsPrintAsImage
                 OP_ADV_MyPrintDocument.Print()
             End If
         Catch ex As Exception

@@ -63,7 +63,7 @@ Partial Public Class frmMAIN
             ' Without a registered Excel path, the file is opened through its shell association
             ' instead.
             If ExcelAppPath = "ERROR" Then
-                System.Diagnostics.Process.Start(strFILEPATH)
+                ShellOpen(strFILEPATH)
             Else
                 Dim objProcess As New Process()
                 objProcess.StartInfo.FileName = ExcelAppPath & "excel.exe"

@@ -126,7 +126,7 @@ Partial Public Class frmMAIN
                 ' online.
                 If objversion.CompareTo(clsAU.LatestVersionOnline) < 0 Then
                     If Windows.Forms.DialogResult.Yes = MessageBox.Show(pDisplayText("Download the new version (opens MedRec website)?", 503), pDisplayText("A new version of MedRec is available.", 502), MessageBoxButtons.YesNo, MessageBoxIcon.Question) Then
-                        System.Diagnostics.Process.Start(clsAU.UpdateURL)
+                        ShellOpen(clsAU.UpdateURL)
                         My.Settings.AutoUpdatePostponeActive = False                            'No longer postponed
                     Else
                         ' Declining starts a week-long postponement from today, during which the

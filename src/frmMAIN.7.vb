@@ -366,7 +366,7 @@ Partial Public Class frmMAIN
                 ' the drawing fills the new bitmap exactly. CInt rounds to nearest, so 1000 / 3
                 ' gives 333.
                 bmNEW = New Bitmap(CInt(bmOLD.Width / iA), CInt(bmOLD.Height / iA))
-                bmNEW.SetResolution(bmOLD.HorizontalResolution, bmOLD.VerticalResolution)
+                bmNEW.SetResolution(picBOX.Image.HorizontalResolution, picBOX.Image.VerticalResolution)
                 qGraphic = Graphics.FromImage(bmNEW)
                 qGraphic.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                 qGraphic.DrawImage(bmOLD, New System.Drawing.Rectangle(0, 0, CInt(bmOLD.Width / iA), CInt(bmOLD.Height / iA)), 0, 0, bmOLD.Width, bmOLD.Height, GraphicsUnit.Pixel)
@@ -375,7 +375,7 @@ Partial Public Class frmMAIN
                 ' An image that already fits is still redrawn at its own size, so both branches
                 ' hand the box a fresh bitmap with the source resolution.
                 bmNEW = New Bitmap(bmOLD.Width, bmOLD.Height)
-                bmNEW.SetResolution(bmOLD.HorizontalResolution, bmOLD.VerticalResolution)
+                bmNEW.SetResolution(picBOX.Image.HorizontalResolution, picBOX.Image.VerticalResolution)
                 qGraphic = Graphics.FromImage(bmNEW)
                 qGraphic.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                 qGraphic.DrawImage(bmOLD, New System.Drawing.Rectangle(0, 0, bmOLD.Width, bmOLD.Height), 0, 0, bmOLD.Width, bmOLD.Height, GraphicsUnit.Pixel)

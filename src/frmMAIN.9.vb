@@ -53,7 +53,7 @@ Partial Public Class frmMAIN
                 ' For an executable named MedRec.exe on a French system this looks for
                 ' MedRec.fra.xml beside the executable. Without such a file, or if it fails to
                 ' load, LANGUAGE_NON_ENGLISH stays False.
-                XMLFILENAME = (System.AppDomain.CurrentDomain.BaseDirectory & Path.GetFileNameWithoutExtension(Process.GetCurrentProcess.MainModule.FileName) & "." & System.Globalization.CultureInfo.CurrentCulture.ThreeLetterISOLanguageName.ToLower & ".xml")
+                XMLFILENAME = (System.AppDomain.CurrentDomain.BaseDirectory & Path.GetFileNameWithoutExtension(System.Reflection.Assembly.GetExecutingAssembly.Location) & "." & System.Globalization.CultureInfo.CurrentCulture.ThreeLetterISOLanguageName.ToLower & ".xml")
                 If DoesFileExists(XMLFILENAME) Then
                     modVAR.sV.MEDREC_LANG.XMLfileFullPath = XMLFILENAME
                     If pLoadXML_File() Then modVAR.sV.MEDREC_LANG.LANGUAGE_NON_ENGLISH = True
@@ -294,6 +294,127 @@ Partial Public Class frmMAIN
         If vSELECTED_ITEM <> -1 Then
             lstCOND_ITEMS.Items.Item(vSELECTED_ITEM).Selected = True
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Records the selected topic and lists its entries and files, or empties the list when no
+    ''' topic is selected. An entry still open in the detail panel belongs to the previous topic,
+    ''' so the overview takes its place.
+    ''' </summary>
+    Private Sub lstCONDITIONS_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles lstCONDITIONS.SelectedIndexChanged
+        If bLOADING_RECS Or CONDITION_ITEM_LABEL_EDIT Then Exit Sub
+        Try
+            sV.CUR_GUID.SELECTED_ENTRY_GUID = Guid.Empty
+            If lstCONDITIONS.SelectedItems.Count = 0 Then
+                sV.CUR_GUID.SELECTED_CONDITION_GUID = Guid.Empty
+                lstCOND_ITEMS.Items.Clear()
+                lblENTRYNAME.Text = ""
+                tstCOND_DEL.Enabled = False
+                tstCOND_ITEMS.Visible = False
+            Else
+                sV.CUR_GUID.SELECTED_CONDITION_GUID = New Guid(lstCONDITIONS.SelectedItems(0).Tag.ToString)
+                lblENTRYNAME.Text = lstCONDITIONS.SelectedItems(0).Text
+                pENTRIES_LOAD()
+                tstCOND_DEL.Enabled = True
+                ' A topic without entries gets the quick toolbar to add its first one.
+                If lstCOND_ITEMS.Items.Count = 0 Then
+                    tstCOND_ITEM_ADD.Enabled = True
+                    tstCOND_ITEMS.Visible = True
+                Else
+                    tstCOND_ITEMS.Visible = False
+                End If
+            End If
+            If sV.CUR_OTHER.SELECTED_ENTRY_PANEL = ePANEL_PROFILE.READWRITE Or sV.CUR_OTHER.SELECTED_ENTRY_PANEL = ePANEL_PROFILE.CREATENEW Or sV.CUR_OTHER.SELECTED_ENTRY_PANEL = ePANEL_PROFILE.PREVIEWIMAGE Then
+                pSHOWPROFILE(ePANEL_PROFILE.OVERVIEW)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' An entry row opens in the detail panel. A file row of an image type shows the image; other
+    ''' files open on a double click (lstCOND_ITEMS_MouseDown).
+    ''' </summary>
+    Private Sub lstCOND_ITEMS_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles lstCOND_ITEMS.SelectedIndexChanged
+        If bLOADING_RECS Then Exit Sub
+        Try
+            If lstCOND_ITEMS.SelectedItems.Count = 0 Then
+                tstCOND_ITEM_DEL.Enabled = False
+                Exit Sub
+            End If
+            Dim LV_ITEM As ListViewItem = lstCOND_ITEMS.SelectedItems(0)
+            tstCOND_ITEM_DEL.Enabled = True
+            If LV_ITEM.Group Is lstCOND_ITEMS.Groups("GRP_FILES") Then
+                ' The image types are those the file dialog offers under "Image Files".
+                Select Case GetFileExtension(LV_ITEM.SubItems(1).Text).ToLower
+                    Case ".jpg", ".gif", ".png", ".bmp"
+                        LOAD_IMAGEDB(New Guid(LV_ITEM.Tag.ToString))
+                End Select
+            Else
+                sV.CUR_GUID.SELECTED_ENTRY_GUID = New Guid(LV_ITEM.Tag.ToString)
+                pENTRIES_LOAD_ITEM()
+                lblCOND.Text = lblENTRYNAME.Text
+                lblENTRY.Text = LV_ITEM.Text
+                pSHOWPROFILE(ePANEL_PROFILE.READWRITE)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Right click: a file row gets the file menu, acting on lstCOND_ITEMS; an entry row or empty
+    ''' space gets the entry menu, whose entry commands need a row under the pointer. The row is
+    ''' selected first, because the menu commands act on the selection. Double click opens a file.
+    ''' </summary>
+    Private Sub lstCOND_ITEMS_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lstCOND_ITEMS.MouseDown
+        Try
+            Dim LV_ITEM As ListViewItem = lstCOND_ITEMS.GetItemAt(e.X, e.Y)
+            Dim bFILE As Boolean = LV_ITEM IsNot Nothing AndAlso LV_ITEM.Group Is lstCOND_ITEMS.Groups("GRP_FILES")
+
+            If e.Clicks = 2 Then
+                If bFILE Then pFILES_OPENFILE(New Guid(LV_ITEM.Tag.ToString))
+            ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
+                If LV_ITEM IsNot Nothing Then LV_ITEM.Selected = True
+                If bFILE Then
+                    mnuCHILDREN_DEL.Visible = True
+                    mnuCHILDREN_EDIT.Visible = True
+                    mnuCHILDREN_Sep0.Visible = True
+                    mnuCHILDREN_OPENREC.Visible = True
+                    mnuCHILDREN_Sep1.Visible = True
+                    mnuCHILDREN_OPENFILE.Visible = True
+                    mnuCHILDREN_SAVEFILE.Visible = True
+                    ENTRYCHILDREN_FILES_CALLER = eFILES_MNU_CALLER.eLSTCOND_ITEMS
+                    mnu_ENTRYCHILDREN.Show(lstCOND_ITEMS, New System.Drawing.Point(e.X, e.Y))
+                Else
+                    mnuENTRY_ADD.Enabled = lstCONDITIONS.SelectedItems.Count > 0
+                    mnuENTRY_DEL.Enabled = LV_ITEM IsNot Nothing
+                    mnuENTRY_COND_MOVE.Enabled = LV_ITEM IsNot Nothing AndAlso mnuENTRY_COND_MOVE.DropDownItems.Count > 0
+                    mnuENTRY_COND_COPY.Enabled = LV_ITEM IsNot Nothing AndAlso mnuENTRY_COND_COPY.DropDownItems.Count > 0
+                    mnuENTRY_DUP.Enabled = LV_ITEM IsNot Nothing
+                    mnuENTRY_ADDAPO.Enabled = LV_ITEM IsNot Nothing
+                    mnu_ENTRIES.Show(lstCOND_ITEMS, New System.Drawing.Point(e.X, e.Y))
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' clsLVdd raises DragDrop only after it has moved a topic into another group of the list; the
+    ''' new group (its GUID in the group's Tag, no group = none) is stored for that topic.
+    ''' </summary>
+    Private Sub lstCONDITIONS_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles lstCONDITIONS.DragDrop
+        Try
+            Dim LV_ITEM As ListViewItem = CType(e.Data.GetData(GetType(ListViewItem)), ListViewItem)
+            Dim gGROUP As Guid = Guid.Empty
+            If LV_ITEM.Group IsNot Nothing Then gGROUP = New Guid(LV_ITEM.Group.Tag.ToString)
+            dbCondition_ChangeGroup(New Guid(LV_ITEM.Tag.ToString), gGROUP)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub spltSUBTOPIC_MouseHover(sender As Object, e As System.EventArgs) Handles spltSUBTOPIC.MouseHover
@@ -568,6 +689,95 @@ Partial Public Class frmMAIN
                 End If
             End If
 
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Opens an empty detail panel for a new entry in the selected topic.
+    ''' </summary>
+    Private Sub pENTRY_NEW()
+        Try
+            If lstCONDITIONS.SelectedItems.Count = 0 Then Exit Sub
+            If pAuthenticate(sV.CUR_GUID.SELECTED_PERSON_GUID, Me) Then
+                sV.CUR_GUID.SELECTED_ENTRY_GUID = Guid.Empty
+                lstCOND_ITEMS.SelectedItems.Clear()
+                pSHOWPROFILE(ePANEL_PROFILE.CREATENEW)
+                ' Clearing the fields above counts as a change; the new entry starts unchanged.
+                bENTRY_CHANGEDBYUSER = False
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' After a Yes, deletes the selected topic with its entries, files, medicine and points in
+    ''' time, then reloads the topics and the overview.
+    ''' </summary>
+    Private Sub pCONDITION_DELETE()
+        Dim usrRESPONSE As DialogResult
+        Try
+            If lstCONDITIONS.SelectedItems.Count = 0 Then Exit Sub
+            usrRESPONSE = MessageBox.Show(pDisplayText("Are you sure you want to remove '%' and delete all the connected records from the database?", 316).Replace("%", lstCONDITIONS.SelectedItems(0).Text) & vbCrLf & vbCrLf & pDisplayText("Please note that this action cannot be undone!", 109), pDisplayText("Warning", 110), MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning)
+            If usrRESPONSE = Windows.Forms.DialogResult.Yes Then
+                If dbCondition_Delete(New Guid(lstCONDITIONS.SelectedItems(0).Tag.ToString)) = 1 Then
+                    sV.CUR_GUID.SELECTED_CONDITION_GUID = Guid.Empty
+                    sV.CUR_GUID.SELECTED_ENTRY_GUID = Guid.Empty
+                    lstCOND_ITEMS.Items.Clear()
+                    pTOPICS_LOAD()
+                    tstCOND_DEL.Enabled = False
+                    tstCOND_ITEMS.Visible = False
+                    ' The overview may list records of the deleted topic.
+                    sV.CUR_OTHER.MAINOVERVIEW_REFRESH = True
+                    pSHOWPROFILE(ePANEL_PROFILE.OVERVIEW)
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Saves the detail panel as a new entry of the selected topic or as the changed open entry,
+    ''' as the caption of btnADD says. The saved entry is then selected again, which reopens it, and
+    ''' with "add appointment to agenda" ticked it goes on to the agenda dialog.
+    ''' </summary>
+    Private Sub pADD_SAVE_ENTRY()
+        Dim rENTRY As sENTRY_TYPE = Nothing
+        Dim bAGENDA As Boolean = chkOUTLOOK.Checked
+        Try
+            rENTRY.PERSON_GUID = sV.CUR_GUID.SELECTED_PERSON_GUID
+            rENTRY.CONDITION_GUID = sV.CUR_GUID.SELECTED_CONDITION_GUID
+            rENTRY.PHYSICIAN_GUID = New Guid(cboPHYSICIAN.SelectedValue.ToString)
+            rENTRY.TITLE = txtENTRY.Text
+            rENTRY.eDATE = dtENTRY.Value.Date.Add(dtENTRY_TIME.Value.TimeOfDay)
+            rENTRY.CONTENT = txtCONTENT.Text
+
+            If btnADD.Text = pDisplayText("&Add new entry", 47) Then
+                ' Guid.Empty: not added, e.g. the topic already has an entry with this title and date.
+                rENTRY.GUID = dbEntry_Create(rENTRY, True)
+                If rENTRY.GUID = Guid.Empty Then
+                    MessageBox.Show(pDisplayText("Create new record failed.", 331) & vbCrLf & vbCrLf & pDisplayText("Please adapt record and try again.", 332), pDisplayText("Error", 20), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
+                End If
+                sV.CUR_GUID.SELECTED_ENTRY_GUID = rENTRY.GUID
+            Else
+                dbEntry(sV.CUR_GUID.SELECTED_ENTRY_GUID) = rENTRY
+                If Not sV.ENTRY_EVENTS.ENTRY_UPDATE_SUCCESS Then
+                    MessageBox.Show(pDisplayText("Error occured updating record. Please adapt record and try again.", 89), pDisplayText("Error", 20), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
+                End If
+            End If
+            bENTRY_CHANGEDBYUSER = False
+
+            pENTRIES_LOAD()
+            For Each LV_ITEM As ListViewItem In lstCOND_ITEMS.Items
+                If LV_ITEM.Tag.ToString = sV.CUR_GUID.SELECTED_ENTRY_GUID.ToString Then LV_ITEM.Selected = True
+            Next
+
+            If bAGENDA Then mnuENTRY_ADDAPO_Click(btnADD, EventArgs.Empty)
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

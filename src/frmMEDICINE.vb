@@ -415,7 +415,7 @@ Public Class frmMEDICINE
         If e.KeyCode = System.Windows.Forms.Keys.Escape Then
 
             ' ...close the form
-            Me.Dispose()
+            Me.Close()
 
         ElseIf e.KeyCode = System.Windows.Forms.Keys.Delete Then
 
@@ -713,6 +713,39 @@ Public Class frmMEDICINE
             mnuDUP.Enabled = False
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Copies the selected medicines to the person of the clicked menu item. A medicine that person
+    ''' already has counts as not copied.
+    ''' </summary>
+    Private Sub mnuNODE_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim gTARGET As Guid
+        Dim sMed As sMEDICINE_TYPE
+        Dim iOK As Integer = 0
+        Dim iFAILED As Integer = 0
+
+        Try
+
+            gTARGET = New Guid(CType(sender, ToolStripMenuItem).Tag.ToString)
+            If pAuthenticate(gTARGET, Me) = False Then Exit Sub
+
+            For Each lvi As ListViewItem In lstMEDICINE.SelectedItems
+                sMed = dbMedicine(New Guid(lvi.Tag.ToString))
+                sMed.PERSON_GUID = gTARGET
+                If dbMedicine_Create(sMed, True) <> Guid.Empty Then iOK += 1 Else iFAILED += 1
+            Next
+
+            MessageBox.Show(pDisplayText("Number of records copied", 151) & ": " & iOK & vbNewLine & _
+                            pDisplayText("Number of records not copied", 152) & ": " & iFAILED, _
+                            mnuCOPYTOUSR.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+
+        Catch ex As Exception
+
+            MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", _
+              String.Concat(Me.Name, ".", System.Reflection.MethodBase.GetCurrentMethod.Name), _
+              MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub mnuDUP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDUP.Click

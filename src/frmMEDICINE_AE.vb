@@ -133,7 +133,7 @@ Public Class frmMEDICINE_AE
 
   Private Sub frmMEDICINE_AE_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
     ' KeyPreview lets the form see Escape first; DialogResult is not set here.
-    If e.KeyCode = Keys.Escape Then Me.Dispose()
+    If e.KeyCode = Keys.Escape Then Me.Close()
   End Sub
 
   Private Sub frmMEDICINE_AE_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -538,7 +538,7 @@ Public Class frmMEDICINE_ENTRIES_AE
         
       Case Keys.Escape
         
-        Call Me.Dispose()
+        Call Me.Close()
         
     End Select
     
@@ -636,6 +636,66 @@ Public Class frmMEDICINE_ENTRIES_AE
     
     Me.DialogResult = DialogResult.Cancel
     Me.Dispose()
+    
+  End Sub
+
+  ''' <summary>
+  ''' Saves the prescription under the parent entry and the entry's topic. On failure the dialog
+  ''' stays open.
+  ''' </summary>
+  Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+    
+    Dim sMEDENTRY         As sMEDICINEENTRY_TYPE = Nothing
+    
+    Try
+      
+      If Not Me.chkNOENDDATE.Checked AndAlso Me.dtENTRY_END.Value.Date < Me.dtENTRY.Value.Date Then
+        
+        MessageBox.Show(pDisplayText("The end date cannot proceed the start date.", 235), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Exit Sub
+        
+      End If
+      
+      ' In EDIT mode pLOAD_MEDICINEENTRY has filled in the parent entry from the stored record.
+      With sMEDENTRY
+        .MEDICINE_GUID = New Guid(Me.lblSELMED.Tag.ToString)
+        .PERSON_GUID = sV.CUR_GUID.SELECTED_PERSON_GUID
+        .ENTRY_GUID = sV.MEDICINE_ENTRIES_EVENTS.MEDICINEENTRY_PARENT_ENTRY_GUID
+        .CONDITION_GUID = dbEntry(.ENTRY_GUID).CONDITION_GUID
+        .STARTDATE = Me.dtENTRY.Value
+        .ENDDATE = Me.dtENTRY_END.Value
+        .NOENDDATE = Me.chkNOENDDATE.Checked
+        .QUANTITY = Me.txtQUANT.Text
+        .UNIT = Me.cboUNIT.Text
+        .SCHEDULE = Me.cboSCHEDULE.Text
+        .COMMENTS = Me.txtCOMMENTS.Text
+      End With
+      
+      If sV.MEDICINE_ENTRIES_EVENTS.MEDICINEENTRY_EVENT = eEVENT_TYPE.ADD Then
+        
+        sV.MEDICINE_ENTRIES_EVENTS.MEDICINEENTRY_CUR_GUID = dbMedicineEntry_Create(sMEDENTRY, True)
+        If sV.MEDICINE_ENTRIES_EVENTS.MEDICINEENTRY_CUR_GUID = Guid.Empty Then
+          
+          MessageBox.Show(pDisplayText("An error has occurred. Please adapt record and try again.", 89), pDisplayText("Error", 20), MessageBoxButtons.OK, MessageBoxIcon.Error)
+          Exit Sub
+          
+        End If
+        
+      ElseIf sV.MEDICINE_ENTRIES_EVENTS.MEDICINEENTRY_EVENT = eEVENT_TYPE.EDIT Then
+        
+        dbMedicineEntry(sV.MEDICINE_ENTRIES_EVENTS.MEDICINEENTRY_CUR_GUID) = sMEDENTRY
+        If Not sV.MEDICINE_ENTRIES_EVENTS.MEDICINEENTRY_UPDATE_SUCCESS Then Exit Sub
+        
+      End If
+      
+      Me.DialogResult = DialogResult.OK
+      Me.Dispose()
+      
+    Catch ex As Exception
+      
+      MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+      
+    End Try
     
   End Sub
 

@@ -38,13 +38,16 @@ Partial Public Class frmMAIN
         Dim mySIZE As Size
 
         Try
-            ' Skip the reload when the overview panel already shows the selected person.
+            ' Skip the reload when the overview panel already shows the selected person, unless a
+            ' record was changed since (MAINOVERVIEW_REFRESH).
             If sV.CUR_OTHER.SELECTED_ENTRY_PANEL = ePANEL_PROFILE.OVERVIEW AndAlso
-                 sV.CUR_OTHER.SELECTED_ENTRY_PANEL_PERSON = sV.CUR_GUID.SELECTED_PERSON_GUID Then
+                 sV.CUR_OTHER.SELECTED_ENTRY_PANEL_PERSON = sV.CUR_GUID.SELECTED_PERSON_GUID AndAlso
+                 Not sV.CUR_OTHER.MAINOVERVIEW_REFRESH Then
 
                 Return
 
             End If
+            sV.CUR_OTHER.MAINOVERVIEW_REFRESH = False
 
             lstMAIN.Items.Clear()
             ' Start with one empty slot, which the growth checks below treat as "no items yet".
@@ -448,6 +451,37 @@ Partial Public Class frmMAIN
             MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' A double click opens the item: an appointment selects its topic (by the name after "|" in
+    ''' the Tag) and then the entry (by the GUID before it); current medicine and points in time
+    ''' open their editors. An edit that changed a record reloads the overview.
+    ''' </summary>
+    Private Sub lstMAIN_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstMAIN.MouseDown
+        Try
+            If e.Clicks <> 2 Then Return
+            Dim LV_ITEM As ListViewItem = lstMAIN.GetItemAt(e.X, e.Y)
+            If LV_ITEM Is Nothing Then Return
+
+            If LV_ITEM.Name = "APPDATE" Then
+                Dim sTAG() As String = LV_ITEM.Tag.ToString.Split(New Char() {"|"c}, 2)
+                For Each LI As ListViewItem In lstCONDITIONS.Items
+                    If LI.Text = sTAG(1) Then
+                        pSELECT_TOPIC_ENTRY(New Guid(LI.Tag.ToString), New Guid(sTAG(0)))
+                        Exit For
+                    End If
+                Next
+            ElseIf LV_ITEM.Name = "MEDNAME" Then
+                pMEDICINE_SELECT_EDIT(New Guid(LV_ITEM.Tag.ToString))
+            ElseIf LV_ITEM.Name = "PITNAME" Then
+                pPIT_SELECT_EDIT(New Guid(LV_ITEM.Tag.ToString), New Guid(LV_ITEM.SubItems(1).Name))
+            End If
+
+            If sV.CUR_OTHER.MAINOVERVIEW_REFRESH Then pSHOWPROFILE(ePANEL_PROFILE.OVERVIEW)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub pMAINPAGE_LOAD()

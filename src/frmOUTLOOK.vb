@@ -11,7 +11,7 @@ Public Class frmOUTLOOK
     Private Sub frmOUTLOOK_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview lets the form see Escape first; it closes without saving.
         If e.KeyCode = Keys.Escape Then
-            Me.Dispose()
+            Me.Close()
         End If
     End Sub
 
@@ -45,7 +45,7 @@ Public Class frmOUTLOOK
     End Sub
 
     Private Sub btnCANCEL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCANCEL.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub btnADDUPDATE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnADDUPDATE.Click
@@ -69,7 +69,7 @@ Public Class frmOUTLOOK
         Application.DoEvents()
         CreateVCALfile()
         Me.Cursor = Cursors.Default
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub chkREM_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkREM.CheckedChanged

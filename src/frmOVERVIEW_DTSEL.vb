@@ -104,7 +104,7 @@ Public Class frmOVERVIEW_DTSEL
     Private Sub frmOVERVIEW_DTSEL_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is on, so Escape reaches the form even when a child control has focus. The
         ' form is disposed without changing the cancel flag.
-        If e.KeyCode = Keys.Escape Then Dispose()
+        If e.KeyCode = Keys.Escape Then Close()
     End Sub
 
     Private Sub frmOVERVIEW_DTSEL_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -286,6 +286,40 @@ Public Class frmOVERVIEW_DTSEL
     Private Sub btnCANCEL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCANCEL.Click
         sV.OVERVIEW.DTSEL_TBL_CANCEL = True
         DialogResult = DialogResult.Cancel
+        Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Hands the checked items, or the date criterion, back through sV.OVERVIEW. With nothing
+    ''' checked the selection is Nothing.
+    ''' </summary>
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Dim aSEL() As Guid = Nothing
+        If sV.OVERVIEW.DTSEL_TBL = eTABLETYPE_GUIDS.BY_DATE Then
+            If rdb4.Checked AndAlso dtEND.Value.Date < dtSTART.Value.Date Then
+                MessageBox.Show(pDisplayText("The end date cannot proceed the start date.", 235), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
+            sV.OVERVIEW.DTSEL_DATE1 = dtSTART.Value.Date
+            sV.OVERVIEW.DTSEL_DATE2 = dtEND.Value.Date
+            If rdb1.Checked Then sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_STARTING
+            If rdb2.Checked Then sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING
+            If rdb3.Checked Then sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY
+            If rdb4.Checked Then sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE
+        Else
+            For Each lvi As ListViewItem In lstOVERVIEW.CheckedItems
+                If aSEL Is Nothing Then ReDim aSEL(0) Else ReDim Preserve aSEL(aSEL.GetUpperBound(0) + 1)
+                aSEL(aSEL.GetUpperBound(0)) = New Guid(lvi.Tag.ToString)
+            Next
+            Select Case sV.OVERVIEW.DTSEL_TBL
+                Case eTABLETYPE_GUIDS.BY_CONDITION : sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS = aSEL
+                Case eTABLETYPE_GUIDS.BY_PHYSICIAN : sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS = aSEL
+                Case eTABLETYPE_GUIDS.BY_ENTRY : sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES = aSEL
+                Case eTABLETYPE_GUIDS.BY_MEDICINE : sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE = aSEL
+            End Select
+        End If
+        sV.OVERVIEW.DTSEL_TBL_CANCEL = False
+        DialogResult = DialogResult.OK
         Dispose()
     End Sub
 

@@ -323,8 +323,7 @@ Public Class frmPHYSICIANS
   ''' </summary>
   Private Sub frmPHYSICIANS_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
     If (e.KeyCode = Keys.Escape) Then
-      ' Escape disposes the form instead of just hiding it.
-      Me.Dispose()
+      Me.Close()
     ElseIf (e.KeyCode = Keys.Delete) Then
       Call pPHYSICIAN_DELETE()
     ElseIf (e.KeyCode = Keys.F4) Then
@@ -374,6 +373,35 @@ Public Class frmPHYSICIANS
 
     Me.Show()
     lstPHYSICIANS.Focus()
+  End Sub
+
+  ''' <summary>
+  ''' Copies the selected physicians to the person of the clicked menu item. A physician that
+  ''' person already has counts as not copied.
+  ''' </summary>
+  Private Sub mnuNODE_Click(sender As System.Object, e As System.EventArgs)
+    Dim gTARGET As Guid
+    Dim pPhysician As sPHYSICIAN_TYPE
+    Dim iOK As Integer = 0
+    Dim iFAILED As Integer = 0
+
+    Try
+      gTARGET = New Guid(CType(sender, ToolStripMenuItem).Tag.ToString())
+      If (Not pAuthenticate(gTARGET, Me)) Then Exit Sub
+
+      For Each lvi As ListViewItem In lstPHYSICIANS.SelectedItems
+        pPhysician = dbPhysician(New Guid(lvi.Tag.ToString()))
+        pPhysician.PERSON_GUID = gTARGET
+        If (dbPhysician_Create(pPhysician, True) <> Guid.Empty) Then iOK += 1 Else iFAILED += 1
+      Next
+
+      MessageBox.Show(String.Concat(pDisplayText("Number of records copied", 151), ": ", iOK, ControlChars.NewLine, _
+                                    pDisplayText("Number of records not copied", 152), ": ", iFAILED), _
+                      mnuCOPYTOUSR.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+
+    Catch ex As Exception
+      MessageBox.Show(String.Concat(ex.Message, ControlChars.NewLine, ControlChars.NewLine, "[", ex.Source, "/", ex.TargetSite.Name, "]"), String.Concat(Me.Name, ".", MethodBase.GetCurrentMethod().Name), MessageBoxButtons.OK, MessageBoxIcon.Error)
+    End Try
   End Sub
 
   Private Sub mnuDUP_Click(sender As System.Object, e As System.EventArgs) Handles mnuDUP.Click
@@ -518,7 +546,7 @@ Public Class frmPHYSICIANS
           MessageBox.Show(pDisplayText("No email address is available.", 505), "MedRec", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Else
           ' The mailto link is handed to whatever program the system has registered for it.
-          System.Diagnostics.Process.Start(String.Concat("mailto:", pSrcPhysician.EMAIL))
+          ShellOpen(String.Concat("mailto:", pSrcPhysician.EMAIL))
         End If
 
         pSrcPhysician = Nothing

@@ -61,8 +61,8 @@ Public Class frmPHYSICIAN_AE
     End Sub
 
     ''' <summary>
-    ''' Overwrites the address and telephone with the institution's stored details. When nothing is
-    ''' found the fields are left unchanged.
+    ''' Overwrites the address, telephone and e-mail with the institution's stored details. When
+    ''' nothing is found the fields are left unchanged.
     ''' </summary>
     Private Sub pFETCH_MEDINST_ADDRESS()
         Dim tADDRESSDETAILS As New sPHYSICIAN_AC_CONTACT_TYPE
@@ -72,7 +72,7 @@ Public Class frmPHYSICIAN_AE
         If Not tADDRESSDETAILS.EMPTY Then
             txtADDRESS.Text = tADDRESSDETAILS.ADDRESS
             txtTEL.Text = tADDRESSDETAILS.TEL
-            tADDRESSDETAILS.EMAIL = tADDRESSDETAILS.EMAIL
+            txtEMAIL.Text = tADDRESSDETAILS.EMAIL
         Else
             MessageBox.Show(pDisplayText("The contact details for this medical institute was not found.", 330), pDisplayText("Medical Institute", 147), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
@@ -152,7 +152,7 @@ Public Class frmPHYSICIAN_AE
     ''' KeyPreview in the designer lets the form receive Escape before the focused control.
     ''' </summary>
     Private Sub frmPHYSICIAN_AE_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = Keys.Escape Then Me.Dispose()
+        If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
 
     Private Sub frmPHYSICIAN_AE_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -795,7 +795,7 @@ Public Class frmPIT_AE
                         dt.Rows.Add(dr)
                     Next
                     dr = Nothing
-                    b = ExportDataTableToCSV(sfd.FileName, dt, True, False)
+                    b = ExportDataTableToCSV(sfd.FileName, dt, True, True)
                     dt.Dispose()
                     dt = Nothing
                 Else
@@ -901,7 +901,7 @@ Public Class frmPIT_AE
             sw = Nothing
 
             If sExcelPath = "ERROR" Then
-                System.Diagnostics.Process.Start(FILEPATH)
+                ShellOpen(FILEPATH)
             Else
                 Dim proc As New Process
                 ' The registry Path is joined directly to "excel.exe", so it must end with a

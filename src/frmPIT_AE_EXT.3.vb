@@ -224,7 +224,7 @@ Partial Public Class frmPIT_AE_EXT
             Next N
             Select Case pFUNC
                 Case eSTATF.LINEAR
-                    For N = 1 To NP
+                    For N = 0 To NP
                         If W(N) > 0 Then
                             SUM(1) = SUM(1) + W(N)
                             ' Each weight acts as a repeat count; every weight is set to 1 above,
@@ -239,7 +239,7 @@ Partial Public Class frmPIT_AE_EXT
                         End If
                     Next N
                 Case eSTATF.LOGARITHMIC
-                    For N = 1 To NP
+                    For N = 0 To NP
                         If W(N) > 0 Then
                             SUM(1) = SUM(1) + W(N)
                             For K = 1 To W(N)
@@ -252,7 +252,7 @@ Partial Public Class frmPIT_AE_EXT
                         End If
                     Next N
                 Case eSTATF.EXPONENTIAL
-                    For N = 1 To NP
+                    For N = 0 To NP
                         If W(N) > 0 Then
                             SUM(1) = SUM(1) + W(N)
                             For K = 1 To W(N)
@@ -265,7 +265,7 @@ Partial Public Class frmPIT_AE_EXT
                         End If
                     Next N
                 Case eSTATF.POWER
-                    For N = 1 To NP
+                    For N = 0 To NP
                         If W(N) > 0 Then
                             SUM(1) = SUM(1) + W(N)
                             For K = 1 To W(N)

@@ -70,6 +70,7 @@ Partial Public Class frmPIT_AE_EXT
 
         Me.chartPIT.Series.Clear()
         Me.chartPIT.Legends.Clear()
+        AddHandler Me.chartPIT.Printing.PrintDocument.PrintPage, AddressOf PrintPage
 
         'get associated PIT
         oPIT_EVENTS = dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID)

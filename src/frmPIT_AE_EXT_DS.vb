@@ -110,7 +110,7 @@ Public Class frmPIT_AE_EXT_DS
     Private Sub frmPIT_AE_EXT_DS_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' KeyPreview is set on the form, so Escape reaches this handler even when a child control
         ' has focus.
-        If e.KeyCode = Keys.Escape Then Me.Dispose()
+        If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
     Private Sub frmPIT_AE_EXT_DS_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'handle the listview image assignments
@@ -267,6 +267,8 @@ Public Class frmPIT_AE_EXT_DS
         'add the pit series (currently ALL) to the current series of this series being displayed
         'add the pit series to the graph series being displayed
         Dim bREC_ALREADY_EXISTS As Boolean
+        ' Sets removed from the list leave the view first.
+        sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS = sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS.Where(Function(d) lstPITDS.Items.Cast(Of ListViewItem).Any(Function(i) i.Tag.ToString = d.PIT_GUID.ToString)).ToArray
         'add any selected samples to the grid
         For iCNT As Integer = 0 To lstPITDS.Items.Count - 1
             'see if the pit series is already in the current list of pit series list in eval (if so dont duplicate records)
@@ -308,7 +310,8 @@ Public Class frmPIT_AE_EXT_DS
             dbPITDATA_GETMIN()
         Next
 
-        ' The form is disposed without setting a DialogResult.
+        ' OK makes the caller reload the chart.
+        Me.DialogResult = DialogResult.OK
         Me.Dispose()
     End Sub
 End Class

@@ -17,7 +17,7 @@ Public Class frmPIT_AE_EXT_EVENT_HLP
         Try
             ' Starting a URL opens it in the default browser; any failure is shown in a message
             ' box.
-            Process.Start("http://www.regentsprep.org/regents/math/algtrig/ATS4/ScatterTrends.htm")
+            ShellOpen("http://www.regentsprep.org/regents/math/algtrig/ATS4/ScatterTrends.htm")
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" &
                             ex.TargetSite.Name & "]",

@@ -1422,6 +1422,8 @@ bsender2:
             sPRINT.PHYSICIAN_HISTORY_EVENTS.SUBHEADER_DRAWED = False
             sPRINT.PHYSICIAN_HISTORY_EVENTS.MEDICINELIST = String.Empty
             'print
+            ' The preview leaves Mono's preview controller on the document; this one prints.
+            prtPREVCTRL.Document.PrintController = New clsPrintAsImage
             prtPREVCTRL.Document.Print()
         Catch ex As System.Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -9,7 +9,7 @@ Public Class frmPWD
     ''' </summary>
     Private Sub frmPWD_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Works only because KeyPreview is on; closes without touching the success flag.
-        If e.KeyCode = System.Windows.Forms.Keys.Escape Then Me.Dispose()
+        If e.KeyCode = System.Windows.Forms.Keys.Escape Then Me.Close()
     End Sub
 
     ''' <summary>
@@ -81,9 +81,6 @@ Public Class frmPWD
                 ' for any non-empty entry.
                 sV.AUTHENTICATION.DB_AUTH.TOOPEN_PWD = txtPWD.Text
                 sV.AUTHENTICATION.AUTHENTICATION_SUCCESS = True
-                ' Cleared so the next showing of this dialog runs in user mode unless PWDPOPUP is
-                ' set again.
-                sV.AUTHENTICATION.DB_AUTH.PWDPOPUP = False
             Else
                 'get current user hashed password
                 SCR_PERSON = dbPerson(sV.AUTHENTICATION.PERSON_GUID)
@@ -105,7 +102,7 @@ Public Class frmPWD
                         'exit giving background isn't authenticated
                         CRYPT = Nothing
                         SCR_PERSON = Nothing
-                        Me.Dispose()
+                        Me.Close()
                     Else
                         'set focus back to the password
                         txtPWD.Focus()
@@ -119,10 +116,10 @@ Public Class frmPWD
             CRYPT = Nothing
             SCR_PERSON = Nothing
 
-            ' Reached after Cancel as well, but success is False there, so Dispose is not called
+            ' Reached after Cancel as well, but success is False there, so Close is not called
             ' twice.
             If sV.AUTHENTICATION.AUTHENTICATION_SUCCESS = True Then
-                Me.Dispose()
+                Me.Close()
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbNewLine & vbNewLine &
@@ -151,7 +148,13 @@ Public Class frmPWD
     ''' Handles the cancel button click
     ''' </summary>
     Private Sub btnCANCEL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCANCEL.Click
-        Me.Dispose()
+        Me.Close()
+    End Sub
+
+    Private Sub frmPWD_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        ' Cleared however the dialog ends, so the next showing runs in user mode unless PWDPOPUP
+        ' is set again.
+        sV.AUTHENTICATION.DB_AUTH.PWDPOPUP = False
     End Sub
 
 End Class

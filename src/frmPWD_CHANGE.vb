@@ -4,7 +4,7 @@ Public Class frmPWD_CHANGE
         ' KeyPreview is set in the designer, so Escape reaches this handler even while a text box
         ' has focus.
         If e.KeyCode = Keys.Escape Then
-            Dispose()
+            Close()
         End If
     End Sub
 

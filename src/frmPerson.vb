@@ -7,7 +7,7 @@ Public Class frmPerson
     ''' </summary>
     Private Sub frmPerson_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Escape Then
-            Me.Dispose()
+            Me.Close()
         ElseIf e.KeyCode = Keys.Delete Then
             pPERSON_DELETE()
         ElseIf e.KeyCode = Keys.F2 Then
@@ -208,6 +208,69 @@ Public Class frmPerson
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Renames the first selected person and sets, changes or removes the password.
+    ''' </summary>
+    Private Sub pPERSON_EDIT()
+        Dim dlgRESULT As DialogResult
+        Dim iLoop As Integer
+        Dim sPERSON As sPERSON_TYPE
+        Dim tAE_FORM As New frmPerson_AE
+
+        Try
+            For iLoop = 0 To lstPERSONS.Items.Count - 1
+                If lstPERSONS.Items(iLoop).Selected Then Exit For
+            Next
+            If iLoop = lstPERSONS.Items.Count Then Exit Sub
+
+            Dim PERSON_GUID As New Guid(lstPERSONS.Items(iLoop).Tag.ToString)
+            If pAuthenticate(PERSON_GUID, Me) = False Then Exit Sub
+
+            ' The stored hash only tells the dialog that a password is set.
+            sPERSON = dbPerson(PERSON_GUID)
+            sV.PERSON_EVENTS.IO_NAME = sPERSON.NAME
+            sV.PERSON_EVENTS.IO_PWD = sPERSON.HASHEDPWD
+            sV.PERSON_EVENTS.PERSON_EVENT = eEVENT_TYPE.EDIT
+
+            dlgRESULT = tAE_FORM.ShowDialog(Me)
+            If tAE_FORM.IsDisposed = False Then
+                tAE_FORM.Dispose()
+            End If
+
+            If dlgRESULT = Windows.Forms.DialogResult.Cancel Then
+                Exit Sub
+            End If
+
+            sPERSON.NAME = sV.PERSON_EVENTS.IO_NAME
+            ' An empty new password removes the protection.
+            If sV.PERSON_EVENTS.IO_PWD_NEW_CHANGE Then
+                If sV.PERSON_EVENTS.IO_PWD_NEW = "" Then
+                    sPERSON.HASHEDPWD = ""
+                Else
+                    sPERSON.HASHEDPWD = New clsCRYPT_P().CreateHash(sV.PERSON_EVENTS.IO_PWD_NEW)
+                End If
+            End If
+
+            dbPerson(PERSON_GUID) = sPERSON
+
+            If sV.PERSON_EVENTS.PERSON_UPDATE_SUCCESS Then
+                Call pLOAD_PERSONS()
+                Call Application.DoEvents()
+
+                For iLoop = 0 To lstPERSONS.Items.Count - 1
+                    If New Guid(lstPERSONS.Items(iLoop).Tag.ToString) = PERSON_GUID Then
+                        lstPERSONS.Items(iLoop).Selected = True
+                    End If
+                Next
+            End If
+
+        Catch ex As Exception
+            Call MessageBox.Show(ex.Message & vbNewLine & vbNewLine & _
+                 "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name, _
+                 MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
     Private Sub btnADD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnADD.Click
         pPERSON_NEW()
     End Sub
@@ -239,7 +302,7 @@ Public Class frmPerson
 
             ' iLoop still holds the index of the selected item from the Exit For above; this
             ' message and the delete steps below all read that item through it.
-            dlgRESULT = MessageBox.Show(pDisplayText("Are you sure you want to remove '%' and delete all the connected records from the database?", 316).Replace("%", lstPERSONS.Items.Item(iLoop).Text) & vbNewLine & vbNewLine & _
+            dlgRESULT = MessageBox.Show(pDisplayText("Are you sure you want to remove '%' and delete all the connected records from the database?", 316).Replace("%", lstPERSONS.Items.Item(iLoop).SubItems(1).Text) & vbNewLine & vbNewLine & _
                 pDisplayText("Please note that this action cannot be undone!", 299), _
                 pDisplayText("Remove person from database", 312) & " - " & pDisplayText("warning", 110), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
 

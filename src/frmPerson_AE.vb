@@ -20,7 +20,7 @@ Public Class frmPerson_AE
 
         ' KeyPreview is on, so Escape reaches the form from any field; DialogResult is not set
         ' here.
-        If e.KeyCode = Keys.Escape Then Me.Dispose()
+        If e.KeyCode = Keys.Escape Then Me.Close()
 
     End Sub
 
@@ -79,7 +79,7 @@ Public Class frmPerson_AE
         pUPDATE_CONTROLS()
 
     End Sub
-    Private Sub txtPWD_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtPWD_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPWD.TextChanged
 
         pUPDATE_CONTROLS()
 

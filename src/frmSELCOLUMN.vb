@@ -24,7 +24,7 @@ Public Class frmSELCOLUMN
         ' KeyPreview is set on the form, so Escape reaches this handler even while the list has
         ' focus. Nothing is saved.
         If e.KeyCode = Keys.Escape Then
-            Me.Dispose()
+            Me.Close()
         End If
     End Sub
 

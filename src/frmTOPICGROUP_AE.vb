@@ -1,7 +1,7 @@
 Public Class frmTOPICGROUP_AE
 
     Private Sub frmTOPICGROUP_AE_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = Keys.Escape Then : Me.Dispose()
+        If e.KeyCode = Keys.Escape Then : Me.Close()
         End If
     End Sub
 

@@ -3,7 +3,7 @@ Public Class frmWIZ
     Private Sub frmWIZ_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             ' KeyPreview lets Escape reach the form even when a button has focus.
-            Me.Dispose()
+            Me.Close()
         End If
     End Sub
 
@@ -174,6 +174,6 @@ Public Class frmWIZ
         ' Only this button clears the cancelled flag; Escape or closing the window leaves it as it
         ' was.
         sV.CUR_OTHER.WIZARD_CANCELLED = False
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

@@ -133,8 +133,8 @@ Module modDB_Entries
                         Throw New Exception("Parameter is not supported")
                 End Select
                 ' Each date goes in as a day-only string, so the bound is that day at midnight. A
-                ' 5 March 14:30 entry fails DATE=@DATE1 for 5 March, and it fails DATE<=@DATE2
-                ' when 5 March is the end date. Any other selection type adds no date filter.
+                ' 5 March 14:30 entry fails DATE<=@DATE2 when 5 March is the end date. Any other
+                ' selection type adds no date filter.
                 SQLCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.ToString("yyyy-MM-dd")
                 If sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_STARTING Then
                     'One date selection, starting with date.
@@ -144,7 +144,8 @@ Module modDB_Entries
                     SSQL &= " AND DATE<=@DATE1"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
                     'One date selection, by date only.
-                    SSQL &= " AND DATE=@DATE1"
+                    SQLCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.Date.AddDays(1)
+                    SSQL &= " AND DATE>=@DATE1 AND DATE<@DATE2"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
                     'By Date Range.
                     SQLCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.ToString("yyyy-MM-dd")

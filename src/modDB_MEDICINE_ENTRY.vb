@@ -373,9 +373,8 @@ Module modDB_MEDICINE_ENTRY
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING Then
                     SQLstr &= " AND MEDICINE_ENTRIES.START_DATE<=@DATE1"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
-                    ' @DATE1 is midnight of the chosen day, so this equality only matches start
-                    ' dates stored exactly at midnight.
-                    SQLstr &= " AND MEDICINE_ENTRIES.START_DATE=@DATE1"
+                    .Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.Date.AddDays(1)
+                    SQLstr &= " AND MEDICINE_ENTRIES.START_DATE>=@DATE1 AND MEDICINE_ENTRIES.START_DATE<@DATE2"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
                     .Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.ToString("yyyy-MM-dd")
                     ' Both ends must lie inside the range. An entry with NO_END_DATE set is judged

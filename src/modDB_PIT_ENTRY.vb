@@ -128,7 +128,8 @@ Module modDB_PIT_ENTRY
                     ElseIf CPROP.m_TYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING Then
                         TMPSQL &= " AND PIT_VALUE_DATETIME<=@DATE1"
                     ElseIf CPROP.m_TYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
-                        TMPSQL &= " AND PIT_VALUE_DATETIME=@DATE1"
+                        CMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = CPROP.DATE1.Date.AddDays(1)
+                        TMPSQL &= " AND PIT_VALUE_DATETIME>=@DATE1 AND PIT_VALUE_DATETIME<@DATE2"
                     ElseIf CPROP.m_TYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
                         CMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = CPROP.DATE2.ToString("yyyy-MM-dd")
                         ' Both ends of the range are inclusive.
@@ -153,6 +154,21 @@ Module modDB_PIT_ENTRY
                            MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
+    End Function
+    ''' <summary>
+    ''' Returns the earliest value date over the data sets of the advanced view, or Nothing when
+    ''' they hold no values.
+    ''' </summary>
+    Public Function dbPITDATA_GETMIN() As Date
+        Dim dMIN As Date = Nothing
+        For Each oDS As sPIT_DATASETS In sV.PIT_ENTRIES_EVENTS.PIT_ADVVIEW_DTS
+            ' Rows come sorted by date, so the first row holds the set's earliest value.
+            Dim DT As DataTable = dbPIT_ENTRY_GetAll_Bind(oDS.PIT_GUID, Nothing)
+            If DT IsNot Nothing AndAlso DT.Rows.Count > 0 Then
+                If dMIN = Nothing OrElse CDate(DT.Rows(0)("PIT_VALUE_DATETIME")) < dMIN Then dMIN = CDate(DT.Rows(0)("PIT_VALUE_DATETIME"))
+            End If
+        Next
+        Return dMIN
     End Function
     ''' <summary>
     ''' Moves entries to another condition. The match is on ENTRY_GUID rather than the row GUID, so

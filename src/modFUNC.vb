@@ -116,7 +116,7 @@ Module modFUNC
         Else
             If strStartPath Is Nothing = False Then
                 'Get path-folders into array-elements
-                stringV = strStartPath.Split(New [Char]() {"\"c})
+                stringV = strStartPath.Split(New [Char]() {"\"c, "/"c})
 
                 If stringV Is Nothing = False Then
                     T = 0
@@ -126,7 +126,7 @@ Module modFUNC
                     Do Until T = stringV.GetUpperBound(0)
                         stringAA = ""
                         For S = 0 To stringV.GetUpperBound(0) - T Step 1
-                            stringAA &= stringV(S) & "\"
+                            stringAA &= stringV(S) & Path.DirectorySeparatorChar
                         Next
                         If Directory.Exists(stringAA) = True Then
                             strRetValFolder = stringAA
@@ -152,17 +152,17 @@ Module modFUNC
 
         Try
             'Get path-folders into array-elements
-            stringV = strFullPathPlusFileName.Split(New [Char]() {"\"c})
+            stringV = strFullPathPlusFileName.Split(New [Char]() {"\"c, "/"c})
 
             'Loop through array-elements to return path
             stringR = ""
             ' Stops one element short so the file name is dropped. C:\a\b.txt gives C:\a, with no
             ' trailing backslash. Input without a backslash gives "".
             For i = 0 To stringV.GetUpperBound(0) - 1 Step 1
-                If stringR = "" Then
+                If i = 0 Then
                     stringR = stringV(i)
                 Else
-                    stringR &= "\" & stringV(i)
+                    stringR &= Path.DirectorySeparatorChar & stringV(i)
                 End If
             Next
 
@@ -181,7 +181,7 @@ Module modFUNC
 
         Try
             'Get path-folders into array-elements
-            stringV = strFullPathPlusFileName.Split(New [Char]() {"\"c})
+            stringV = strFullPathPlusFileName.Split(New [Char]() {"\"c, "/"c})
 
             'last array element (max) represents the filename
             RetVal = stringV(stringV.GetUpperBound(0))

@@ -56,7 +56,7 @@ Module modOFFSTRICT
 
             ' Start only after the writer is closed, so the file is complete and not locked when
             ' the associated program opens it.
-            Diagnostics.Process.Start(strResultFile)
+            ShellOpen(strResultFile)
 
             Return True
         Catch ex As Exception

@@ -71,8 +71,42 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End Using
             Return b
         End Function
+        ''' <summary>Draws into a printer page in Display or Pixel units; text then goes as paths, see upi.</summary>
         Friend Sub Render(g As Graphics, r As Rectangle)
-            Draw(g, r, False)
+            upi = If(g.PageUnit = GraphicsUnit.Pixel, g.DpiX, 100)
+            Try
+                Draw(g, r, False)
+            Finally
+                upi = 0
+            End Try
+        End Sub
+
+        ' Page units an inch while printing, else 0. Mono's libgdiplus places and measures DrawString text
+        ' wrongly on printer pages, so there text is filled as a path of the font's size in page units.
+        Private upi As Single
+        Private Function EmSize(f As Font) As Single
+            Return f.SizeInPoints * upi / 72
+        End Function
+        Private Function LineHeight(g As Graphics, f As Font) As Single
+            If upi = 0 Then Return f.GetHeight(g)
+            Return EmSize(f) * f.FontFamily.GetLineSpacing(f.Style) / f.FontFamily.GetEmHeight(f.Style)
+        End Function
+        Private Function Measure(g As Graphics, t As String, f As Font) As SizeF
+            If upi = 0 Then Return g.MeasureString(t, f)
+            Using p As New GraphicsPath
+                p.AddString(t, f.FontFamily, f.Style, EmSize(f), PointF.Empty, StringFormat.GenericDefault)
+                Return New SizeF(p.GetBounds().Right + EmSize(f) / 6, LineHeight(g, f))
+            End Using
+        End Function
+        Private Sub Text(g As Graphics, t As String, f As Font, b As Brush, x As Single, y As Single, Optional fmt As StringFormat = Nothing)
+            If upi = 0 Then
+                If fmt Is Nothing Then g.DrawString(t, f, b, x, y) Else g.DrawString(t, f, b, x, y, fmt)
+                Return
+            End If
+            Using p As New GraphicsPath
+                p.AddString(t, f.FontFamily, f.Style, EmSize(f), New PointF(x, y), If(fmt, StringFormat.GenericDefault))
+                g.FillPath(b, p)
+            End Using
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -131,9 +165,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
         ''' <summary>One box along the bottom listing every shown series; returns what is left above it.</summary>
         Private Function DrawLegend(g As Graphics, r As Rectangle, items As List(Of Series)) As Rectangle
-            Dim fh = Font.GetHeight(g), rows As New List(Of List(Of Series)) From {New List(Of Series)}, x = 0.0F
+            Dim fh = LineHeight(g, Font), rows As New List(Of List(Of Series)) From {New List(Of Series)}, x = 0.0F
             For Each s In items
-                Dim w = 22 + g.MeasureString(If(s.Name, ""), Font).Width
+                Dim w = 22 + Measure(g, If(s.Name, ""), Font).Width
                 If x > 0 AndAlso x + w > r.Width - 16 Then rows.Add(New List(Of Series)) : x = 0
                 rows.Last().Add(s)
                 x += w
@@ -146,8 +180,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     Using b As New SolidBrush(c)
                         g.FillRectangle(b, x, y + fh / 2 - 4, 14, 8)
                     End Using
-                    g.DrawString(s.Name, Font, Brushes.Black, x + 18, y)
-                    x += 22 + g.MeasureString(If(s.Name, ""), Font).Width
+                    Text(g, s.Name, Font, Brushes.Black, x + 18, y)
+                    x += 22 + Measure(g, If(s.Name, ""), Font).Width
                 Next
                 y += fh + 4
             Next
@@ -159,7 +193,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim cats = bars.Max(Function(s) s.Points.Count)
             If cats = 0 Then Return
             Dim pr = Rectangle.Inflate(r, -6, -6), bh = pr.Height / cats
-            Dim fmt As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+            Dim fmt As New StringFormat(StringFormatFlags.NoWrap) With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+            Dim labels As New List(Of Action)
             For c = 0 To cats - 1
                 Dim cc = c, total = bars.Where(Function(s) cc < s.Points.Count).Sum(Function(s) Math.Abs(s.Points(cc).YValues(0)))
                 Dim x = CSng(pr.Left)
@@ -169,11 +204,14 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     Using b As New SolidBrush(ColorOf(s))
                         g.FillRectangle(b, rc)
                     End Using
-                    g.DrawString(LabelOf(s, p), p.Font, Brushes.Black, rc, fmt)
+                    ' Labels go on top of all bars; one wider than its bar is centred on it but kept inside the plot.
+                    Dim t = LabelOf(s, p), tw = Measure(g, t, p.Font).Width
+                    labels.Add(Sub() Text(g, t, p.Font, Brushes.Black, Math.Max(rc.X + rc.Width / 2, pr.Left + tw / 2), rc.Y + rc.Height / 2, fmt))
                     If keep Then hits.Add(Tuple.Create(rc, s, c))
                     x += w
                 Next
             Next
+            labels.ForEach(Sub(a) a())
         End Sub
 
         Private Sub DrawXY(g As Graphics, r As Rectangle, area As ChartArea, xy As List(Of Series), keep As Boolean)
@@ -210,10 +248,10 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                             If dates AndAlso v > -657435 AndAlso v < 2958465 Then Return DateTime.FromOADate(v).ToShortDateString()
                             Return Math.Round(v, 10).ToString()
                         End Function
-            Dim fh = Font.GetHeight(g), yOn = ay.Enabled <> AxisEnabled.False, xOn = ax.Enabled <> AxisEnabled.False
+            Dim fh = LineHeight(g, Font), yOn = ay.Enabled <> AxisEnabled.False, xOn = ax.Enabled <> AxisEnabled.False
             Dim lw = 0.0F
             For k = CLng(Math.Ceiling(ymin / ys)) To CLng(Math.Floor(ymax / ys))
-                lw = Math.Max(lw, g.MeasureString(Math.Round(k * ys, 10).ToString(), Font).Width)
+                lw = Math.Max(lw, Measure(g, Math.Round(k * ys, 10).ToString(), Font).Width)
             Next
             Dim left = r.Left + 6 + If(yOn, lw + 4 + If(ay.Title <> "", fh + 2, 0), 0)
             Dim pr As New RectangleF(left, r.Top + fh + 4, r.Right - 14 - left, r.Bottom - 10 - If(xOn, fh + 4, 0) - r.Top - fh - 4)
@@ -231,14 +269,14 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             For k = CLng(Math.Ceiling(ymin / ys)) To CLng(Math.Floor(ymax / ys))
                 Dim py = hy.ToPixel(k * ys)
                 If ay.MajorGrid.Enabled Then g.DrawLine(Pens.LightGray, pr.Left, py, pr.Right, py)
-                If yOn Then g.DrawString(Math.Round(k * ys, 10).ToString(), Font, Brushes.Black, pr.Left - 2, py, fr)
+                If yOn Then Text(g, Math.Round(k * ys, 10).ToString(), Font, Brushes.Black, pr.Left - 2, py, fr)
             Next
             Dim lastRight = Single.MinValue
             For k = CLng(Math.Ceiling(xmin / xs)) To CLng(Math.Floor(xmax / xs))
-                Dim px = hx.ToPixel(k * xs), t = XText(k * xs), w = g.MeasureString(t, Font).Width
+                Dim px = hx.ToPixel(k * xs), t = XText(k * xs), w = Measure(g, t, Font).Width
                 If ax.MajorGrid.Enabled Then g.DrawLine(Pens.LightGray, px, pr.Top, px, pr.Bottom)
                 If xOn AndAlso px - w / 2 > lastRight + 4 AndAlso px + w / 2 <= r.Right Then
-                    g.DrawString(t, Font, Brushes.Black, px, pr.Bottom + 2, fc)
+                    Text(g, t, Font, Brushes.Black, px, pr.Bottom + 2, fc)
                     lastRight = px + w / 2
                 End If
             Next
@@ -248,7 +286,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Dim st = g.Save()
                 g.TranslateTransform(r.Left + 4, pr.Top + pr.Height / 2)
                 g.RotateTransform(-90)
-                g.DrawString(ay.Title, Font, Brushes.Black, 0, 0, fc)
+                Text(g, ay.Title, Font, Brushes.Black, 0, 0, fc)
                 g.Restore(st)
             End If
 
@@ -268,11 +306,11 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     End Using
                 End If
                 If sl.Text <> "" Then
-                    Dim sz = g.MeasureString(sl.Text, sl.Font)
+                    Dim sz = Measure(g, sl.Text, sl.Font)
                     Dim tx = If(sl.TextAlignment = StringAlignment.Near, pr.Left + 2, If(sl.TextAlignment = StringAlignment.Center, pr.Left + (pr.Width - sz.Width) / 2, pr.Right - sz.Width - 2))
                     Dim ty = If(sl.TextLineAlignment = StringAlignment.Near, y1 - sz.Height, If(sl.TextLineAlignment = StringAlignment.Center, (y0 + y1 - sz.Height) / 2, y0))
                     Using b As New SolidBrush(sl.ForeColor)
-                        g.DrawString(sl.Text, sl.Font, b, tx, ty)
+                        Text(g, sl.Text, sl.Font, b, tx, ty)
                     End Using
                 End If
             Next
@@ -312,7 +350,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                         End Using
                     End If
                     Dim t = LabelOf(s, p)
-                    If t <> "" Then g.DrawString(t, p.Font, Brushes.Black, c.X, c.Y - sz / 2.0F - p.Font.GetHeight(g) - 1, fc)
+                    If t <> "" Then Text(g, t, p.Font, Brushes.Black, c.X, c.Y - sz / 2.0F - LineHeight(g, p.Font) - 1, fc)
                     If keep Then hits.Add(Tuple.Create(New RectangleF(c.X - h, c.Y - h, 2 * h, 2 * h), s, i))
                 Next
             Next
@@ -321,20 +359,11 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
     Public Class PrintingManager
         Private ReadOnly chart As Chart
-        Private doc As Global.System.Drawing.Printing.PrintDocument
         Friend Sub New(c As Chart)
             chart = c
         End Sub
-        ''' <summary>Its PrintPage draws the chart at screen size at the top-left of the margins.</summary>
-        Public ReadOnly Property PrintDocument As Global.System.Drawing.Printing.PrintDocument
-            Get
-                If doc Is Nothing Then
-                    doc = New Global.System.Drawing.Printing.PrintDocument
-                    AddHandler doc.PrintPage, Sub(o, e) PrintPaint(e.Graphics, New Rectangle(e.MarginBounds.Location, chart.Size))
-                End If
-                Return doc
-            End Get
-        End Property
+        ''' <summary>The caller's PrintPage handler draws the page with PrintPaint.</summary>
+        Public ReadOnly Property PrintDocument As New Global.System.Drawing.Printing.PrintDocument
         Public Sub PrintPaint(graphics As Graphics, position As Rectangle)
             chart.Render(graphics, position)
         End Sub

@@ -1,0 +1,234 @@
+Imports System.Drawing
+Imports System.Reflection
+
+''' <summary>
+''' The main window's topic, entry, overview and search jobs, on the program's own frmMAIN opened
+''' on a database made by modDB. Mouse actions go through the lists' own On... methods.
+''' </summary>
+Public Class MainWindowTests
+    Private Shared P, C, PH, E As Guid
+
+    ''' <summary>
+    ''' Ann (default person) with topic Asthma, physician Dr Who and entry Visit (today 14:30), then
+    ''' prepare; opens frmMAIN as the program does and runs test. handler answers dialogs first.
+    ''' </summary>
+    Private Shared Sub OnMain(prepare As Action, test As Action(Of frmMAIN, DialogDriver), Optional handler As Func(Of Form, Boolean) = Nothing)
+        OnUI(Sub()
+                 Using d As New DialogDriver(handler)
+                     Dim path As String = NewDatabase()
+                     P = NewPerson("Ann")
+                     dbPerson_SetDefault(P)
+                     C = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = P, .CONDITION_NAME = "Asthma"}, True)
+                     PH = dbPhysician_Create(New sPHYSICIAN_TYPE With {.PERSON_GUID = P, .NAME = "Dr Who"}, True)
+                     E = dbEntry_Create(New sENTRY_TYPE With {.PERSON_GUID = P, .CONDITION_GUID = C, .PHYSICIAN_GUID = PH, .TITLE = "Visit", .eDATE = Date.Today.AddHours(14.5)}, True)
+                     If prepare IsNot Nothing Then prepare()
+                     With MedRec.My.MySettings.Default
+                         .FirstRun = False
+                         .CurrentDBFullPath = path
+                         .AutoUpdateLastCheckDate = Date.Today.ToString
+                     End With
+                     ' A new main form, as at program start, even if a test before left one open.
+                     MedRec.My.MyProject.Forms.frmMAIN = Nothing
+                     Dim f As frmMAIN = MedRec.My.MyProject.Forms.frmMAIN
+                     f.Show()
+                     Try
+                         test(f, d)
+                         ' The program's error boxes end in "[source/method]".
+                         Assert.DoesNotContain(d.Seen, Function(s) s.Contains("["))
+                     Finally
+                         f.Close()
+                     End Try
+                 End Using
+             End Sub)
+    End Sub
+
+    Private Shared Function Topic(f As frmMAIN, g As Guid) As ListViewItem
+        Dim lst = CType(GetType(frmMAIN).GetProperty("lstCONDITIONS", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ListView)
+        Return lst.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Tag.ToString = g.ToString)
+    End Function
+
+    Private Shared Function Row(lst As ListView, name As String) As ListViewItem
+        Return lst.Items.Cast(Of ListViewItem).First(Function(i) i.Name = name)
+    End Function
+
+    ''' <summary>Calls the control's protected On... method, as the mouse or the drop would.</summary>
+    Private Shared Sub Raise(ctl As Control, method As String, e As EventArgs)
+        ctl.GetType.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {e})
+    End Sub
+
+    Private Shared Sub Mouse(lst As ListView, item As ListViewItem, button As MouseButtons, clicks As Integer)
+        Raise(lst, "OnMouseDown", New MouseEventArgs(button, clicks, item.Bounds.X + 2, item.Bounds.Y + 2, 0))
+    End Sub
+
+    <Fact>
+    Public Sub SelectingATopic_ListsItsEntries_AndNoSelectionEmptiesThem()
+        OnMain(Nothing, Sub(f, d)
+                            Topic(f, C).Selected = True
+                            Assert.Equal(C, sV.CUR_GUID.SELECTED_CONDITION_GUID)
+                            Assert.Equal("Visit", Row(f.lstCOND_ITEMS, "ENTRY").SubItems(1).Text)
+                            Topic(f, C).Selected = False
+                            Assert.Equal(Guid.Empty, sV.CUR_GUID.SELECTED_CONDITION_GUID)
+                            Assert.Empty(f.lstCOND_ITEMS.Items)
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SelectingAnEntry_OpensItInTheDetailPanel()
+        OnMain(Nothing, Sub(f, d)
+                            Topic(f, C).Selected = True
+                            Row(f.lstCOND_ITEMS, "ENTRY").Selected = True
+                            Assert.Equal(E, sV.CUR_GUID.SELECTED_ENTRY_GUID)
+                            Assert.Equal(ePANEL_PROFILE.READWRITE, sV.CUR_OTHER.SELECTED_ENTRY_PANEL)
+                            Assert.Equal("Visit", f.txtENTRY.Text)
+                            Assert.Equal("Asthma", f.lblCOND.Text)
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewEntry_IsSavedInTheTopic_ThenSavedChanged()
+        OnMain(Nothing, Sub(f, d)
+                            Topic(f, C).Selected = True
+                            f.mnuENTRY_ADD.PerformClick()
+                            Assert.Equal(ePANEL_PROFILE.CREATENEW, sV.CUR_OTHER.SELECTED_ENTRY_PANEL)
+                            f.txtENTRY.Text = "Checkup"
+                            f.cboPHYSICIAN.SelectedValue = PH
+                            f.dtENTRY.Value = Date.Today.AddDays(3)
+                            f.btnADD.PerformClick()
+                            Dim g As Guid = sV.CUR_GUID.SELECTED_ENTRY_GUID
+                            Assert.NotEqual(E, g)
+                            Assert.Equal(C, dbEntry(g).CONDITION_GUID)
+                            Assert.Equal(Date.Today.AddDays(3), dbEntry(g).eDATE.Date)
+                            Assert.Equal(ePANEL_PROFILE.READWRITE, sV.CUR_OTHER.SELECTED_ENTRY_PANEL)
+                            f.txtENTRY.Text = "Checkup 2"
+                            f.btnADD.PerformClick()
+                            Assert.Equal("Checkup 2", dbEntry(g).TITLE)
+                            Assert.Equal(2, f.lstCOND_ITEMS.Items.Count)
+                            Assert.Empty(d.Seen)
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DeletingATopic_AfterYes_RemovesItAndItsEntries()
+        OnMain(Nothing, Sub(f, d)
+                            Topic(f, C).Selected = True
+                            d.Answer = DialogResult.Yes
+                            f.tstCOND_DEL.PerformClick()
+                            Assert.Contains(d.Seen, Function(s) s.Contains("remove 'Asthma'"))
+                            Assert.Equal(Guid.Empty, dbCondition(C).GUID)
+                            Assert.Equal(Guid.Empty, dbEntry(E).GUID)
+                            Assert.Null(Topic(f, C))
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EntryMenu_OnAnEntry_MovesItToAnotherTopic()
+        Dim c2 As Guid
+        OnMain(Sub() c2 = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = P, .CONDITION_NAME = "Allergy"}, True),
+               Sub(f, d)
+                   Topic(f, C).Selected = True
+                   Mouse(f.lstCOND_ITEMS, Row(f.lstCOND_ITEMS, "ENTRY"), MouseButtons.Right, 1)
+                   Assert.True(f.mnu_ENTRIES.Visible)
+                   Assert.True(f.mnuENTRY_DUP.Enabled And f.mnuENTRY_ADDAPO.Enabled And f.mnuENTRY_COND_COPY.Enabled)
+                   f.mnu_ENTRIES.Close()
+                   f.mnuENTRY_COND_MOVE.DropDownItems(0).PerformClick()
+                   Assert.Equal(c2, dbEntry(E).CONDITION_GUID)
+                   Assert.Empty(f.lstCOND_ITEMS.Items)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SelectingAnImageFile_ShowsItsPreview()
+        Dim fg As Guid
+        OnMain(Sub()
+                   Using bmp As New Bitmap(8, 6), ms As New MemoryStream
+                       bmp.Save(ms, Imaging.ImageFormat.Png)
+                       fg = dbFile_CreateWithBINDATA(New sFILE_TYPE With {.PERSON_GUID = P, .CONDITION_GUID = C, .ENTRY_GUID = E, .FILENAME = "xray.png", .COMMENTS = "", .FILESIZE = ms.Length, .FILEDATE = Date.Today}, ms.ToArray)
+                   End Using
+               End Sub,
+               Sub(f, d)
+                   Topic(f, C).Selected = True
+                   Row(f.lstCOND_ITEMS, "FILE").Selected = True
+                   Assert.Equal(ePANEL_PROFILE.PREVIEWIMAGE, sV.CUR_OTHER.SELECTED_ENTRY_PANEL)
+                   Assert.Equal(fg.ToString, f.picIMAGE.Tag)
+                   Assert.Equal(8, f.picIMAGE.Image.Width)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PointerOverAnAddNewRow_ShowsAHand()
+        OnMain(Nothing, Sub(f, d)
+                            Topic(f, C).Selected = True
+                            Row(f.lstCOND_ITEMS, "ENTRY").Selected = True
+                            Dim r As Rectangle = Row(f.lstENTRYCHILDREN, "RCTAF0001").Bounds
+                            Raise(f.lstENTRYCHILDREN, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, r.X + 2, r.Y + 2, 0))
+                            Assert.Equal(Cursors.Hand, f.lstENTRYCHILDREN.Cursor)
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OverviewAppointment_DoubleClicked_OpensTheEntry()
+        OnMain(Nothing, Sub(f, d)
+                            Mouse(f.lstMAIN, Row(f.lstMAIN, "APPDATE"), MouseButtons.Left, 2)
+                            Assert.Equal(C, sV.CUR_GUID.SELECTED_CONDITION_GUID)
+                            Assert.Equal(E, sV.CUR_GUID.SELECTED_ENTRY_GUID)
+                            Assert.Equal(ePANEL_PROFILE.READWRITE, sV.CUR_OTHER.SELECTED_ENTRY_PANEL)
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SearchResult_DoubleClicked_OpensTheEntry()
+        OnMain(Nothing, Sub(f, d)
+                            f.tst_MAN_SEARCH.PerformClick()
+                            f.txtSEARCH.Text = "Visit"
+                            f.btnSEARCH.PerformClick()
+                            Mouse(f.lstSEARCH, Row(f.lstSEARCH, "TOPIC"), MouseButtons.Left, 2)
+                            Assert.Equal(C, sV.CUR_GUID.SELECTED_CONDITION_GUID)
+                            Assert.Equal(E, sV.CUR_GUID.SELECTED_ENTRY_GUID)
+                            Assert.Equal("Visit", f.txtENTRY.Text)
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TopicDroppedOnAnotherGroup_KeepsThatGroup()
+        Dim grp, c2 As Guid
+        OnMain(Sub()
+                   grp = dbTopicGroup_Create(New sTOPICGROUP_TYPE With {.PERSON_GUID = P, .GROUP_NAME = "Lungs"}, True)
+                   c2 = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = P, .GROEP_GUID = grp, .CONDITION_NAME = "Allergy"}, True)
+               End Sub,
+               Sub(f, d)
+                   Dim target As ListViewItem = Topic(f, c2)
+                   Dim pt As Point = target.ListView.PointToScreen(New Point(target.Bounds.X + 2, target.Bounds.Y + 2))
+                   Raise(target.ListView, "OnDragDrop", New DragEventArgs(New DataObject(Topic(f, C)), 0, pt.X, pt.Y, DragDropEffects.Move, DragDropEffects.Move))
+                   Assert.Equal(grp, dbCondition(C).GROEP_GUID)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedOverview_OnlyThisDate_FindsEntriesWithATimeOfDay()
+        OnMain(Nothing, Sub(f, d)
+                            f.tst_MAN_OVERVIEWS.PerformClick()
+                            Raise(f.lnkADV, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lnkADV.Links(0), MouseButtons.Left))
+                            f.trvOVERVIEW.Nodes(0).Nodes(3).Checked = True
+                            Assert.Equal(1, f.dgvOVERVIEW.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                        End Sub,
+               Function(frm)
+                   Dim dt = TryCast(frm, frmOVERVIEW_DTSEL)
+                   If dt Is Nothing Then Return False
+                   dt.rdb3.Checked = True
+                   dt.dtSTART.Value = Date.Today
+                   dt.btnOK.PerformClick()
+                   Return True
+               End Function)
+    End Sub
+
+    <Fact>
+    Public Sub PhysicianFilterTree_LabelClick_TogglesTheNode()
+        OnMain(Nothing, Sub(f, d)
+                            f.tst_MAN_OVERVIEWS.PerformClick()
+                            Dim n As TreeNode = f.trvOVERVIEW_p2.Nodes(0)
+                            Raise(f.trvOVERVIEW_p2, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+                            Assert.True(n.Checked)
+                            Assert.Equal(1, f.dgvOVERVIEW.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                        End Sub)
+    End Sub
+End Class
