@@ -1,14 +1,9 @@
-Imports System.Diagnostics
-
 ''' <summary>The database kept encrypted between runs through the AxCrypt stand-in (stubs/AxCrypt).</summary>
 Public Class AxCryptTests
 
-    ''' <summary>The stand-in's build output; built here when missing.</summary>
+    ''' <summary>The stand-in's build output (the test project builds it).</summary>
     Private Shared Function StandIn() As String
-        Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
-        Dim exe As String = Path.Combine(root, "stubs", "AxCrypt", "bin", "Debug", "net48", "AxCrypt.exe")
-        If Not File.Exists(exe) Then Process.Start("dotnet", "build """ & Path.Combine(root, "stubs", "AxCrypt", "AxCrypt.vbproj") & """").WaitForExit()
-        Return exe
+        Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "AxCrypt", "bin", "Debug", "net48", "AxCrypt.exe"))
     End Function
 
     ''' <summary>A database holding Ann, closed by pCloseDB as an encrypted one. Returns the .axx path.</summary>
