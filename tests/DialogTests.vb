@@ -3,22 +3,13 @@ Public Class DialogTests
 
     ''' <summary>
     ''' Answers each form for which act gives an action; any other form or message box gets the
-    ''' default answer. The action runs from a timer of its own once the form's Load is over (Load may
-    ''' call DoEvents), and not inside the driver's tick, which Mono does not re-enter, so the dialogs
-    ''' it opens are answered too.
+    ''' default answer.
     ''' </summary>
     Private Shared Function Driving(act As Func(Of Form, Action)) As DialogDriver
         Return New DialogDriver(Function(f)
                                     Dim a As Action = act(f)
-                                    If a Is Nothing Then Return False
-                                    Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
-                                    AddHandler t.Tick, Sub()
-                                                           If New StackTrace().GetFrames().Any(Function(s) s.GetMethod().Name = "OnLoad") Then Return
-                                                           t.Dispose()
-                                                           a()
-                                                       End Sub
-                                    t.Start()
-                                    Return True
+                                    If a IsNot Nothing Then a()
+                                    Return a IsNot Nothing
                                 End Function)
     End Function
 

@@ -231,4 +231,20 @@ Public Class MainWindowTests
                             Assert.Equal(1, f.dgvOVERVIEW.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
                         End Sub)
     End Sub
+
+    <Fact>
+    Public Sub TopicGroups_AreSortedByName_AndTheOverviewHasItsWatermark()
+        OnMain(Sub()
+                   For Each n As String In {"Lungs", "Heart"}
+                       Dim g As Guid = dbTopicGroup_Create(New sTOPICGROUP_TYPE With {.PERSON_GUID = P, .GROUP_NAME = n}, True)
+                       dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = P, .GROEP_GUID = g, .CONDITION_NAME = n & " check"}, True)
+                   Next
+               End Sub,
+               Sub(f, d)
+                   Dim lst = Topic(f, C).ListView
+                   Assert.Equal({"Heart", "Lungs"}, lst.Groups.Cast(Of ListViewGroup).Select(Function(g) g.Header).Where(Function(h) h = "Heart" Or h = "Lungs"))
+                   Assert.NotNull(f.lstMAIN.BackgroundImage)
+                   Assert.Equal(eINPUTDEVICE.MOUSEKEYBOARD, sV.INPUT_DEVICE)
+               End Sub)
+    End Sub
 End Class

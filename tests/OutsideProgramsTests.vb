@@ -197,4 +197,30 @@ Public Class OutsideProgramsTests
             File.Delete(xml)
         End Try
     End Sub
+    <Fact>
+    Public Sub MedicineUseReport_PreviewShowsItsPages_AndTheWheelTurnsThem()
+        Dim start As Integer = -1
+        OnMain(Sub(f, d)
+                   For i As Integer = 1 To 40
+                       Dim m As Guid = dbMedicine_Create(New sMEDICINE_TYPE With {.PERSON_GUID = P, .NAME = "Med" & i, .CONCENTRATION = "5 mg"}, True)
+                       dbMedicineEntry_Create(New sMEDICINEENTRY_TYPE With {.PERSON_GUID = P, .MEDICINE_GUID = m, .ENTRY_GUID = E, .CONDITION_GUID = dbEntry(E).CONDITION_GUID,
+                                              .STARTDATE = Date.Today.AddDays(-3), .ENDDATE = Date.Today, .NOENDDATE = True, .QUANTITY = "1", .SCHEDULE = "daily"}, True)
+                   Next
+                   GetType(frmMAIN).GetMethod("lnkCMU_LinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, New LinkLabelLinkClickedEventArgs(Nothing, MouseButtons.Left)})
+                   Assert.Equal(1, start)
+               End Sub,
+               Function(frm)
+                   If Not TypeOf frm Is frmPRINT Then Return False
+                   Dim prev = CType(GetType(frmPRINT).GetProperty("prtPREVCTRL", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), PrintPreviewControl)
+                   Dim num = CType(GetType(frmPRINT).GetProperty("ctlPAGENUM", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), NumericUpDown)
+                   Dim t As Date = Date.Now.AddSeconds(20)
+                   Do While num.Maximum < 2 AndAlso Date.Now < t
+                       Application.DoEvents()
+                   Loop
+                   GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(prev, {New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)})
+                   If num.Value = 2 Then start = prev.StartPage
+                   frm.Close()
+                   Return True
+               End Function)
+    End Sub
 End Class

@@ -72,9 +72,10 @@ Public Module TestSupport
 End Module
 
 ''' <summary>
-''' While it lives, answers every modal form and message box that opens on the UI thread. The
-''' handler gets each new one and returns True when it has answered it itself; otherwise the
-''' form is closed with Answer (Cancel unless set). Seen holds "caption: text" of each one.
+''' While it lives, answers every modal form and message box that opens on the UI thread, once its
+''' Load has run. The handler gets each new one and returns True when it has answered it itself;
+''' otherwise the form is closed with Answer (Cancel unless set). Seen holds "caption: text" of
+''' each one.
 ''' </summary>
 Public Class DialogDriver
     Implements IDisposable
@@ -95,12 +96,19 @@ Public Class DialogDriver
         Return f.Text & ": " & If(fld Is Nothing, f.Name, CStr(fld.GetValue(f)))
     End Function
 
+    ''' <summary>Mono's flag for a form whose Load has run to its end.</summary>
+    Private Shared ReadOnly Loaded As Reflection.PropertyInfo = GetType(Form).GetProperty("IsLoaded", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
     Private Sub Tmr_Tick(sender As Object, e As EventArgs) Handles Tmr.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.Modal AndAlso f.Visible AndAlso Not Handled.Contains(f) Then
+            If f.Modal AndAlso f.Visible AndAlso Not Handled.Contains(f) AndAlso (Loaded Is Nothing OrElse CBool(Loaded.GetValue(f))) Then
                 Handled.Add(f)
                 Seen.Add(Describe(f))
-                If Handler Is Nothing OrElse Not Handler(f) Then f.DialogResult = Answer
+                ' Answered outside this tick: Mono runs no tick while one is running, and a dialog
+                ' that the handler opens needs the next ones.
+                f.BeginInvoke(New Action(Sub()
+                                             If Handler Is Nothing OrElse Not Handler(f) Then f.DialogResult = Answer
+                                         End Sub))
             End If
         Next
     End Sub
