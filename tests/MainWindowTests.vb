@@ -13,33 +13,14 @@ Public Class MainWindowTests
     ''' prepare; opens frmMAIN as the program does and runs test. handler answers dialogs first.
     ''' </summary>
     Private Shared Sub OnMain(prepare As Action, test As Action(Of frmMAIN, DialogDriver), Optional handler As Func(Of Form, Boolean) = Nothing)
-        OnUI(Sub()
-                 Using d As New DialogDriver(handler)
-                     Dim path As String = NewDatabase()
-                     P = NewPerson("Ann")
-                     dbPerson_SetDefault(P)
-                     C = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = P, .CONDITION_NAME = "Asthma"}, True)
-                     PH = dbPhysician_Create(New sPHYSICIAN_TYPE With {.PERSON_GUID = P, .NAME = "Dr Who"}, True)
-                     E = dbEntry_Create(New sENTRY_TYPE With {.PERSON_GUID = P, .CONDITION_GUID = C, .PHYSICIAN_GUID = PH, .TITLE = "Visit", .eDATE = Date.Today.AddHours(14.5)}, True)
-                     If prepare IsNot Nothing Then prepare()
-                     With MedRec.My.MySettings.Default
-                         .FirstRun = False
-                         .CurrentDBFullPath = path
-                         .AutoUpdateLastCheckDate = Date.Today.ToString
-                     End With
-                     ' A new main form, as at program start, even if a test before left one open.
-                     MedRec.My.MyProject.Forms.frmMAIN = Nothing
-                     Dim f As frmMAIN = MedRec.My.MyProject.Forms.frmMAIN
-                     f.Show()
-                     Try
-                         test(f, d)
-                         ' The program's error boxes end in "[source/method]".
-                         Assert.DoesNotContain(d.Seen, Function(s) s.Contains("["))
-                     Finally
-                         f.Close()
-                     End Try
-                 End Using
-             End Sub)
+        OnMainWindow(Sub()
+                         P = NewPerson("Ann")
+                         dbPerson_SetDefault(P)
+                         C = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = P, .CONDITION_NAME = "Asthma"}, True)
+                         PH = dbPhysician_Create(New sPHYSICIAN_TYPE With {.PERSON_GUID = P, .NAME = "Dr Who"}, True)
+                         E = dbEntry_Create(New sENTRY_TYPE With {.PERSON_GUID = P, .CONDITION_GUID = C, .PHYSICIAN_GUID = PH, .TITLE = "Visit", .eDATE = Date.Today.AddHours(14.5)}, True)
+                         If prepare IsNot Nothing Then prepare()
+                     End Sub, test, handler)
     End Sub
 
     Private Shared Function Topic(f As frmMAIN, g As Guid) As ListViewItem

@@ -18,7 +18,6 @@ Public Class OutsideProgramsTests
 
     ''' <summary>Ann with topic Asthma and entry Visit (tomorrow 9:00) at Dr Who of Clinic.</summary>
     Private Shared Sub NewData()
-        NewDatabase()
         P = NewPerson("Ann")
         dbPerson_SetDefault(P)
         Dim c As Guid = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = P, .CONDITION_NAME = "Asthma"}, True)
@@ -28,23 +27,7 @@ Public Class OutsideProgramsTests
 
     ''' <summary>Opens frmMAIN on NewData as the program does and runs test; handler answers dialogs.</summary>
     Private Shared Sub OnMain(test As Action(Of frmMAIN, DialogDriver), Optional handler As Func(Of Form, Boolean) = Nothing)
-        OnUI(Sub()
-                 NewData()
-                 With MedRec.My.MySettings.Default
-                     .FirstRun = False
-                     .CurrentDBFullPath = sV.DATA.DBFULLPATH
-                     .AutoUpdateLastCheckDate = Date.Today.ToString
-                 End With
-                 Using d As New DialogDriver(handler)
-                     Dim f As frmMAIN = MedRec.My.MyProject.Forms.frmMAIN
-                     f.Show()
-                     Try
-                         test(f, d)
-                     Finally
-                         f.Close()
-                     End Try
-                 End Using
-             End Sub)
+        OnMainWindow(AddressOf NewData, test, handler)
     End Sub
 
     ''' <summary>Whether the desktop stand-in, which runs on its own, logs line within 5 s.</summary>
@@ -86,6 +69,7 @@ Public Class OutsideProgramsTests
     <Fact>
     Public Sub OpeningAnAttachedFile_HandsItsTemporaryCopyToTheDesktop()
         OnUI(Sub()
+                 NewDatabase()
                  NewData()
                  Dim name As String = "note-" & Guid.NewGuid.ToString("N") & ".txt"
                  sV.CUR_GUID.SELECTED_FILE_GUID = dbFile_CreateWithBINDATA(New sFILE_TYPE With {.PERSON_GUID = P, .ENTRY_GUID = E, .FILENAME = name, .FILESIZE = 5, .FILEDATE = Date.Today, .COMMENTS = ""}, Text.Encoding.ASCII.GetBytes("hello"))
@@ -117,6 +101,7 @@ Public Class OutsideProgramsTests
         File.WriteAllText(src, "x")
         Dim name As String = Nothing
         OnUI(Sub()
+                 NewDatabase()
                  NewData()
                  sV.FILE_EVENTS.FILE_EVENT = eEVENT_TYPE.ADD
                  Using d As New DialogDriver(Function(frm)

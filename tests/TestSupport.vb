@@ -69,6 +69,34 @@ Public Module TestSupport
         sV.CUR_GUID.SELECTED_PERSON_GUID = g
         Return g
     End Function
+
+    ''' <summary>
+    ''' On the UI thread: a new database filled by data, then the program's main window opened on it
+    ''' as at start (a new default instance) and test run on it; handler answers the dialogs first.
+    ''' Fails on any of the program's error boxes, which end in "[source/method]".
+    ''' </summary>
+    Public Sub OnMainWindow(data As Action, test As Action(Of frmMAIN, DialogDriver), Optional handler As Func(Of Form, Boolean) = Nothing)
+        OnUI(Sub()
+                 Using d As New DialogDriver(handler)
+                     Dim file As String = NewDatabase()
+                     data()
+                     With Global.MedRec.My.MySettings.Default
+                         .FirstRun = False
+                         .CurrentDBFullPath = file
+                         .AutoUpdateLastCheckDate = Date.Today.ToString
+                     End With
+                     Global.MedRec.My.MyProject.Forms.frmMAIN = Nothing
+                     Dim f As frmMAIN = Global.MedRec.My.MyProject.Forms.frmMAIN
+                     f.Show()
+                     Try
+                         test(f, d)
+                         Assert.DoesNotContain(d.Seen, Function(s) s.Contains("["))
+                     Finally
+                         f.Close()
+                     End Try
+                 End Using
+             End Sub)
+    End Sub
 End Module
 
 ''' <summary>
