@@ -15,15 +15,12 @@ Public Class ClassTests
         If folder IsNot Nothing Then MedRec.My.Settings.LastOpenFilePath = folder
         Using d As New DialogDriver(Function(f)
                                         If f Is form Then
-                                            ' Posted: the driver answers no dialog while its handler runs.
-                                            form.BeginInvoke(Sub()
-                                                                 Try
-                                                                     steps()
-                                                                 Catch ex As Exception
-                                                                     err = ex
-                                                                     form.Close()
-                                                                 End Try
-                                                             End Sub)
+                                            Try
+                                                steps()
+                                            Catch ex As Exception
+                                                err = ex
+                                                form.Close()
+                                            End Try
                                             Return True
                                         End If
                                         If folder IsNot Nothing AndAlso f.Text = "Browse For Folder" Then f.DialogResult = DialogResult.OK : Return True
@@ -73,6 +70,14 @@ Public Class ClassTests
                                    i.Checked = i.SubItems(1).Tag.ToString <> "SEL_TABLE"
                                Next
                                im.btnNEXT.PerformClick()
+                               ' A click on a file's table opens the table list over that cell.
+                               Dim cell As Rectangle = lst.Items(0).SubItems(1).Bounds
+                               lst.Items(0).Selected = True
+                               GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(lst, {New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0)})
+                               Assert.True(im.cboTABLE.Visible)
+                               Assert.True(lst.RectangleToScreen(cell).IntersectsWith(im.cboTABLE.Parent.RectangleToScreen(im.cboTABLE.Bounds)))
+                               Assert.Contains("Points In Time - Entries", im.cboTABLE.Items.Cast(Of Object).Select(Function(o) o.ToString))
+                               GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(im.cboTABLE, {EventArgs.Empty})
                                im.btnNEXT.PerformClick()
                                im.chkKEEPGUID.Checked = True
                                im.btnNEXT.PerformClick()
