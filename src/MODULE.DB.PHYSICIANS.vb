@@ -15,7 +15,7 @@ Module modDB_PHYSICIANS
     Public Property dbPhysician(ByVal pGUID As Guid) As sPHYSICIAN_TYPE
         Get
             ' Read by GUID; a record with an empty GUID when no row is found.
-            Dim REC As sPHYSICIAN_TYPE
+            Dim REC As sPHYSICIAN_TYPE = Nothing
             Dim R As DataRow = dbRecord_Get("PHYSICIANS", pGUID)
             If R Is Nothing Then Return REC
             With REC

@@ -4,7 +4,7 @@ Module modDB_COND
     Public Property dbCondition(ByVal cGUID As Guid) As sTOPIC_TYPE
         Get
             ' Read by GUID; a record with an empty GUID when no row is found.
-            Dim REC As sTOPIC_TYPE
+            Dim REC As sTOPIC_TYPE = Nothing
             Dim R As DataRow = dbRecord_Get("CONDITIONS", cGUID)
             If R Is Nothing Then Return REC
             With REC

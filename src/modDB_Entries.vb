@@ -15,7 +15,7 @@ Module modDB_Entries
     Property dbEntry(ByVal eGUID As Guid) As sENTRY_TYPE
         Get
             ' Read by GUID; a record with an empty GUID when no row is found.
-            Dim REC As sENTRY_TYPE
+            Dim REC As sENTRY_TYPE = Nothing
             Dim R As DataRow = dbRecord_Get("ENTRIES", eGUID)
             If R Is Nothing Then Return REC
             With REC

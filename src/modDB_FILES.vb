@@ -57,7 +57,7 @@ Module modDB_FILES
     Public Property dbFile(ByVal fGUID As Guid) As sFILE_TYPE
         Get
             ' Read by GUID; a record with an empty GUID when no row is found.
-            Dim REC As sFILE_TYPE
+            Dim REC As sFILE_TYPE = Nothing
             Dim R As DataRow = dbRecord_Get("FILES", fGUID)
             If R Is Nothing Then Return REC
             With REC

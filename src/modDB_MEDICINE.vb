@@ -224,7 +224,7 @@ Module modDB_MEDICINE
   Public Property dbMedicine(ByVal mGUID As Guid) As sMEDICINE_TYPE
       Get
           ' Read by GUID; a record with an empty GUID when no row is found.
-          Dim REC As sMEDICINE_TYPE
+          Dim REC As sMEDICINE_TYPE = Nothing
           Dim R As DataRow = dbRecord_Get("MEDICINE", mGUID)
           If R Is Nothing Then Return REC
           With REC

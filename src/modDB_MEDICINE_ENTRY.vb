@@ -8,7 +8,7 @@ Module modDB_MEDICINE_ENTRY
     Public Property dbMedicineEntry(ByVal meGUID As Guid) As sMEDICINEENTRY_TYPE
         Get
             ' Read by GUID; a record with an empty GUID when no row is found.
-            Dim REC As sMEDICINEENTRY_TYPE
+            Dim REC As sMEDICINEENTRY_TYPE = Nothing
             Dim R As DataRow = dbRecord_Get("MEDICINE_ENTRIES", meGUID)
             If R Is Nothing Then Return REC
             With REC

@@ -63,7 +63,7 @@ End Sub
 Public Property dbPerson(ByVal pGUID As Guid) As sPERSON_TYPE
     Get
         ' Read by GUID; a record with an empty GUID when no row is found.
-        Dim REC As sPERSON_TYPE
+        Dim REC As sPERSON_TYPE = Nothing
         Dim R As DataRow = dbRecord_Get("PERSONS", pGUID)
         If R Is Nothing Then Return REC
         With REC

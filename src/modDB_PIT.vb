@@ -18,7 +18,7 @@ Module modDB_PIT
     Public Property dbPIT(ByVal GUID As System.Guid) As modVAR.sPIT_TYPE
         Get
             ' Read by GUID; a record with an empty GUID when no row is found.
-            Dim REC As modVAR.sPIT_TYPE
+            Dim REC As modVAR.sPIT_TYPE = Nothing
             Dim R As DataRow = dbRecord_Get("PIT", GUID)
             If R Is Nothing Then Return REC
             With REC

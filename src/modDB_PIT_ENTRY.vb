@@ -15,7 +15,7 @@ Module modDB_PIT_ENTRY
     Property dbPIT_ENTRY(ByVal GUID As Guid) As sPIT_ENTRY_TYPE
         Get
             ' Read by GUID; a record with an empty GUID when no row is found.
-            Dim REC As sPIT_ENTRY_TYPE
+            Dim REC As sPIT_ENTRY_TYPE = Nothing
             Dim R As DataRow = dbRecord_Get("PIT_ENTRIES", GUID)
             If R Is Nothing Then Return REC
             With REC

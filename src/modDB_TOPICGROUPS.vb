@@ -5,7 +5,7 @@ Module modDB_TOPICGROUPS
     Property dbTopicGroup(ByVal mGUID As Guid) As sTOPICGROUP_TYPE
         Get
             ' Read by GUID; a record with an empty GUID when no row is found.
-            Dim REC As sTOPICGROUP_TYPE
+            Dim REC As sTOPICGROUP_TYPE = Nothing
             Dim R As DataRow = dbRecord_Get("TOPIC_GROUPS", mGUID)
             If R Is Nothing Then Return REC
             With REC

@@ -98,7 +98,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Return New SizeF(p.GetBounds().Right + EmSize(f) / 6, LineHeight(g, f))
             End Using
         End Function
-        Private Sub Text(g As Graphics, t As String, f As Font, b As Brush, x As Single, y As Single, Optional fmt As StringFormat = Nothing)
+        Private Sub DrawText(g As Graphics, t As String, f As Font, b As Brush, x As Single, y As Single, Optional fmt As StringFormat = Nothing)
             If upi = 0 Then
                 If fmt Is Nothing Then g.DrawString(t, f, b, x, y) Else g.DrawString(t, f, b, x, y, fmt)
                 Return
@@ -180,7 +180,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     Using b As New SolidBrush(c)
                         g.FillRectangle(b, x, y + fh / 2 - 4, 14, 8)
                     End Using
-                    Text(g, s.Name, Font, Brushes.Black, x + 18, y)
+                    DrawText(g, s.Name, Font, Brushes.Black, x + 18, y)
                     x += 22 + Measure(g, If(s.Name, ""), Font).Width
                 Next
                 y += fh + 4
@@ -206,7 +206,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     End Using
                     ' Labels go on top of all bars; one wider than its bar is centred on it but kept inside the plot.
                     Dim t = LabelOf(s, p), tw = Measure(g, t, p.Font).Width
-                    labels.Add(Sub() Text(g, t, p.Font, Brushes.Black, Math.Max(rc.X + rc.Width / 2, pr.Left + tw / 2), rc.Y + rc.Height / 2, fmt))
+                    labels.Add(Sub() DrawText(g, t, p.Font, Brushes.Black, Math.Max(rc.X + rc.Width / 2, pr.Left + tw / 2), rc.Y + rc.Height / 2, fmt))
                     If keep Then hits.Add(Tuple.Create(rc, s, c))
                     x += w
                 Next
@@ -269,14 +269,14 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             For k = CLng(Math.Ceiling(ymin / ys)) To CLng(Math.Floor(ymax / ys))
                 Dim py = hy.ToPixel(k * ys)
                 If ay.MajorGrid.Enabled Then g.DrawLine(Pens.LightGray, pr.Left, py, pr.Right, py)
-                If yOn Then Text(g, Math.Round(k * ys, 10).ToString(), Font, Brushes.Black, pr.Left - 2, py, fr)
+                If yOn Then DrawText(g, Math.Round(k * ys, 10).ToString(), Font, Brushes.Black, pr.Left - 2, py, fr)
             Next
             Dim lastRight = Single.MinValue
             For k = CLng(Math.Ceiling(xmin / xs)) To CLng(Math.Floor(xmax / xs))
                 Dim px = hx.ToPixel(k * xs), t = XText(k * xs), w = Measure(g, t, Font).Width
                 If ax.MajorGrid.Enabled Then g.DrawLine(Pens.LightGray, px, pr.Top, px, pr.Bottom)
                 If xOn AndAlso px - w / 2 > lastRight + 4 AndAlso px + w / 2 <= r.Right Then
-                    Text(g, t, Font, Brushes.Black, px, pr.Bottom + 2, fc)
+                    DrawText(g, t, Font, Brushes.Black, px, pr.Bottom + 2, fc)
                     lastRight = px + w / 2
                 End If
             Next
@@ -286,7 +286,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Dim st = g.Save()
                 g.TranslateTransform(r.Left + 4, pr.Top + pr.Height / 2)
                 g.RotateTransform(-90)
-                Text(g, ay.Title, Font, Brushes.Black, 0, 0, fc)
+                DrawText(g, ay.Title, Font, Brushes.Black, 0, 0, fc)
                 g.Restore(st)
             End If
 
@@ -310,7 +310,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     Dim tx = If(sl.TextAlignment = StringAlignment.Near, pr.Left + 2, If(sl.TextAlignment = StringAlignment.Center, pr.Left + (pr.Width - sz.Width) / 2, pr.Right - sz.Width - 2))
                     Dim ty = If(sl.TextLineAlignment = StringAlignment.Near, y1 - sz.Height, If(sl.TextLineAlignment = StringAlignment.Center, (y0 + y1 - sz.Height) / 2, y0))
                     Using b As New SolidBrush(sl.ForeColor)
-                        Text(g, sl.Text, sl.Font, b, tx, ty)
+                        DrawText(g, sl.Text, sl.Font, b, tx, ty)
                     End Using
                 End If
             Next
@@ -350,7 +350,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                         End Using
                     End If
                     Dim t = LabelOf(s, p)
-                    If t <> "" Then Text(g, t, p.Font, Brushes.Black, c.X, c.Y - sz / 2.0F - LineHeight(g, p.Font) - 1, fc)
+                    If t <> "" Then DrawText(g, t, p.Font, Brushes.Black, c.X, c.Y - sz / 2.0F - LineHeight(g, p.Font) - 1, fc)
                     If keep Then hits.Add(Tuple.Create(New RectangleF(c.X - h, c.Y - h, 2 * h, 2 * h), s, i))
                 Next
             Next
