@@ -132,24 +132,25 @@ Module modDB_Entries
                     Case Else
                         Throw New Exception("Parameter is not supported")
                 End Select
-                ' Each date goes in as a day-only string, so the bound is that day at midnight. A
-                ' 5 March 14:30 entry fails DATE<=@DATE2 when 5 March is the end date. Any other
-                ' selection type adds no date filter.
+                ' Each date goes in as a day-only string, so the bound is that day at midnight; an
+                ' end bound is the next day's midnight, so a 5 March 14:30 entry counts when 5 March
+                ' is the end date. Any other selection type adds no date filter.
                 SQLCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.ToString("yyyy-MM-dd")
                 If sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_STARTING Then
                     'One date selection, starting with date.
                     SSQL &= " AND DATE>=@DATE1"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING Then
                     'One date selection, ending with date.
-                    SSQL &= " AND DATE<=@DATE1"
+                    SQLCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.Date.AddDays(1)
+                    SSQL &= " AND DATE<@DATE2"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
                     'One date selection, by date only.
                     SQLCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.Date.AddDays(1)
                     SSQL &= " AND DATE>=@DATE1 AND DATE<@DATE2"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
                     'By Date Range.
-                    SQLCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.ToString("yyyy-MM-dd")
-                    SSQL &= " AND (DATE>=@DATE1 AND DATE<=@DATE2)"
+                    SQLCMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.Date.AddDays(1)
+                    SSQL &= " AND (DATE>=@DATE1 AND DATE<@DATE2)"
                 End If
                 SSQL &= " ORDER BY DATE DESC"
                 .CommandText = SSQL

@@ -371,15 +371,16 @@ Module modDB_MEDICINE_ENTRY
                 If sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_STARTING Then
                     SQLstr &= " AND MEDICINE_ENTRIES.START_DATE>=@DATE1"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING Then
-                    SQLstr &= " AND MEDICINE_ENTRIES.START_DATE<=@DATE1"
+                    .Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.Date.AddDays(1)
+                    SQLstr &= " AND MEDICINE_ENTRIES.START_DATE<@DATE2"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
                     .Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.Date.AddDays(1)
                     SQLstr &= " AND MEDICINE_ENTRIES.START_DATE>=@DATE1 AND MEDICINE_ENTRIES.START_DATE<@DATE2"
                 ElseIf sV.OVERVIEW.DTSEL_DATESELTYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
-                    .Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.ToString("yyyy-MM-dd")
+                    .Parameters.Add("@DATE2", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE2.Date.AddDays(1)
                     ' Both ends must lie inside the range. An entry with NO_END_DATE set is judged
                     ' by whatever END_DATE it has stored.
-                    SQLstr &= " AND (MEDICINE_ENTRIES.START_DATE>=@DATE1 AND MEDICINE_ENTRIES.END_DATE<=@DATE2)"
+                    SQLstr &= " AND (MEDICINE_ENTRIES.START_DATE>=@DATE1 AND MEDICINE_ENTRIES.END_DATE<@DATE2)"
                 End If
 
                 ' Each selected medicine gets its own numbered parameter, and the checks are

@@ -126,14 +126,15 @@ Module modDB_PIT_ENTRY
                     If CPROP.m_TYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_STARTING Then
                         TMPSQL &= " AND PIT_VALUE_DATETIME>=@DATE1"
                     ElseIf CPROP.m_TYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING Then
-                        TMPSQL &= " AND PIT_VALUE_DATETIME<=@DATE1"
+                        CMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = CPROP.DATE1.Date.AddDays(1)
+                        TMPSQL &= " AND PIT_VALUE_DATETIME<@DATE2"
                     ElseIf CPROP.m_TYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY Then
                         CMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = CPROP.DATE1.Date.AddDays(1)
                         TMPSQL &= " AND PIT_VALUE_DATETIME>=@DATE1 AND PIT_VALUE_DATETIME<@DATE2"
                     ElseIf CPROP.m_TYPE = eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE Then
-                        CMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = CPROP.DATE2.ToString("yyyy-MM-dd")
+                        CMD.Parameters.Add("@DATE2", SqlDbType.DateTime).Value = CPROP.DATE2.Date.AddDays(1)
                         ' Both ends of the range are inclusive.
-                        TMPSQL &= " AND PIT_VALUE_DATETIME>=@DATE1 AND PIT_VALUE_DATETIME<=@DATE2"
+                        TMPSQL &= " AND PIT_VALUE_DATETIME>=@DATE1 AND PIT_VALUE_DATETIME<@DATE2"
                     End If
                 End If
                 ' This ordering is fixed here and does not depend on any argument.

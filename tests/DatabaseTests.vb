@@ -29,4 +29,22 @@ Public Class DatabaseTests
                  Assert.Equal(Guid.Empty, dbCondition(Guid.NewGuid).GUID)
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub DateFilters_CountAnEntryWithATimeOfDayOnTheChosenLastDay()
+        OnUI(Sub()
+                 NewDatabase()
+                 Dim person As Guid = NewPerson("Alice")
+                 Dim topic As Guid = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = person, .CONDITION_NAME = "Knee"}, True)
+                 dbEntry_Create(New sENTRY_TYPE With {.PERSON_GUID = person, .CONDITION_GUID = topic, .PHYSICIAN_GUID = Guid.NewGuid, .TITLE = "Visit", .eDATE = Date.Today.AddHours(14.5)}, True)
+                 sV.OVERVIEW.DTSEL_DATE1 = Date.Today
+                 sV.OVERVIEW.DTSEL_DATE2 = Date.Today
+                 For Each t As eEVENT_DATESELECTIONTYPE In {eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY, eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING, eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE}
+                     sV.OVERVIEW.DTSEL_DATESELTYPE = t
+                     dbEntry_GetAllWithDateRange(person, eTABLETYPE_GUIDS.BY_CONDITION, topic)
+                     Assert.True(sV.DATA.DB_DataSet.Read(), t.ToString)
+                     sV.DATA.DB_DataSet.Close()
+                 Next
+             End Sub)
+    End Sub
 End Class
