@@ -364,7 +364,7 @@ Public Class frmDB
                           & pDisplayText("All Files", 117) & "|*.*"
 
             SAVE.InitialDirectory = GetValidFolder(sV.DATA.DBFULLPATH)
-            SAVE.FileName = "MedRecDB backup " & CStr(Date.Today)
+            SAVE.FileName = "MedRecDB backup " & Date.Today.ToString("yyyy-MM-dd")
             SAVE.OverwritePrompt = True
             If SAVE.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 strCOPYFULLFILENAME = SAVE.FileName

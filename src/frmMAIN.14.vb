@@ -57,9 +57,9 @@ Partial Public Class frmMAIN
                                     ' AfterCheck events. Unchecking the node drops this filter
                                     ' from the query built now and from later loads.
                                     oNOD.Nodes(0).Checked = False
-                                Else
-                                    ' If the selection array is Nothing, GetUpperBound throws, and
-                                    ' the Catch block shows the error instead of loading the grid.
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS IsNot Nothing Then
+                                    ' With nothing chosen the selection is Nothing and the
+                                    ' filter is left out.
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS(i)
@@ -93,7 +93,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(1).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@entGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
@@ -116,7 +116,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(2).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS(i)
@@ -187,7 +187,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(0).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE(i)
@@ -210,7 +210,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(1).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS(i)
@@ -233,7 +233,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(2).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
@@ -256,7 +256,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(3).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS(i)
@@ -329,7 +329,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(0).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS(i)
@@ -352,7 +352,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(1).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS(i)
@@ -375,7 +375,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(2).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
@@ -440,7 +440,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(0).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS(i)
@@ -463,7 +463,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(1).Checked = False
-                                Else
+                                ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES.GetUpperBound(0)
                                         If i = 0 Then
                                             sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)

@@ -111,7 +111,7 @@ Partial Public Class frmMAIN
                 Dim rows = From row As DataGridViewRow In dgvOVERVIEW.Rows.Cast(Of DataGridViewRow)()
                            Where row.IsNewRow = False
                            Select (From cell As DataGridViewCell In row.Cells.Cast(Of DataGridViewCell)()
-                                    Select CStr(cell.Value)).ToArray()
+                                    Select Convert.ToString(cell.Value)).ToArray()
 
                 Using textWriter As New System.IO.StreamWriter(dlgSAVE.FileName)
                     ' The current culture's list separator is used instead of a fixed comma, so

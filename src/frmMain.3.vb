@@ -86,6 +86,8 @@ Partial Public Class frmMAIN
             ' if no data set was returned.
             If pAuthenticate(sV.CUR_GUID.SELECTED_PERSON_GUID, Me) Then
                 Me.lstCONDITIONS.Items.Clear()
+                ' The groups are made again for the shown person, each with that person's group GUID.
+                Me.lstCONDITIONS.Groups.Clear()
                 lblENTRYNAME.Text = ""
 
                 dbCondition_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID)

@@ -260,9 +260,7 @@ Partial Public Class frmPIT_AE_EXT
             dialog.Filter = "JPG Image|*.jpg"
             ' The dialog opens in the folder derived from the database path.
             dialog.InitialDirectory = GetValidFolder(sV.DATA.DBFULLPATH)
-            ' Date.Today has a midnight time, so string concatenation yields only the short date
-            ' in the current culture.
-            dialog.FileName = "PIT " & Date.Today
+            dialog.FileName = "PIT " & Date.Today.ToString("yyyy-MM-dd")
             dialog.OverwritePrompt = True
 
             If (dialog.ShowDialog = Windows.Forms.DialogResult.OK) Then

@@ -187,7 +187,7 @@ Module modDB_MEDICINE_ENTRY
                         Else
                             ' NO_END_DATE is a bit column; 1 means the prescription has no planned
                             ' end.
-                            If CByte(kDataReader.Item("NO_END_DATE")) = 1 Then
+                            If Convert.ToByte(kDataReader.Item("NO_END_DATE")) = 1 Then
                                 medicineTXT &= " " & pDisplayText("Prescription is ongoing.", 55)
                             Else
                                 ' The end date is cut to year-month-day without zero padding and

@@ -47,4 +47,19 @@ Public Class DatabaseTests
                  Next
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub TopicHistoryMedicineList_SaysAnOngoingPrescriptionIsOngoing()
+        OnUI(Sub()
+                 NewDatabase()
+                 Dim person As Guid = NewPerson("Alice")
+                 Dim med As Guid = dbMedicine_Create(New sMEDICINE_TYPE With {.PERSON_GUID = person, .NAME = "Aspirin", .CONCENTRATION = "5 mg"}, True)
+                 Dim topic As Guid = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = person, .CONDITION_NAME = "Knee"}, True)
+                 Dim entry As Guid = Guid.NewGuid
+                 dbMedicineEntry_Create(New sMEDICINEENTRY_TYPE With {.PERSON_GUID = person, .MEDICINE_GUID = med, .ENTRY_GUID = entry, .CONDITION_GUID = topic, .STARTDATE = Date.Today.AddDays(-3), .ENDDATE = Date.Today.AddDays(-2), .NOENDDATE = True,
+                                        .QUANTITY = "1", .SCHEDULE = "daily"}, True)
+                 Dim text As String = dbMedicineEntry_GetAllByEntryReturnList(person, entry)
+                 Assert.Contains("Prescription is ongoing.", text)
+             End Sub)
+    End Sub
 End Class

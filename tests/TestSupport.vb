@@ -97,6 +97,23 @@ Public Module TestSupport
                  End Using
              End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Answers Mono's file dialog form as a user does: types file into its file name box and
+    ''' presses Save or Open. False for any other form.
+    ''' </summary>
+    Public Function AnswerFileDialog(frm As Form, file As String) As Boolean
+        If frm.GetType.DeclaringType IsNot GetType(CommonDialog) Then Return False
+        Dim all As New List(Of Control)(frm.Controls.Cast(Of Control))
+        Dim i As Integer = 0
+        Do While i < all.Count
+            all.AddRange(all(i).Controls.Cast(Of Control))
+            i += 1
+        Loop
+        all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+        CType(frm.AcceptButton, Button).PerformClick()
+        Return True
+    End Function
 End Module
 
 ''' <summary>
