@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Prints each page as a picture of it, drawn as the preview draws it: on a bitmap of the page at
-''' 300 dpi, which is then put on the printer's page. Mono's drawing library places text on a
+''' 100 dpi, which is then put on the printer's page. Mono's drawing library places text on a
 ''' printer's page in points instead of hundredths of an inch, so text drawn straight onto the
 ''' printer lands in the wrong place or is clipped away.
 ''' </summary>
@@ -12,12 +12,12 @@ Public Class clsPrintAsImage
 
     Public Overrides Function OnStartPage(ByVal document As Printing.PrintDocument, ByVal e As Printing.PrintPageEventArgs) As Graphics
         gPRINTER = MyBase.OnStartPage(document, e)
-        ' Three pixels a hundredth of an inch; text is measured at 100 dpi, as on a printer.
-        bmpPAGE = New Bitmap(e.PageBounds.Width * 3, e.PageBounds.Height * 3)
+        ' One pixel a hundredth of an inch, unscaled as in the preview: under a scale Mono makes
+        ' a blank line too short (a third of its height at 3x), and the reports' lines overprint.
+        bmpPAGE = New Bitmap(e.PageBounds.Width, e.PageBounds.Height)
         bmpPAGE.SetResolution(100, 100)
         Dim g As Graphics = Graphics.FromImage(bmpPAGE)
         g.Clear(Color.White)
-        g.ScaleTransform(3, 3)
         Return g
     End Function
 
