@@ -513,6 +513,7 @@ Partial Public Class frmMAIN
             ' Clicks is tested before Button, so a double click with any button takes this branch
             ' and never opens the context menu.
             If e.Clicks = 2 Then
+                pWAIT_MOUSEUP(lstENTRYCHILDREN)
                 ' A double click while several items are selected opens or edits nothing.
                 If lstENTRYCHILDREN.SelectedItems.Count > 1 Then
                     LV_ITEM = Nothing
@@ -535,6 +536,10 @@ Partial Public Class frmMAIN
                 End If
 
             ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
+                ' The menu acts on the selection, so a row under the pointer that is not part of it
+                ' is selected first, alone. No DoEvents before Show: under Mono the list would take
+                ' its button-up too early and then select rows as the pointer moves.
+                If Not LV_ITEM Is Nothing AndAlso Not LV_ITEM.Selected Then lstENTRYCHILDREN.SelectedItems.Clear() : LV_ITEM.Selected = True
                 If lstENTRYCHILDREN.Items.Count > 0 Then
                     If lstENTRYCHILDREN.FocusedItem Is Nothing = False Then
                         If Not LV_ITEM Is Nothing Then
@@ -610,8 +615,6 @@ Partial Public Class frmMAIN
                         mnuCHILDREN_OPENREC.Visible = False
                     End If
                 End If
-
-                Application.DoEvents()
 
                 ' The caller is set before Show because the menu's click handlers read it to pick
                 ' the list they act on.

@@ -499,6 +499,7 @@ Partial Public Class frmMAIN
     Private Sub lstSEARCH_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lstSEARCH.MouseDown
         Try
             If e.Clicks <> 2 Then Exit Sub
+            pWAIT_MOUSEUP(lstSEARCH)
             Dim LV_ITEM As ListViewItem = lstSEARCH.GetItemAt(e.X, e.Y)
             If LV_ITEM Is Nothing Then Exit Sub
             Dim gITEM As New Guid(LV_ITEM.Tag.ToString)
@@ -547,6 +548,9 @@ Partial Public Class frmMAIN
         Next
         For Each LI As ListViewItem In lstCOND_ITEMS.Items
             If New Guid(LI.Tag.ToString) = gENTRY Then
+                ' An entry that is already selected raises no SelectedIndexChanged, so it is
+                ' unselected first and opens again.
+                LI.Selected = False
                 LI.Selected = True
                 LI.EnsureVisible()
             End If
@@ -602,6 +606,9 @@ Partial Public Class frmMAIN
         Dim sTOPIC As New sTOPIC_TYPE
 
         Try
+            ' Cleared first: a name that is refused reopens the edit below, and BeforeLabelEdit
+            ' sets the flag again for it.
+            Me.CONDITION_ITEM_LABEL_EDIT = False
             'OBTAIN itmIND
             If Me.lstCONDITIONS.Items.Count > 0 Then
                 For intCNT_ITEMS = 0 To Me.lstCONDITIONS.Items.Count - 1
@@ -649,10 +656,7 @@ Partial Public Class frmMAIN
                 End If
             Else
                 e.CancelEdit = True
-                Me.CONDITION_ITEM_LABEL_EDIT = True
             End If
-            ' Every path that completes clears the in-edit flag. An exception leaves it set.
-            Me.CONDITION_ITEM_LABEL_EDIT = False
         Catch ex As Exception
             sTOPIC = Nothing
             e.CancelEdit = True

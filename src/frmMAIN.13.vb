@@ -84,7 +84,7 @@ Partial Public Class frmMAIN
                 .tstCOND_DEL.Enabled = False
             End If
             'TOPMOST LEVEL ADD/REMOVE BUTTONS
-            If .tstCOND.Bounds.Contains(e.Location) Then
+            If .tstCOND.Bounds.Contains(.tstCOND.Parent.PointToClient(MousePosition)) Then
                 If Not .tstCOND.Visible Then _
                     .tstCOND.Visible = True
             Else

@@ -253,6 +253,10 @@ Partial Public Class frmMAIN
     Private Sub frmMAIN_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Dim intLSTITEMS As Integer
 
+        ' With KeyPreview, a topic rename box that is a managed control (Mono) sends its keys here
+        ' too; they belong to the rename.
+        If CONDITION_ITEM_LABEL_EDIT Then Exit Sub
+
         If e.KeyCode = Windows.Forms.Keys.Escape Then
             Dim myReply As DialogResult = MessageBox.Show(pDisplayText("Close " & My.Application.Info.ProductName, 232) & "?", pDisplayText("Close application", 233), MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
             If myReply = Windows.Forms.DialogResult.Yes Then

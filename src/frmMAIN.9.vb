@@ -374,7 +374,7 @@ Partial Public Class frmMAIN
             Dim bFILE As Boolean = LV_ITEM IsNot Nothing AndAlso LV_ITEM.Group Is lstCOND_ITEMS.Groups("GRP_FILES")
 
             If e.Clicks = 2 Then
-                If bFILE Then pFILES_OPENFILE(New Guid(LV_ITEM.Tag.ToString))
+                If bFILE Then pWAIT_MOUSEUP(lstCOND_ITEMS) : pFILES_OPENFILE(New Guid(LV_ITEM.Tag.ToString))
             ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
                 If LV_ITEM IsNot Nothing Then LV_ITEM.Selected = True
                 If bFILE Then
@@ -578,7 +578,7 @@ Partial Public Class frmMAIN
             End If
         End If
 
-        If tstCOND_ITEMS.Bounds.Contains(e.Location) Then
+        If tstCOND_ITEMS.Bounds.Contains(tstCOND_ITEMS.Parent.PointToClient(MousePosition)) Then
             If Not tstCOND_ITEMS.Visible Then
                 If cboPERSON.Text <> "" Then
                     tstCOND_ITEMS.Visible = True
@@ -747,7 +747,12 @@ Partial Public Class frmMAIN
     Private Sub pADD_SAVE_ENTRY()
         Dim rENTRY As sENTRY_TYPE = Nothing
         Dim bAGENDA As Boolean = chkOUTLOOK.Checked
+        Dim gCREATENEW As New Guid("{291b769f-18c6-4596-956b-dd96743ae8de}")
         Try
+            ' An entry needs a real physician: on the create-new row the physician dialog is offered
+            ' as selecting that row does, and without a new physician the entry stays unsaved.
+            If New Guid(cboPHYSICIAN.SelectedValue.ToString) = gCREATENEW Then pPHYSICIAN_CREATENEW()
+            If New Guid(cboPHYSICIAN.SelectedValue.ToString) = gCREATENEW Then Exit Sub
             rENTRY.PERSON_GUID = sV.CUR_GUID.SELECTED_PERSON_GUID
             rENTRY.CONDITION_GUID = sV.CUR_GUID.SELECTED_CONDITION_GUID
             rENTRY.PHYSICIAN_GUID = New Guid(cboPHYSICIAN.SelectedValue.ToString)

@@ -647,7 +647,7 @@ Public Class frmMEDICINE
 
                     If lstMEDICINE.FocusedItem IsNot Nothing Then
 
-                        If isClicked IsNot Nothing Then pMEDUPDATE()
+                        If isClicked IsNot Nothing Then pWAIT_MOUSEUP(lstMEDICINE) : pMEDUPDATE()
 
                     End If
 

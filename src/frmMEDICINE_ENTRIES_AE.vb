@@ -728,6 +728,7 @@ Public Class frmMEDICINE_ENTRIES_AE
       ' nothing.
       If e.Clicks = 2 AndAlso Me.lstMEDICINE.Items.Count > 0 AndAlso Me.lstMEDICINE.FocusedItem IsNot Nothing AndAlso lviITEM IsNot Nothing Then
         
+        Call pWAIT_MOUSEUP(Me.lstMEDICINE)
         Call pCHANGE_MED_DETAILS()
         
       End If

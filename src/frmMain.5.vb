@@ -461,6 +461,7 @@ Partial Public Class frmMAIN
     Private Sub lstMAIN_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstMAIN.MouseDown
         Try
             If e.Clicks <> 2 Then Return
+            pWAIT_MOUSEUP(lstMAIN)
             Dim LV_ITEM As ListViewItem = lstMAIN.GetItemAt(e.X, e.Y)
             If LV_ITEM Is Nothing Then Return
 

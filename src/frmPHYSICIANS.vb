@@ -273,7 +273,7 @@ Public Class frmPHYSICIANS
         End If
 
       ElseIf (lstPHYSICIANS.SelectedItems.Count > 1) Then
-        eRESULT = MessageBox.Show(pDisplayText("You are about to delete % medicine entry(ies). Proceed?", 504).Replace("%", lstPHYSICIANS.SelectedItems.Count.ToString()) + ControlChars.NewLine + _
+        eRESULT = MessageBox.Show(pDisplayText("You are about to delete % physician(s). Proceed?", 557).Replace("%", lstPHYSICIANS.SelectedItems.Count.ToString()) + ControlChars.NewLine + _
                                   ControlChars.NewLine + _
                                   pDisplayText("Please note that this action cannot be undone!", 109), pDisplayText("Warning", 110), MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
 
@@ -481,6 +481,7 @@ Public Class frmPHYSICIANS
 
       ' A double click opens the editor only when an item lies under the pointer.
       If (e.Clicks = 2 AndAlso lstPHYSICIANS.Items.Count > 0 AndAlso lstPHYSICIANS.FocusedItem IsNot Nothing AndAlso lstVWITM IsNot Nothing) Then
+        Call pWAIT_MOUSEUP(lstPHYSICIANS)
         Call pPHYSICIAN_UPDATE()
       End If
 

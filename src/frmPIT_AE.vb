@@ -1020,6 +1020,7 @@ Public Class frmPIT_AE
                         If lstVALUES.FocusedItem IsNot Nothing Then
                             If lstVWitem IsNot Nothing Then
                                 'MAKE SURE WE'RE HITTING A ROW!!!
+                                pWAIT_MOUSEUP(lstVALUES)
                                 VALUE_UPDATE()
                             End If
                         End If

@@ -410,6 +410,7 @@ Public Class frmPerson
                     If lstPERSONS.FocusedItem Is Nothing = False Then
                         If tLSTVW_ITEM Is Nothing = False Then
                             'edit person
+                            pWAIT_MOUSEUP(lstPERSONS)
                             pPERSON_EDIT()
                         End If
                     End If

@@ -814,5 +814,22 @@ Module modFUNC
         End Try
     End Function
 
+    ''' <summary>
+    ''' Called from a list's MouseDown before a double click opens a dialog, so the list gets the
+    ''' button-up first. Under Mono a list that misses it (the dialog takes it) keeps reporting
+    ''' Clicks = 2 for every later click. Mono clears the selection on that early button-up, so it
+    ''' is put back for the editor.
+    ''' </summary>
+    Public Sub pWAIT_MOUSEUP(ByVal LST As ListView)
+        Dim SEL(LST.SelectedItems.Count - 1) As ListViewItem
+        LST.SelectedItems.CopyTo(SEL, 0)
+        Do While Control.MouseButtons <> MouseButtons.None
+            Application.DoEvents()
+        Loop
+        For Each LV_ITEM As ListViewItem In SEL
+            LV_ITEM.Selected = True
+        Next
+    End Sub
+
 
 End Module

@@ -89,6 +89,32 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub NewEntry_OnTheAddPhysicianRow_IsSavedOnlyWithANewPhysician()
+        Dim named As Boolean
+        OnMain(Nothing, Sub(f, d)
+                            Topic(f, C).Selected = True
+                            f.mnuENTRY_ADD.PerformClick()
+                            f.txtENTRY.Text = "Checkup"
+                            f.cboPHYSICIAN.SelectedValue = New Guid("{291b769f-18c6-4596-956b-dd96743ae8de}")
+                            f.btnADD.PerformClick()
+                            Assert.Equal(1, d.Seen.Count)
+                            Assert.Equal(ePANEL_PROFILE.CREATENEW, sV.CUR_OTHER.SELECTED_ENTRY_PANEL)
+                            Assert.Equal(1, f.lstCOND_ITEMS.Items.Count)
+                            named = True
+                            f.btnADD.PerformClick()
+                            Assert.Equal("Dr No", dbPhysician(dbEntry(sV.CUR_GUID.SELECTED_ENTRY_GUID).PHYSICIAN_GUID).NAME)
+                            Assert.Equal(2, f.lstCOND_ITEMS.Items.Count)
+                        End Sub,
+               Function(frm)
+                   Dim ph = TryCast(frm, frmPHYSICIAN_AE)
+                   If ph Is Nothing OrElse Not named Then Return False
+                   ph.txtNAME.Text = "Dr No"
+                   ph.btnADDUPDATE.PerformClick()
+                   Return True
+               End Function)
+    End Sub
+
+    <Fact>
     Public Sub DeletingATopic_AfterYes_RemovesItAndItsEntries()
         OnMain(Nothing, Sub(f, d)
                             Topic(f, C).Selected = True
@@ -157,14 +183,17 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub SearchResult_DoubleClicked_OpensTheEntry()
+    Public Sub SearchResult_DoubleClicked_OpensTheEntry_AlsoWhenItIsSelected()
         OnMain(Nothing, Sub(f, d)
+                            Topic(f, C).Selected = True
+                            Row(f.lstCOND_ITEMS, "ENTRY").Selected = True
                             f.tst_MAN_SEARCH.PerformClick()
                             f.txtSEARCH.Text = "Visit"
                             f.btnSEARCH.PerformClick()
                             Mouse(f.lstSEARCH, Row(f.lstSEARCH, "TOPIC"), MouseButtons.Left, 2)
                             Assert.Equal(C, sV.CUR_GUID.SELECTED_CONDITION_GUID)
                             Assert.Equal(E, sV.CUR_GUID.SELECTED_ENTRY_GUID)
+                            Assert.Equal(ePANEL_PROFILE.READWRITE, sV.CUR_OTHER.SELECTED_ENTRY_PANEL)
                             Assert.Equal("Visit", f.txtENTRY.Text)
                         End Sub)
     End Sub
@@ -227,5 +256,42 @@ Public Class MainWindowTests
                    Assert.NotNull(f.lstMAIN.BackgroundImage)
                    Assert.Equal(eINPUTDEVICE.MOUSEKEYBOARD, sV.INPUT_DEVICE)
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedOverview_FilterWithNothingTicked_IsLeftOut()
+        OnMain(Nothing, Sub(f, d)
+                            f.tst_MAN_OVERVIEWS.PerformClick()
+                            Raise(f.lnkADV, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lnkADV.Links(0), MouseButtons.Left))
+                            f.trvOVERVIEW.Nodes(0).Nodes(0).Checked = True
+                            Assert.Equal(1, f.dgvOVERVIEW.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                        End Sub,
+               Function(frm)
+                   Dim dt = TryCast(frm, frmOVERVIEW_DTSEL)
+                   If dt Is Nothing Then Return False
+                   dt.btnSEL_NONE.PerformClick()
+                   dt.btnOK.PerformClick()
+                   Return True
+               End Function)
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedOverview_ExportToCsv_WritesEveryRow()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".csv")
+        OnMain(Nothing, Sub(f, d)
+                            f.tst_MAN_OVERVIEWS.PerformClick()
+                            Raise(f.lnkADV, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lnkADV.Links(0), MouseButtons.Left))
+                            f.trvOVERVIEW.Nodes(0).Nodes(0).Checked = True
+                            f.tst_OV_EXP.PerformClick()
+                            Assert.Equal(2, IO.File.ReadAllLines(file).Length)
+                            Assert.Contains(d.Seen, Function(s) s.Contains("exported successfully"))
+                        End Sub,
+               Function(frm)
+                   Dim dt = TryCast(frm, frmOVERVIEW_DTSEL)
+                   If dt Is Nothing Then Return AnswerFileDialog(frm, file)
+                   dt.btnSEL_ALL.PerformClick()
+                   dt.btnOK.PerformClick()
+                   Return True
+               End Function)
     End Sub
 End Class
