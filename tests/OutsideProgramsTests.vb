@@ -106,18 +106,13 @@ Public Class OutsideProgramsTests
                  sV.FILE_EVENTS.FILE_EVENT = eEVENT_TYPE.ADD
                  Using d As New DialogDriver(Function(frm)
                                                  Dim a = TryCast(frm, frmFILES_AE)
-                                                 If a Is Nothing Then
-                                                     ' Mono's own file dialog: the path typed in its name box, then Open.
-                                                     frm.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = src
-                                                     frm.Controls.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
-                                                 Else
-                                                     ' Posted, so the file dialog it opens is answered outside this handler.
-                                                     a.BeginInvoke(Sub()
-                                                                       a.btnOPEN.PerformClick()
-                                                                       name = a.txtNAME.Text
-                                                                       a.btnCANCEL.PerformClick()
-                                                                   End Sub)
-                                                 End If
+                                                 If a Is Nothing Then Return AnswerFileDialog(frm, src)
+                                                 ' Posted, so the file dialog it opens is answered outside this handler.
+                                                 a.BeginInvoke(Sub()
+                                                                   a.btnOPEN.PerformClick()
+                                                                   name = a.txtNAME.Text
+                                                                   a.btnCANCEL.PerformClick()
+                                                               End Sub)
                                                  Return True
                                              End Function)
                      Call New frmFILES_AE().ShowDialog()

@@ -59,6 +59,8 @@ Public Module TestSupport
         Assert.True(pAddDBVersion())
         sV.AUTHENTICATION.AUTH_CACHE = Nothing
         sV.CUR_GUID = Nothing
+        ' File dialogs open here, not in a crowded temporary folder that Mono lists too slowly.
+        Global.MedRec.My.MySettings.Default.LastOpenFilePath = folder
         Return sV.DATA.DBFULLPATH
     End Function
 
