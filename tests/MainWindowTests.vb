@@ -3,7 +3,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' The main window's topic, entry, overview and search jobs, on the program's own frmMAIN opened
-''' on a database made by modDB. Mouse actions go through the lists' own On... methods.
+''' on a database made by modDB. Mouse actions go through the lists' own On... methods, except
+''' where a fault under Mono only happens with real X input (Pointer).
 ''' </summary>
 Public Class MainWindowTests
     Private Shared P, C, PH, E As Guid
@@ -39,6 +40,44 @@ Public Class MainWindowTests
 
     Private Shared Sub Mouse(lst As ListView, item As ListViewItem, button As MouseButtons, clicks As Integer)
         Raise(lst, "OnMouseDown", New MouseEventArgs(button, clicks, item.Bounds.X + 2, item.Bounds.Y + 2, 0))
+    End Sub
+
+    ''' <summary>Opens the advanced overview and ticks filter node k of the person, which asks its dialog.</summary>
+    Private Shared Sub AdvancedFilter(f As frmMAIN, k As Integer)
+        f.tst_MAN_OVERVIEWS.PerformClick()
+        Raise(f.lnkADV, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lnkADV.Links(0), MouseButtons.Left))
+        f.trvOVERVIEW.Nodes(0).Nodes(k).Checked = True
+    End Sub
+
+    Private Shared Function GridRows(f As frmMAIN) As Integer
+        Return f.dgvOVERVIEW.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
+    End Function
+
+    ''' <summary>The points in time Weight and Pulse of the entry, for OnMain's prepare.</summary>
+    Private Shared Sub TwoPointsInTime()
+        For Each n As String In {"Weight", "Pulse"}
+            dbPIT_Create(New sPIT_TYPE With {.PERSON_GUID = P, .CONDITION_GUID = C, .ENTRY_GUID = E, .PIT_NAME = n, .PIT_UNIT = "kg", .PIT_COMMENTS = "", .PIT_ACTIVE = True}, True)
+        Next
+    End Sub
+
+    Private Shared Function RowText(lst As ListView, text As String) As ListViewItem
+        Return lst.Items.Cast(Of ListViewItem).First(Function(i) i.Text.StartsWith(text))
+    End Function
+
+    ''' <summary>
+    ''' Moves the real pointer of the test display to pt of ctl with xdotool, runs actions there, then
+    ''' lets the window work for a second. Used where a fault only happens with real X input.
+    ''' </summary>
+    Private Shared Sub Pointer(ctl As Control, pt As Point, actions As String)
+        pt = ctl.PointToScreen(pt)
+        Using p As Process = Process.Start("xdotool", "mousemove " & pt.X & " " & pt.Y & " " & actions)
+            p.WaitForExit()
+        End Using
+        Dim t As Date = Date.Now.AddSeconds(1)
+        Do While Date.Now < t
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
     End Sub
 
     <Fact>
@@ -216,10 +255,8 @@ Public Class MainWindowTests
     <Fact>
     Public Sub AdvancedOverview_OnlyThisDate_FindsEntriesWithATimeOfDay()
         OnMain(Nothing, Sub(f, d)
-                            f.tst_MAN_OVERVIEWS.PerformClick()
-                            Raise(f.lnkADV, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lnkADV.Links(0), MouseButtons.Left))
-                            f.trvOVERVIEW.Nodes(0).Nodes(3).Checked = True
-                            Assert.Equal(1, f.dgvOVERVIEW.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                            AdvancedFilter(f, 3)
+                            Assert.Equal(1, GridRows(f))
                         End Sub,
                Function(frm)
                    Dim dt = TryCast(frm, frmOVERVIEW_DTSEL)
@@ -238,7 +275,7 @@ Public Class MainWindowTests
                             Dim n As TreeNode = f.trvOVERVIEW_p2.Nodes(0)
                             Raise(f.trvOVERVIEW_p2, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
                             Assert.True(n.Checked)
-                            Assert.Equal(1, f.dgvOVERVIEW.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                            Assert.Equal(1, GridRows(f))
                         End Sub)
     End Sub
 
@@ -261,10 +298,8 @@ Public Class MainWindowTests
     <Fact>
     Public Sub AdvancedOverview_FilterWithNothingTicked_IsLeftOut()
         OnMain(Nothing, Sub(f, d)
-                            f.tst_MAN_OVERVIEWS.PerformClick()
-                            Raise(f.lnkADV, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lnkADV.Links(0), MouseButtons.Left))
-                            f.trvOVERVIEW.Nodes(0).Nodes(0).Checked = True
-                            Assert.Equal(1, f.dgvOVERVIEW.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                            AdvancedFilter(f, 0)
+                            Assert.Equal(1, GridRows(f))
                         End Sub,
                Function(frm)
                    Dim dt = TryCast(frm, frmOVERVIEW_DTSEL)
@@ -279,9 +314,7 @@ Public Class MainWindowTests
     Public Sub AdvancedOverview_ExportToCsv_WritesEveryRow()
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".csv")
         OnMain(Nothing, Sub(f, d)
-                            f.tst_MAN_OVERVIEWS.PerformClick()
-                            Raise(f.lnkADV, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lnkADV.Links(0), MouseButtons.Left))
-                            f.trvOVERVIEW.Nodes(0).Nodes(0).Checked = True
+                            AdvancedFilter(f, 0)
                             f.tst_OV_EXP.PerformClick()
                             Assert.Equal(2, IO.File.ReadAllLines(file).Length)
                             Assert.Contains(d.Seen, Function(s) s.Contains("exported successfully"))
@@ -293,5 +326,59 @@ Public Class MainWindowTests
                    dt.btnOK.PerformClick()
                    Return True
                End Function)
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickedRow_OpensItsEditorOnce_ThenAClickOnlySelects()
+        OnMain(AddressOf TwoPointsInTime,
+               Sub(f, d)
+                   Dim r As Rectangle = RowText(f.lstMAIN, "Weight").Bounds
+                   Pointer(f.lstMAIN, New Point(r.X + 4, r.Y + 4), "click --repeat 2 --delay 80 1")
+                   Pointer(f.lstMAIN, New Point(r.X + 4, r.Bottom + 4), "click 1")
+                   Assert.Equal({"Point in time: frmPIT_AE"}, d.Seen)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RightClickOnAnotherChild_DeletesThatOne()
+        OnMain(AddressOf TwoPointsInTime,
+               Sub(f, d)
+                   Topic(f, C).Selected = True
+                   Row(f.lstCOND_ITEMS, "ENTRY").Selected = True
+                   RowText(f.lstENTRYCHILDREN, "Weight").Selected = True
+                   Mouse(f.lstENTRYCHILDREN, RowText(f.lstENTRYCHILDREN, "Pulse"), MouseButtons.Right, 1)
+                   f.mnu_ENTRYCHILDREN.Close()
+                   d.Answer = DialogResult.No
+                   f.mnuCHILDREN_DEL.PerformClick()
+                   Assert.Contains(d.Seen, Function(s) s.Contains("'Pulse'"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TopicToolbar_ShowsOnceAtTheListsEdge_AndHidesAwayFromIt()
+        OnMain(Nothing, Sub(f, d)
+                            Dim lst As ListView = Topic(f, C).ListView
+                            Dim shown As Integer = 0
+                            Pointer(lst, New Point(100, 40), "")
+                            AddHandler f.tstCOND.VisibleChanged, Sub() shown += 1
+                            Pointer(lst, New Point(f.tstCOND.Width - 4, 40), "")
+                            Assert.True(f.tstCOND.Visible)
+                            Assert.Equal(1, shown)
+                            Pointer(f.tstCOND, New Point(f.tstCOND.Width + 80, 40), "")
+                            Assert.False(f.tstCOND.Visible)
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TopicRename_KeepsEscapeAndDeleteFromTheMainWindow()
+        OnMain(Nothing, Sub(f, d)
+                            Topic(f, C).Selected = True
+                            Topic(f, C).BeginEdit()
+                            d.Answer = DialogResult.No
+                            For Each k As Keys In {Keys.Escape, Keys.Delete}
+                                Raise(f, "OnKeyDown", New KeyEventArgs(k))
+                            Next
+                            Assert.Empty(d.Seen)
+                        End Sub)
     End Sub
 End Class
