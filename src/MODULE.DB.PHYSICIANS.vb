@@ -165,10 +165,10 @@ Module modDB_PHYSICIANS
     ''' differ.
     ''' </summary>
     Public Function dbPhysician_GetAllSpecsAC(ByVal PERSON_GUID As Guid) As AutoCompleteStringCollection
+        'VARS
+        Dim PCMD As New SqlCeCommand
+        Dim PREADER As SqlCeDataReader = Nothing
         Try
-            'VARS
-            Dim PCMD As New SqlCeCommand
-            Dim PREADER As SqlCeDataReader
             Dim PAUTOCOMPLETE As New AutoCompleteStringCollection
             With PCMD
                 .Connection = sV.DATA.DBCONN
@@ -188,6 +188,15 @@ Module modDB_PHYSICIANS
             PCMD = Nothing
             Return PAUTOCOMPLETE
         Catch EX As Exception
+            If PREADER IsNot Nothing Then
+                PREADER.Close()
+                PREADER.Dispose()
+                PREADER = Nothing
+            End If
+            If PCMD IsNot Nothing Then
+                PCMD.Dispose()
+                PCMD = Nothing
+            End If
             MessageBox.Show(EX.Message & ControlChars.NewLine & ControlChars.NewLine & "[" & EX.Source & "/" & EX.TargetSite.Name & "]", Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name & "." & Reflection.MethodBase.GetCurrentMethod().Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
@@ -198,10 +207,10 @@ Module modDB_PHYSICIANS
     ''' behaviour on encrypted bytes.
     ''' </summary>
     Public Function dbPhysician_GetAllMedInstsAC(ByVal PERSON_GUID As Guid) As AutoCompleteStringCollection
+        'VARS
+        Dim PCMD As New SqlCeCommand
+        Dim PREADER As SqlCeDataReader = Nothing
         Try
-            'VARS
-            Dim PCMD As New SqlCeCommand
-            Dim PREADER As SqlCeDataReader
             Dim PAUTOCOMPLETE As New AutoCompleteStringCollection
             With PCMD
                 .Connection = sV.DATA.DBCONN
@@ -221,6 +230,8 @@ Module modDB_PHYSICIANS
             PCMD = Nothing
             Return PAUTOCOMPLETE
         Catch EX As Exception
+            If PREADER IsNot Nothing Then PREADER.Close()
+            PCMD.Dispose()
             MessageBox.Show(EX.Message & ControlChars.NewLine & ControlChars.NewLine & "[" & EX.Source & "/" & EX.TargetSite.Name & "]", Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name & "." & Reflection.MethodBase.GetCurrentMethod().Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
