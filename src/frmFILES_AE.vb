@@ -29,8 +29,8 @@ Public Class frmFILES_AE
         If txtNAME.Text.Length = 0 Then
             If btnADDUPDATE.Enabled = True Then
                 btnADDUPDATE.Enabled = False
-                Exit Sub
             End If
+            Exit Sub
         Else
             If btnADDUPDATE.Enabled = False Then btnADDUPDATE.Enabled = True
         End If
