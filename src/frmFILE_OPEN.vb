@@ -62,6 +62,7 @@ Public Class frmFILE_OPEN
                         My.Computer.FileSystem.DeleteFile(strTMP_FILENAME, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently, FileIO.UICancelOption.DoNothing)
                     Else
                         blnCNCL = True
+                        blnFILESDEL = True
                         Me.Close()
                     End If
                 End If
@@ -69,6 +70,8 @@ Public Class frmFILE_OPEN
                     'make sure tmp file dosent exist
                     If System.IO.File.Exists(strTMP_FILENAME) Then
                         MessageBox.Show(pDisplayText("Unable to delete file.", 279), pDisplayText("Error", 20), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        blnCNCL = True
+                        blnFILESDEL = True
                         Me.Close()
                     Else
                         Dim bytFILEDATA() As Byte = dbFile_OpenBINDATA(sV.CUR_GUID.SELECTED_FILE_GUID)
@@ -84,16 +87,17 @@ Public Class frmFILE_OPEN
                         ShellOpen(strTMP_FILENAME)
                     End If
                 End If
-                ' True is also returned when the user declined or the old file stayed; Close has
+                ' False is returned when the user declined or the old file stayed; Close has
                 ' already been called in those cases.
-                Return True
+                Return Not blnCNCL
             Else
                 MessageBox.Show(pDisplayText("The filename is invalid or cannot contain any of the following characters: %", 555).Replace("%", "\ / : * ? """" < > |") & vbCrLf & vbCrLf & pDisplayText("Please change the filename and try again.", 556), pDisplayText("Error", 20), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & MethodBase.GetCurrentMethod().Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return False
+            pDELETE_TMPFILE()
+            Return System.IO.File.Exists(strTMP_FILENAME)
         End Try
 
     End Function
