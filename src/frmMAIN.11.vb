@@ -164,6 +164,10 @@ Partial Public Class frmMAIN
             End If
 
         Catch ex As Exception
+            If Not modVAR.sV.DATA.DB_DataSet Is Nothing Then
+                modVAR.sV.DATA.DB_DataSet.Close()
+                modVAR.sV.DATA.DB_DataSet = Nothing
+            End If
             ' The message title is the form name plus the method name, and the body adds the
             ' exception source and the failing method.
             MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -540,10 +544,11 @@ Partial Public Class frmMAIN
             datTABLE_ENC = Nothing
             If VIEW.Count > 0 Then
 
-                ' A single quote is doubled so it stays inside the RowFilter string literal. The
-                ' characters ; + % = and line breaks are removed before the text is placed between
-                ' the % wildcards.
+                ' A single quote is doubled so it stays inside the RowFilter string literal, and
+                ' * [ ] are put in brackets so LIKE takes them as text. The characters ; + % = and
+                ' line breaks are removed before the text is placed between the % wildcards.
                 textToSearch = textToSearch.Replace("'", "''")
+                textToSearch = System.Text.RegularExpressions.Regex.Replace(textToSearch, "[\[\]\*]", "[$0]")
                 textToSearch = textToSearch.Replace(";", "")
                 textToSearch = textToSearch.Replace("+", "")
                 textToSearch = textToSearch.Replace("%", "")
