@@ -426,6 +426,7 @@ Partial Public Class frmMAIN
 
                 Me.lstSEARCH.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
 
+                SEARCHFONT.Dispose()
                 SEARCHFONT = New Font("Microsoft Sans Serif", 10)
 
                 ' The measured widths replace the AutoResizeColumns result for column 0 always,
@@ -443,6 +444,7 @@ Partial Public Class frmMAIN
             Else
                 Me.lstSEARCH.Items.Clear()
             End If
+            SEARCHFONT.Dispose()
             SEARCHFONT = Nothing
 
             ' Pending messages are processed before the button is re-enabled. The button ends up
