@@ -9,6 +9,7 @@ Partial Public Class frmMAIN
     ''' returns False.
     ''' </summary>
     Private Function ExportToXML(ByVal strFILEPATH As String) As Boolean
+        Dim sw As IO.StreamWriter = Nothing
         Try
             'locate Excel App in the Registry
             Dim ExcelAppPath As String = _
@@ -20,7 +21,7 @@ Partial Public Class frmMAIN
                    "Path", _
                    "ERROR"), "ERROR").ToString
 
-            Dim sw As New IO.StreamWriter(strFILEPATH, False, System.Text.Encoding.UTF8)
+            sw = New IO.StreamWriter(strFILEPATH, False, System.Text.Encoding.UTF8)
             sw.WriteLine("<?xml version=""1.0"" encoding=""UTF8""?>")
             sw.WriteLine("<?mso-application progid=""Excel.Sheet""?>")
             sw.WriteLine("<Workbook xmlns=""urn:schemas-microsoft-com:office:spreadsheet""")
@@ -48,7 +49,7 @@ Partial Public Class frmMAIN
                 For k As Integer = 0 To dgvOVERVIEW.Columns.Count - 1
                     If dgvOVERVIEW.Columns(k).Visible = True Then
                         sw.WriteLine("   <Cell>")
-                        sw.WriteLine("    <Data ss:Type=""String"">" & modFUNC.CleanInvalidXmlChars(dgvOVERVIEW.Item(k, j).Value.ToString) & "</Data>")
+                        sw.WriteLine("    <Data ss:Type=""String"">" & modFUNC.CleanInvalidXmlChars(Convert.ToString(dgvOVERVIEW.Item(k, j).Value)) & "</Data>")
                         sw.WriteLine("   </Cell>")
                     End If
                 Next
@@ -80,6 +81,11 @@ Partial Public Class frmMAIN
                             MessageBoxButtons.OK,
                             MessageBoxIcon.Error)
             Return False
+        Finally
+            If sw IsNot Nothing Then
+                sw.Dispose()
+                sw = Nothing
+            End If
         End Try
     End Function
 
@@ -117,9 +123,9 @@ Partial Public Class frmMAIN
                     ' The current culture's list separator is used instead of a fixed comma, so
                     ' Excel on the same machine splits the fields correctly. For example, it is
                     ' "," under en-US and ";" under de-DE.
-                    textWriter.WriteLine(String.Join(Globalization.CultureInfo.CurrentCulture.TextInfo.ListSeparator, columnNames))
+                    textWriter.WriteLine(String.Join(Globalization.CultureInfo.CurrentCulture.TextInfo.ListSeparator, columnNames.Select(Function(s) pCSV_FIELD(s)).ToArray()))
                     For Each rowArray In rows
-                        textWriter.WriteLine(String.Join(Globalization.CultureInfo.CurrentCulture.TextInfo.ListSeparator, rowArray))
+                        textWriter.WriteLine(String.Join(Globalization.CultureInfo.CurrentCulture.TextInfo.ListSeparator, rowArray.Select(Function(s) pCSV_FIELD(s)).ToArray()))
                     Next
                 End Using
                 rows = Nothing
@@ -139,6 +145,15 @@ Partial Public Class frmMAIN
         dlgSAVE.Dispose()
         dlgSAVE = Nothing
     End Sub
+
+    Private Function pCSV_FIELD(ByVal strVALUE As String) As String
+        Dim strSEP As String = Globalization.CultureInfo.CurrentCulture.TextInfo.ListSeparator
+        If strVALUE Is Nothing Then Return String.Empty
+        If strVALUE.Contains(strSEP) OrElse strVALUE.Contains("""") OrElse strVALUE.Contains(vbCr) OrElse strVALUE.Contains(vbLf) Then
+            Return """" & strVALUE.Replace("""", """""") & """"
+        End If
+        Return strVALUE
+    End Function
 
     Private Sub tst_OV_CC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tst_OV_CC.Click
         Try
@@ -391,7 +406,9 @@ Partial Public Class frmMAIN
                 sV.CUR_GUID.SELECTED_ENTRY_GUID = dbFILEINFO.ENTRY_GUID
 
                 pENTRIES_LOAD_ITEM()
-                lblCOND.Text = lstCONDITIONS.Items(intENTRY).Text
+                If intENTRY <> -1 Then
+                    lblCOND.Text = lstCONDITIONS.Items(intENTRY).Text
+                End If
                 lblENTRY.Text = lstCOND_ITEMS.Items(intENTRYGROUP).Text
                 pSHOWPROFILE(ePANEL_PROFILE.READWRITE)
 
