@@ -102,7 +102,7 @@ Partial Public Class frmMAIN
                         dostep_Start = True
                     ElseIf IsDate(My.Settings.AutoUpdatePostponeFromDate) = False Then  'Invalid threshold
                         dostep_Start = True
-                    End If
+                    Else
                     tsPostpone = Convert.ToDateTime(My.Settings.AutoUpdatePostponeFromDate).Subtract(Convert.ToDateTime(datToday_str))
                     ' Either sign counts: postponed on the 1st and today the 8th gives -7 and
                     ' checks again, while today the 5th gives -4 and stays quiet.
@@ -111,6 +111,7 @@ Partial Public Class frmMAIN
                         dostep_Start = True
                     Else
                         dostep_Start = False
+                    End If
                     End If
                 End If
             Else                                                        'Threshold date not valid so run anyway
