@@ -53,7 +53,8 @@ Partial Public Class frmMAIN
                                 If imgICONS.Images.ContainsKey(sProgID) = True Then GoTo skip_addimg
                                 Dim aICON As System.Drawing.Icon = GetAssociatedIcon(sProgID)
                                 If aICON IsNot Nothing Then
-                                    imgICONS.Images.Add(sProgID, GetAssociatedIcon(sProgID))
+                                    imgICONS.Images.Add(sProgID, aICON)
+                                    aICON.Dispose()
                                     aICON = Nothing
                                 End If
 
@@ -210,7 +211,7 @@ skip_addimg:
                         If sV.DATA.DB_DataSet.Item("PIT_COMMENTS") IsNot DBNull.Value Then
                             If Decrypt(sV.DATA.DB_DataSet.Item("PIT_COMMENTS")) <> String.Empty Then
                                 LI(LI.GetUpperBound(0)).SubItems.Add("").Tag = "{N}"
-                                LI(LI.GetUpperBound(0)).SubItems.Add("").Text = "yo"
+                                LI(LI.GetUpperBound(0)).SubItems.Add("")
                                 LI(LI.GetUpperBound(0)).ToolTipText = Decrypt(sV.DATA.DB_DataSet.Item("PIT_COMMENTS"))
                             Else
                                 LI(LI.GetUpperBound(0)).SubItems.Add("").Tag = ""
