@@ -168,7 +168,7 @@ Partial Public Class frmMAIN
                 Next
 
                 'Set condition URI
-                lblCOND.Text = lstCONDITIONS.Items(I).Text
+                If I < lstCONDITIONS.Items.Count Then lblCOND.Text = lstCONDITIONS.Items(I).Text Else lblCOND.Text = ""
                 ' A new entry has no children yet, so the list is emptied and hidden until the
                 ' panel switches to update mode.
                 lstENTRYCHILDREN.Items.Clear()
@@ -384,7 +384,9 @@ Partial Public Class frmMAIN
 
             bmOLD.Dispose()
 
+            Dim imgPREV As Image = picBOX.Image
             picBOX.Image = bmNEW
+            If imgPREV IsNot Nothing Then imgPREV.Dispose()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message & ControlChars.NewLine & ControlChars.NewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]",
