@@ -110,8 +110,8 @@ Partial Public Class frmMAIN
                 lstENTRYCHILDREN.Width = spltMAIN.Panel2.Width - pnlINFO.Width - 35
                 lstENTRYCHILDREN.Height = spltMAIN.Panel2.Height - picLOGO.Height - 20
                 picLOGO.Top = spltMAIN.Panel2.Height - picLOGO.Height - 2
-                ' Places the logo 7 pixels past the panel's right edge.
-                picLOGO.Left = spltMAIN.Panel2.Width - picLOGO.Width + 7
+                ' Places the logo 7 pixels inside the panel's right edge.
+                picLOGO.Left = spltMAIN.Panel2.Width - picLOGO.Width - 7
             ElseIf sV.CUR_OTHER.SELECTED_ENTRY_PANEL = ePANEL_PROFILE.PREVIEWIMAGE Then
                 ' AutosizeImage is only called when an image is loaded.
                 If picIMAGE.Image IsNot Nothing Then
