@@ -21,10 +21,12 @@ Partial Public Class frmMAIN
                 Dim oReg As Microsoft.Win32.RegistryKey
                 oReg = My.Computer.Registry.ClassesRoot.CreateSubKey(".sdf")
                 oReg.SetValue("", "MedRecDB", Microsoft.Win32.RegistryValueKind.String)
+                oReg.Close()
                 regKEY = My.Computer.Registry.ClassesRoot.CreateSubKey("MedRecDB\Shell\Open\Command")
                 ' "%1" is quoted so a database path containing spaces reaches the program as one
                 ' argument.
-                regKEY.SetValue("", String.Format("{0} ""%1""", System.Windows.Forms.Application.ExecutablePath), RegistryValueKind.String)
+                regKEY.SetValue("", String.Format("""{0}"" ""%1""", System.Windows.Forms.Application.ExecutablePath), RegistryValueKind.String)
+                regKEY.Close()
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
