@@ -536,7 +536,8 @@ Public Class frmMEDICINE
         Else
 
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
-            Me.Dispose()
+            Me.Close()
+            Exit Sub
 
         End If
 
