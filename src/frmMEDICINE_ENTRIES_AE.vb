@@ -623,7 +623,8 @@ Public Class frmMEDICINE_ENTRIES_AE
     Else
       
       Me.DialogResult = DialogResult.Cancel
-      Call Me.Dispose()
+      Call Me.Close()
+      Exit Sub
       
     End If
     
@@ -771,6 +772,7 @@ Public Class frmMEDICINE_ENTRIES_AE
       
       Me.lblSELMED.Text = ""
       Me.lblSELCONC.Text = ""
+      Me.lblTYPE.Text = ""
       
     End If
     
