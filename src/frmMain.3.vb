@@ -56,6 +56,7 @@ Partial Public Class frmMAIN
                 End If
             End If
         Catch ex As Exception
+            bLOADING_RECS = False
             ' The message includes the exception source and failing method, and the caption names
             ' this form and method.
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -196,6 +197,10 @@ Partial Public Class frmMAIN
 
             Return False
         Catch ex As Exception
+            If Not sV.DATA.DB_DataSet Is Nothing Then
+                sV.DATA.DB_DataSet.Close()
+                sV.DATA.DB_DataSet = Nothing
+            End If
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
