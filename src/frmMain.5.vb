@@ -417,6 +417,7 @@ Partial Public Class frmMAIN
                 sLVITEM_OVERVIEW_APP_ITEM = Nothing
                 lstMAIN.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
 
+                fTEXT.Dispose()
                 fTEXT = New Font("Microsoft Sans Serif", 10)
                 mySIZE = TextRenderer.MeasureText(dAPP_DATE, fTEXT)
 
@@ -441,11 +442,17 @@ Partial Public Class frmMAIN
             End If
             ResumeLayout()
 
+            fTEXT.Dispose()
             fTEXT = Nothing
 
 
         Catch ex As Exception
             sTOPIC = Nothing
+            If fTEXT IsNot Nothing Then fTEXT.Dispose()
+            If sV.DATA.DB_DataSet IsNot Nothing Then
+                sV.DATA.DB_DataSet.Close()
+                sV.DATA.DB_DataSet = Nothing
+            End If
             ' This balances SuspendLayout in case the exception was raised after it.
             Me.ResumeLayout()
             MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
