@@ -106,7 +106,7 @@ Public Class frmOUTLOOK
         'only enable min. before entry date if appto entry date
         'is AFTER current time (otherwise do not allow)
         If Convert.ToDateTime(dtSTART.Value) > Date.Now Then
-            numMIN.Enabled = True
+            numMIN.Enabled = chkREM.Checked
         Else
             numMIN.Enabled = False
             chkREM.Checked = False
