@@ -73,6 +73,8 @@ Public Class frmOVERVIEW_DTSEL
                             ' the list has columns.
                             If sV.DATA.DB_DataSet("CONCENTRATION") IsNot DBNull.Value Then
                                 cLV.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("CONCENTRATION")))
+                            ElseIf sV.DATA.DB_DataSet("MEDTYPE") IsNot DBNull.Value Then
+                                cLV.SubItems.Add("")
                             End If
                             If sV.DATA.DB_DataSet("MEDTYPE") IsNot DBNull.Value Then
                                 cLV.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("MEDTYPE")))
@@ -97,6 +99,10 @@ Public Class frmOVERVIEW_DTSEL
         Catch ex As Exception
             ' The error is only shown and not rethrown, so Load goes on with whatever rows were
             ' loaded.
+            If sV.DATA.DB_DataSet IsNot Nothing Then
+                sV.DATA.DB_DataSet.Close()
+                sV.DATA.DB_DataSet = Nothing
+            End If
             MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
