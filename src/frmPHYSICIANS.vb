@@ -368,7 +368,8 @@ Public Class frmPHYSICIANS
     Else
       Me.DialogResult = DialogResult.Cancel
 
-      Me.Dispose()
+      Me.Close()
+      Return
     End If
 
     Me.Show()
