@@ -242,7 +242,7 @@ Public Class frmPIT_AE
                     End If
 
                     'THIRD WE CLOSE AND RELEASE THE DB DATASET
-                    sV.DATA.DB_DataSet.Close()
+                    If sV.DATA.DB_DataSet IsNot Nothing Then sV.DATA.DB_DataSet.Close()
                     sV.DATA.DB_DataSet = Nothing
 
                     'FOURTH REVERSE NOW THAT THE YEAR AND MONTHLIES ARE WELL ORDERED
@@ -271,6 +271,7 @@ Public Class frmPIT_AE
                     Next
                     arrYEAR_MONAVG = Nothing
 
+                    chartPIT.Series(txtNAME.Text).IsValueShownAsLabel = True
                     If chartPIT.Series(txtNAME.Text).Points.Count > 30 Then
                         chartPIT.Series(txtNAME.Text).IsValueShownAsLabel = False
                         chartPIT.ChartAreas("Default").AxisX.MajorGrid.Enabled = True
@@ -285,7 +286,6 @@ Public Class frmPIT_AE
                     chartPIT.Series(txtNAME.Text).XValueType = DataVisualization.Charting.ChartValueType.String
                     chartPIT.Series(txtNAME.Text).YValueType = DataVisualization.Charting.ChartValueType.Double
                     chartPIT.Series(txtNAME.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
-                    chartPIT.Series(txtNAME.Text).IsValueShownAsLabel = True
                     chartPIT.ChartAreas("Default").AxisX.IsMarginVisible = True
                     chartPIT.ChartAreas("Default").AxisY.IsStartedFromZero = False
                     chartPIT.Series(txtNAME.Text).MarkerStyle = DataVisualization.Charting.MarkerStyle.Circle
@@ -316,7 +316,7 @@ Public Class frmPIT_AE
                     End If
 
                     'THIRD WE CLOSE AND RELEASE THE DB DATASET!!!!!
-                    sV.DATA.DB_DataSet.Close()
+                    If sV.DATA.DB_DataSet IsNot Nothing Then sV.DATA.DB_DataSet.Close()
                     sV.DATA.DB_DataSet = Nothing
 
                     chartPIT.Series(txtNAME.Text).XValueType = DataVisualization.Charting.ChartValueType.DateTime
@@ -1096,7 +1096,8 @@ Public Class frmPIT_AE
                         Exit Sub
                     End If
 
-                    With New TextFieldParser(ofd.FileName)
+                    Using tfp As New TextFieldParser(ofd.FileName)
+                    With tfp
                         .TextFieldType = FieldType.Delimited
                         ' The delimiter is the culture's list separator. A file written on a
                         ' machine with another separator will not split into the two fields
@@ -1151,6 +1152,7 @@ Public Class frmPIT_AE
                         .Close()
                         .Dispose()
                     End With
+                    End Using
 
                     s_PIT = Nothing
                     s_PIT_ENTRY = Nothing
