@@ -131,7 +131,7 @@ Partial Public Class frmPIT_AE_EXT
 
             End If
 
-            oDATA.Dispose()
+            If oDATA IsNot Nothing Then oDATA.Dispose()
             oDATA = Nothing
 
         Catch ex As Exception
