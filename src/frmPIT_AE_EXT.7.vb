@@ -200,7 +200,9 @@ Partial Public Class frmPIT_AE_EXT
 	                If DataPoint.MarkerSize = 6 OrElse DataPoint.MarkerColor = Drawing.Color.Red Then
 	                Else
 	                    DataPoint.MarkerSize = 6
-                        DataPoint.Font = New Drawing.Font(DataPoint.Font.Name, DataPoint.Font.Size, Drawing.FontStyle.Regular)
+                        Dim oldFont As Drawing.Font = DataPoint.Font
+                        DataPoint.Font = New Drawing.Font(oldFont.Name, oldFont.Size, Drawing.FontStyle.Regular)
+                        If oldFont IsNot m_series.Font Then oldFont.Dispose()
 
                     End If
 	            Next
@@ -209,7 +211,9 @@ Partial Public Class frmPIT_AE_EXT
             If ht.ChartElementType = ChartElementType.DataPoint Then
                 Dim DPt As DataPoint = Me.chartPIT.Series(ht.Series.Name).Points(ht.PointIndex)
                 DPt.MarkerSize = 12
-                DPt.Font = New Drawing.Font(DPt.Font.Name, DPt.Font.Size, Drawing.FontStyle.Bold)
+                Dim oldDPtFont As Drawing.Font = DPt.Font
+                DPt.Font = New Drawing.Font(oldDPtFont.Name, oldDPtFont.Size, Drawing.FontStyle.Bold)
+                If oldDPtFont IsNot ht.Series.Font Then oldDPtFont.Dispose()
             End If
             ' X values are OLE Automation dates, so the pixel position is turned back into a date
             ' with FromOADate. A missing "Default" chart area throws here, and the Catch clears

@@ -206,7 +206,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         End Property
         Public Property Font As Font
             Get
-                Return If(mFont, DefaultFont)
+                Return If(mFont, If(TypeOf Host Is Series, DirectCast(Host, Series).Font, DefaultFont))
             End Get
             Set(value As Font)
                 mFont = value
@@ -241,6 +241,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property XValueType As ChartValueType
         Public Property YValueType As ChartValueType
         Public Property IsValueShownAsLabel As Boolean
+        Public Property Font As Font = DefaultFont
         Public Property Legend As String = ""
         Public Property IsVisibleInLegend As Boolean = True
         Public Property CustomProperties As String = ""
