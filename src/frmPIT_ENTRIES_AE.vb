@@ -91,6 +91,7 @@ Public Class frmPIT_ENTRIES_AE
             ' The parent supplies the person, condition and entry links, so the new reading is
             ' filed under the same record.
             cDB_PIT = dbPIT(sV.PIT_EVENTS.PIT_CUR_GUID)
+            If cDB_PIT.GUID = Nothing Then Me.Cursor = Windows.Forms.Cursors.Default : Me.btnADDANNEW.Enabled = True : Me.btnADDUPDATE.Enabled = True : Me.btnCANCEL.Enabled = True : MessageBox.Show(pDisplayText("Unable to save this input: failed to aquire the parent record.", 415), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation) : Exit Sub
             cDB_PIT_ENTRY.PERSON_GUID = cDB_PIT.PERSON_GUID
             cDB_PIT_ENTRY.CONDITION_GUID = cDB_PIT.CONDITION_GUID
             cDB_PIT_ENTRY.ENTRY_GUID = cDB_PIT.ENTRY_GUID
@@ -115,7 +116,7 @@ Public Class frmPIT_ENTRIES_AE
                 sV.PIT_ENTRIES_EVENTS.PIT_ENTRY_CUR_GUID = dbPIT_ENTRY_Create(cDB_PIT_ENTRY, True)
                 ' A GUID of Nothing means the create failed, and the typed value is left in place
                 ' for another try.
-                If sV.PIT_ENTRIES_EVENTS.PIT_ENTRY_CUR_GUID = Nothing Then MessageBox.Show(pDisplayText("Create new record failed.", 331) & vbCrLf & vbCrLf & pDisplayText("Please adapt record and try again.", 332), pDisplayText("Error", 20), MessageBoxButtons.OK, MessageBoxIcon.Error) : cDB_PIT_ENTRY = Nothing : cNFI = Nothing : Exit Sub
+                If sV.PIT_ENTRIES_EVENTS.PIT_ENTRY_CUR_GUID = Nothing Then Me.Cursor = Windows.Forms.Cursors.Default : Me.btnADDANNEW.Enabled = True : Me.btnADDUPDATE.Enabled = True : Me.btnCANCEL.Enabled = True : MessageBox.Show(pDisplayText("Create new record failed.", 331) & vbCrLf & vbCrLf & pDisplayText("Please adapt record and try again.", 332), pDisplayText("Error", 20), MessageBoxButtons.OK, MessageBoxIcon.Error) : cDB_PIT_ENTRY = Nothing : cNFI = Nothing : Exit Sub
             End If
             cDB_PIT_ENTRY = Nothing
             cNFI = Nothing
