@@ -124,11 +124,17 @@ Public Class frmPRINT
     Private Sub frmPRINT_FormClosing(ByVal sender As Object, _
     ByVal e As System.Windows.Forms.FormClosingEventArgs) _
     Handles MyBase.FormClosing
+        If fmt IsNot Nothing Then fmt.Dispose()
         fmt = Nothing
+        If SubTitleFont IsNot Nothing Then SubTitleFont.Dispose()
         SubTitleFont = Nothing
+        If RegularBold IsNot Nothing Then RegularBold.Dispose()
         RegularBold = Nothing
+        If RegularNonBold IsNot Nothing Then RegularNonBold.Dispose()
         RegularNonBold = Nothing
+        If RegularNonBoldItalic IsNot Nothing Then RegularNonBoldItalic.Dispose()
         RegularNonBoldItalic = Nothing
+        If SmallCredits IsNot Nothing Then SmallCredits.Dispose()
         SmallCredits = Nothing
         sizeOfRegularNonBold = Nothing
         sizeOfRegularNonBoldItalic = Nothing
@@ -617,7 +623,7 @@ Public Class frmPRINT
                                     Y = Y + RegularBold.Height
                                     e.Graphics.DrawString(modFUNC.pDisplayText("Medicine", 6) & ":", RegularBold, Brushes.Black, X1, Y) ' Y Incremented in this sub
                                     Y = Y + RegularBold.Height + 5
-                                    Dim r2 As Drawing.RectangleF = New Drawing.RectangleF(X1, Y, PrtDOC.DefaultPageSettings.PaperSize.Width - PrtDOC.DefaultPageSettings.Margins.Left - PrtDOC.DefaultPageSettings.Margins.Right, lines * sizeOfRegularNonBold.Height)
+                                    Dim r2 As Drawing.RectangleF = New Drawing.RectangleF(X1, Y, pageWidth, lines * sizeOfRegularNonBold.Height)
                                     e.Graphics.DrawString(StrInterim, RegularNonBold, Brushes.Black, r2, fmt)
                                     Y = Y + (lines * RegularNonBold.Height)
                                     r2 = Nothing
@@ -1063,7 +1069,7 @@ topic_history_continued:
                         Dim linePEN As New Drawing.Pen(Drawing.Color.Black, 1)
                         ' The divider is drawn 14 units above the new Y, inside the 15-unit gap
                         ' just below the subheader.
-                        e.Graphics.DrawLine(linePEN, X1, Y - 14, pageWidth, Y - 14)
+                        e.Graphics.DrawLine(linePEN, X1, Y - 14, X1 + pageWidth, Y - 14)
                         linePEN.Dispose()
                         linePEN = Nothing
                         sPRINT.TOPIC_HISTORY_EVENTS.SUBHEADER_DRAWED = True
@@ -1261,7 +1267,7 @@ physician_history_continued:
                             'Recalculate Y
                             Y = Y + (lines * RegularBold.Height) + 15
                             Dim linePEN As New Drawing.Pen(Drawing.Color.Black, 1)
-                            e.Graphics.DrawLine(linePEN, X1, Y - 14, pageWidth, Y - 14)
+                            e.Graphics.DrawLine(linePEN, X1, Y - 14, X1 + pageWidth, Y - 14)
                             linePEN.Dispose()
                             linePEN = Nothing
                             sPRINT.PHYSICIAN_HISTORY_EVENTS.SUBHEADER_DRAWED = True
