@@ -102,9 +102,9 @@ Module modDB
                         pDisplayText("MedRec was unable to determine the DB version of the file.", 245),
                         pDisplayText("Error", 20),
                         MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        ' The connection is closed but not set to Nothing. The check near the end
-                        ' of this method then sees it is not open and skips the encrypted-file
-                        ' setup, and pCloseDB treats it as already closed.
+                        ' The connection is closed but not set to Nothing. If the file was
+                        ' decrypted on the way in, the check near the end of this method encrypts
+                        ' it again at once; otherwise pCloseDB treats it as already closed.
                         sV.DATA.DBCONN.Close()
 
                     Case sV.DATA.DB_REQUIRED_VERSION
@@ -192,11 +192,12 @@ Module modDB
                 End If
             End If
 
-            ' Runs only when a file ended up open and the setting marks it encrypted. The path and
-            ' password stored here are what pCloseDB and pAx_ENCRYPTDB use to encrypt the file
-            ' again on close.
+            ' Runs when the setting marks the file encrypted and a file ended up open, or the
+            ' decrypted file was opened and then closed again. The path and password stored here
+            ' are what pCloseDB and pAx_ENCRYPTDB use to encrypt the file again.
             If Not sV.DATA.DBCONN Is Nothing AndAlso
-                sV.DATA.DBCONN.State = ConnectionState.Open AndAlso
+                (sV.DATA.DBCONN.State = ConnectionState.Open OrElse
+                 (encryptedFileIsDecrypted AndAlso sV.DATA.DBFULLPATH = My.Settings.CurrentDBFullPath)) AndAlso
                 My.Settings.CurrentDBIsEncrypted Then
 
                 'Setup encrypted DB
@@ -213,6 +214,24 @@ Module modDB
                     ' Clears the plain password taken at the decrypt prompt now that the encrypted
                     ' form is stored.
                     sV.AUTHENTICATION.DB_AUTH.TOOPEN_PWD = String.Empty
+
+                    ' The decrypted file was closed again above, so encrypt it now.
+                    If sV.DATA.DBCONN.State <> ConnectionState.Open Then
+                        sV.DATA.DBCONN.Dispose()
+                        sV.DATA.DBCONN = Nothing
+                        GC.Collect()
+                        Application.DoEvents()
+                        If pAx_ENCRYPTDB() Then
+                            sV.AUTHENTICATION.DB_AUTH.OPENDB_ENCRYPTED = False
+                            sV.AUTHENTICATION.DB_AUTH.OPENDB_EPWD = Nothing
+                        Else
+                            MessageBox.Show(
+                            pDisplayText("Automatic database encryption failed. Please manually encrypt the database file to restore security!", 254),
+                            pDisplayText("Attention", 110) &
+                            " - " & pDisplayText("Security risk", 468),
+                            MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        End If
+                    End If
                 End If
             End If
 
