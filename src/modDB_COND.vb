@@ -134,6 +134,7 @@ Module modDB_COND
                 Else
                     ' When the caller supplies the GUID, it must not be empty.
                     If sTOPIC_REC.GUID = Nothing Then Throw New Exception("GUID parameter is empty or invalid.")
+                    cGUID = sTOPIC_REC.GUID
                     .Parameters.Add("@cGUID", SqlDbType.UniqueIdentifier).Value = sTOPIC_REC.GUID
                 End If
                 .Parameters.Add("@pGUID", SqlDbType.UniqueIdentifier).Value = sTOPIC_REC.PERSON_GUID
@@ -160,14 +161,17 @@ Module modDB_COND
     End Function
 
     Public Function dbCondition_Delete(ByVal cGUID As Guid) As Integer
+        Dim CMD As New SqlServerCe.SqlCeCommand
+        Dim TRX As SqlServerCe.SqlCeTransaction = Nothing
         Try
-            Dim CMD As New SqlServerCe.SqlCeCommand
             Dim rFILES_DEL As Integer = -1
             Dim ak As Integer
             With CMD
                 .Connection = sV.DATA.DBCONN
                 .Parameters.Clear()
                 .Parameters.Add("@cGUID", SqlDbType.UniqueIdentifier).Value = cGUID
+                TRX = .Connection.BeginTransaction()
+                .Transaction = TRX
                 ' Rows that refer to the condition are removed before the condition itself, so
                 ' none are left pointing to a missing condition.
                 .CommandText = "DELETE FROM FILES WHERE CONDITION_GUID=@cGUID"
@@ -186,6 +190,7 @@ Module modDB_COND
                 .ExecuteNonQuery()
                 .CommandText = "DELETE FROM CONDITIONS WHERE GUID=@cGUID"
                 ak = .ExecuteNonQuery
+                TRX.Commit() : TRX = Nothing
                 .Dispose()
             End With
             CMD = Nothing
@@ -196,6 +201,8 @@ Module modDB_COND
             ' an error occurred.
             Return (ak)
         Catch ex As Exception
+            If TRX IsNot Nothing Then TRX.Rollback() : TRX = Nothing
+            If CMD IsNot Nothing Then CMD.Dispose() : CMD = Nothing
             MessageBox.Show(ex.Message & ControlChars.CrLf & ControlChars.CrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return (0)
         End Try

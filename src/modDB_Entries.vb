@@ -293,6 +293,7 @@ Module modDB_Entries
                     If sENTRY_REC.GUID = Guid.Empty Then
                         Throw New Exception("GUID parameter is empty or invalid.")
                     End If
+                    nEntryGUID = sENTRY_REC.GUID
                     .Parameters.Add("@eGUID", SqlDbType.UniqueIdentifier).Value = sENTRY_REC.GUID
                 End If
                 .Parameters.Add("@pGUID", SqlDbType.UniqueIdentifier).Value = sENTRY_REC.PERSON_GUID
@@ -325,6 +326,7 @@ Module modDB_Entries
         End Try
     End Function
     Function dbEntry_Delete(ByVal eGUID As Guid) As Integer
+        Dim TRX As SqlCeTransaction = Nothing
         Try
             Dim SQLCmd As New SqlCeCommand
             Dim SPACERES As Integer = -1
@@ -333,9 +335,10 @@ Module modDB_Entries
                 .Connection = sV.DATA.DBCONN
                 .Parameters.Clear()
                 .Parameters.Add("@eGUID", SqlDbType.UniqueIdentifier).Value = eGUID
-                ' Dependent rows are removed before the entry itself. There is no transaction, so
-                ' an error partway leaves the earlier deletes in place and the entry still
-                ' present.
+                TRX = .Connection.BeginTransaction()
+                .Transaction = TRX
+                ' Dependent rows are removed before the entry itself, in one transaction, so an
+                ' error partway rolls the earlier deletes back.
                 .CommandText = "DELETE FROM MEDICINE_ENTRIES WHERE ENTRY_GUID=@eGUID"
                 .ExecuteNonQuery()
                 .CommandText = "DELETE FROM PIT WHERE ENTRY_GUID=@eGUID"
@@ -353,12 +356,14 @@ Module modDB_Entries
                 .CommandText = "DELETE FROM ENTRIES WHERE GUID=@eGUID"
                 DELETERES = .ExecuteNonQuery()
             End With
+            TRX.Commit() : TRX = Nothing
             SQLCmd.Dispose()
             SQLCmd = Nothing
             ' Space is released only when at least one file row was deleted.
             If SPACERES > 0 Then pReleaseUnusedSpace()
             Return DELETERES
         Catch ex As Exception
+            If TRX IsNot Nothing Then TRX.Rollback()
             MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", _
                 MethodBase.GetCurrentMethod.DeclaringType.Name & "." & MethodBase.GetCurrentMethod.Name, _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)

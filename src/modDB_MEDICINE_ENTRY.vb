@@ -482,6 +482,7 @@ Module modDB_MEDICINE_ENTRY
                 If pCREATE_NEW_GUID = True Then
                     .Parameters.Add("@meGUID", SqlDbType.UniqueIdentifier).Value = newGUID
                 Else
+                    newGUID = sMEDICINEENTRY_REC.GUID
                     .Parameters.Add("@meGUID", SqlDbType.UniqueIdentifier).Value = sMEDICINEENTRY_REC.GUID
                 End If
                 .Parameters.Add("@medGUID", SqlDbType.UniqueIdentifier).Value = sMEDICINEENTRY_REC.MEDICINE_GUID

@@ -256,12 +256,15 @@ Public Function dbPerson_Delete(ByVal pGUID As Guid) As Integer
 Dim sqlcmd As New SqlCeCommand
 Dim iRes_DEL As Integer
 Dim iResult As Integer = -1
+Dim TRX As SqlCeTransaction = Nothing
 
     Try
         With sqlcmd
             .Parameters.Clear()
             .Parameters.Add("@GUID", SqlDbType.UniqueIdentifier).Value = pGUID
             .Connection = sV.DATA.DBCONN
+            TRX = .Connection.BeginTransaction()
+            .Transaction = TRX
             ' Only the FILES count is kept, because only removed files decide whether the database
             ' is compacted afterwards.
             .CommandText = "DELETE FROM FILES WHERE PERSON_GUID=@GUID"
@@ -296,6 +299,7 @@ Dim iResult As Integer = -1
             ' The person row goes last, after all rows that refer to it through PERSON_GUID.
             .CommandText = "DELETE FROM PERSONS WHERE GUID=@GUID"
             iRes_DEL = (.ExecuteNonQuery())
+            TRX.Commit() : TRX = Nothing
             .Dispose()
         End With
         sqlcmd = Nothing
@@ -304,10 +308,11 @@ Dim iResult As Integer = -1
         If (iResult > 0) Then
             pReleaseUnusedSpace()
         End If
-        ' Returns 1 when the person existed, 0 for an unknown GUID or an error, even if child rows
-        ' were already deleted.
+        ' Returns 1 when the person existed, 0 for an unknown GUID or an error. On an error the
+        ' deletes are rolled back.
         Return iRes_DEL
     Catch ex As Exception
+        If TRX IsNot Nothing Then TRX.Rollback()
         MessageBox.Show(ex.Message & ControlChars.NewLine & ControlChars.NewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]",
                            System.Reflection.MethodInfo.GetCurrentMethod().DeclaringType.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name,
                            MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -44,8 +44,28 @@ Namespace System.Data.SqlServerCe
             Conn.Close()
         End Sub
 
+        Public Function BeginTransaction() As SqlCeTransaction
+            Return New SqlCeTransaction(Conn.BeginTransaction())
+        End Function
+
         Public Sub Dispose() Implements IDisposable.Dispose
             Conn.Dispose()
+        End Sub
+    End Class
+
+    Public Class SqlCeTransaction
+        Friend ReadOnly Tx As SqliteTransaction
+
+        Friend Sub New(transaction As SqliteTransaction)
+            Tx = transaction
+        End Sub
+
+        Public Sub Commit()
+            Tx.Commit()
+        End Sub
+
+        Public Sub Rollback()
+            Tx.Rollback()
         End Sub
     End Class
 
@@ -98,11 +118,13 @@ Namespace System.Data.SqlServerCe
 
         Public Property Connection As SqlCeConnection
         Public Property CommandText As String
+        Public Property Transaction As SqlCeTransaction
         Public ReadOnly Property Parameters As New SqlCeParameterCollection
 
         ' A new SQLite command per call, so readers of earlier calls outlive this object.
         Private Function Build() As SqliteCommand
             Dim c As New SqliteCommand(CommandText, Connection.Conn)
+            If Transaction IsNot Nothing Then c.Transaction = Transaction.Tx
             For Each p In Parameters
                 c.Parameters.Add(p.ToSqlite())
             Next
