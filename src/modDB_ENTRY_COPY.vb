@@ -229,7 +229,7 @@ Module modDB_ENTRY_COPY
     ''' failure at either level.
     ''' </summary>
     Private Function pCOPY_CHILDREN_PIT(ByVal OLD_ENTRY_GUID As System.Guid, ByVal NEW_ENTRY_GUID As System.Guid, ByVal NEW_COND_GUID As System.Guid) As Boolean
-        Dim strDataSet As System.Data.SqlServerCe.SqlCeDataReader
+        Dim strDataSet As System.Data.SqlServerCe.SqlCeDataReader = Nothing
         Dim _P_GUID As System.Guid
         Dim _PIT As sPIT_TYPE = Nothing
         Dim _PIT_GUID As System.Guid
@@ -272,6 +272,7 @@ Module modDB_ENTRY_COPY
             If _CHILDBREAK Then Return False
             Return True
         Catch ex As Exception
+            If IsNothing(strDataSet) = False Then strDataSet.Close()
             'return error condition
             Return False
         End Try
