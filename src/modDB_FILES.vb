@@ -136,7 +136,7 @@ Module modDB_FILES
 #Region "DB_FILES - File Record CREATE"
     '' Create Entry
     Public Function dbFile_Create(ByVal sFILE_REC As sFILE_TYPE) As Guid
-        ' The command is created outside the Try, and the Catch does not dispose it when an error
+        ' The command is created outside the Try, and the Catch disposes it when an error
         ' occurs.
         Dim _CMD As SqlCeCommand = New SqlCeCommand
         Dim iROWS As Integer
@@ -198,6 +198,7 @@ Module modDB_FILES
                                 "." & System.Reflection.MethodBase.GetCurrentMethod().Name, _
                                 MessageBoxButtons.OK, _
                                 MessageBoxIcon.Error)
+            If _CMD IsNot Nothing Then _CMD.Dispose()
             Return Guid.Empty
         End Try
     End Function
