@@ -335,9 +335,9 @@ Module modDB_MEDICINE
           .CommandText = "DELETE FROM MEDICINE WHERE GUID=@mGUID"
           db_count = .ExecuteNonQuery
         End With
-        db_command.Dispose()
-        db_command = Nothing
       End If
+      db_command.Dispose()
+      db_command = Nothing
 
       ' A No answer returns 0, the same as an error, so 0 alone does not tell the caller which one
       ' happened.
