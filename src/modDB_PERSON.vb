@@ -54,6 +54,9 @@ Dim strAdvView_Cols As String
         sV.PERSONS = lstPerson
         lstPerson = Nothing
     Catch ex As Exception
+        If sV.DATA.DB_DataSet IsNot Nothing Then
+            sV.DATA.DB_DataSet.Close()
+        End If
         MessageBox.Show(ex.Message & ControlChars.NewLine & ControlChars.NewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]",
                         System.Reflection.MethodInfo.GetCurrentMethod().DeclaringType.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name,
                         MessageBoxButtons.OK, MessageBoxIcon.Error)
