@@ -73,6 +73,7 @@ Module modDB_PIT
 
     Public Sub dbPIT_GetAll(ByVal ENTRY_GUID As System.Guid)
         Try
+            sV.DATA.DB_DataSet = Nothing
             Dim cmd As New SqlCeCommand
             With cmd
                 .Connection = sV.DATA.DBCONN
@@ -95,6 +96,7 @@ Module modDB_PIT
 
     Public Sub dbPIT_GetAllByPerson(ByVal PERSON_GUID As System.Guid)
         Try
+            sV.DATA.DB_DataSet = Nothing
             Dim cmd As New SqlCeCommand
             With cmd
                 .Connection = sV.DATA.DBCONN
@@ -116,6 +118,7 @@ Module modDB_PIT
 
     Public Sub dbPIT_GetAllActiveByPerson(ByVal PERSON_GUID As System.Guid)
         Try
+            sV.DATA.DB_DataSet = Nothing
             Dim cmd As New SqlCeCommand
             With cmd
                 .Connection = sV.DATA.DBCONN
@@ -139,6 +142,7 @@ Module modDB_PIT
 
     Public Sub dbFile_GetAllPITSFullInfoByPerson(ByVal PERSON_GUID As System.Guid)
         Try
+            sV.DATA.DB_DataSet = Nothing
             Dim cmd As New SqlCeCommand
             With cmd
                 .Connection = sV.DATA.DBCONN
@@ -269,17 +273,20 @@ Module modDB_PIT
     ''' </summary>
     Public Function dbPIT_Delete(ByVal GUID As System.Guid) As Integer
         Dim rowsAffectedCount As Integer
+        Dim cmd As New SqlCeCommand
+        Dim tx As SqlCeTransaction = Nothing
         Try
-            Dim cmd As New SqlCeCommand
+            tx = sV.DATA.DBCONN.BeginTransaction()
             With cmd
                 .Connection = sV.DATA.DBCONN
+                .Transaction = tx
                 .Parameters.Clear()
                 .Parameters.Add("@GUID", SqlDbType.UniqueIdentifier).Value = GUID
                 ' Rows that reference the item are deleted before the item itself. That covers its
                 ' entries, its presets, and presets that name it as child.
                 .CommandText = "DELETE FROM PIT_ENTRIES WHERE PIT_GUID=@GUID"
-                ' These four deletes run without a transaction. If a later one fails, the earlier
-                ' ones stay done.
+                ' These four deletes run in one transaction. If a later one fails, the earlier
+                ' ones are rolled back.
                 .ExecuteNonQuery()
                 .CommandText = "DELETE FROM PIT_ENTRIES_PRESETS WHERE PIT_GUID=@GUID"
                 .ExecuteNonQuery()
@@ -288,10 +295,14 @@ Module modDB_PIT
                 .CommandText = "DELETE FROM PIT WHERE GUID=@GUID"
                 rowsAffectedCount = .ExecuteNonQuery()
             End With
+            tx.Commit()
+            tx = Nothing
             cmd.Dispose()
             cmd = Nothing
             Return rowsAffectedCount
         Catch ex As System.Exception
+            If tx IsNot Nothing Then tx.Rollback()
+            If cmd IsNot Nothing Then cmd.Dispose()
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", _
                             System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, _
                             MessageBoxButtons.OK, _
