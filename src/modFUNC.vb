@@ -136,7 +136,7 @@ Module modFUNC
                     Loop
                 End If
             Else
-                strStartPath = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+                strRetValFolder = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
             End If
         End If
 
@@ -255,6 +255,9 @@ Module modFUNC
             End If
         Catch
             Return Nothing
+        Finally
+            If kHKey IsNot Nothing Then kHKey.Close()
+            If KApp IsNot Nothing Then KApp.Close()
         End Try
     End Function
 
