@@ -62,7 +62,7 @@ Public Class frmFILES_AE
         btnCANCEL.Text = pDisplayText(btnCANCEL.Text, 97)
         btnBATCH.Text = pDisplayText(btnBATCH.Text, 530)
 
-        ' Loading is gated on pAuthenticate. If it fails, the form reports Cancel and is disposed
+        ' Loading is gated on pAuthenticate. If it fails, the form reports Cancel and is closed
         ' while still loading.
         If pAuthenticate(sV.CUR_GUID.SELECTED_PERSON_GUID, Me) = True Then
             If sV.FILE_EVENTS.FILE_EVENT = eEVENT_TYPE.ADD Then
@@ -101,7 +101,7 @@ Public Class frmFILES_AE
         Else
             sREC = Nothing
             DialogResult = Windows.Forms.DialogResult.Cancel
-            Dispose()
+            Close()
         End If
 
         sREC = Nothing

@@ -200,7 +200,7 @@ Public Class frmMEDICINE_AE
     Else
       MEDICINE = Nothing
       Me.DialogResult = DialogResult.Cancel
-      Me.Dispose()
+      Me.Close()
     End If
 
     MEDICINE = Nothing

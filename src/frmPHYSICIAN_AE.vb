@@ -244,7 +244,7 @@ Public Class frmPHYSICIAN_AE
         Else
             tPHYSICIAN = Nothing
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
-            Me.Dispose()
+            Me.Close()
         End If
 
         tPHYSICIAN = Nothing

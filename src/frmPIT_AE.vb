@@ -437,7 +437,7 @@ Public Class frmPIT_AE
         Else
             s_PIT = Nothing
             DialogResult = DialogResult.Cancel
-            Dispose()
+            Close()
         End If
         s_PIT = Nothing
     End Sub

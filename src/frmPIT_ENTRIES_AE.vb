@@ -31,7 +31,7 @@ Public Class frmPIT_ENTRIES_AE
         Me.chkRDT.Text = pDisplayText(Me.chkRDT.Text, 408)
         Me.btnCANCEL.Text = pDisplayText(Me.btnCANCEL.Text, 97)
         Me.btnADDANNEW.Text = pDisplayText(Me.btnADDANNEW.Text, 409)
-        ' If authentication fails, the form disposes itself during Load with a Cancel result.
+        ' If authentication fails, the form closes itself during Load with a Cancel result.
         If pAuthenticate(sV.CUR_GUID.SELECTED_PERSON_GUID, Me) = True Then
             Me.lblUNIT.Text = sV.PIT_ENTRIES_EVENTS.PIT_UNIT
             sV.PIT_ENTRIES_EVENTS.PIT_ENTRY_NEWVALUE_WASCREATED = False
@@ -62,7 +62,7 @@ Public Class frmPIT_ENTRIES_AE
             pUPDATE_CONTROLS()
         Else
             cDB_PIT_ENTRY = Nothing
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel : Me.Dispose()
+            Me.DialogResult = Windows.Forms.DialogResult.Cancel : Me.Close()
         End If
         cDB_PIT_ENTRY = Nothing
     End Sub

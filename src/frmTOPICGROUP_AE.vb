@@ -43,7 +43,7 @@ Public Class frmTOPICGROUP_AE
         Else
             typTG = Nothing
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
-            Me.Dispose()
+            Me.Close()
         End If
         typTG = Nothing
 
