@@ -7,9 +7,13 @@ Public Class AxCryptTests
     End Function
 
     ''' <summary>A database holding Ann, closed by pCloseDB as an encrypted one. Returns the .axx path.</summary>
-    Private Shared Function EncryptedDatabase(pwd As String) As String
+    Private Shared Function EncryptedDatabase(pwd As String, Optional version As Integer = 1) As String
         Dim db As String = NewDatabase()
         NewPerson("Ann")
+        Using cmd As New Data.SqlServerCe.SqlCeCommand With {.Connection = sV.DATA.DBCONN, .CommandText = "UPDATE MEDRECDB SET DBVERSION=@v"}
+            cmd.Parameters.Add("@v", Data.SqlDbType.Int).Value = version
+            cmd.ExecuteNonQuery()
+        End Using
         Global.MedRec.My.Settings.AxCryptEXECustomPath = StandIn()
         sV.AUTHENTICATION.DB_AUTH.OPENDB_PATH = db
         sV.AUTHENTICATION.DB_AUTH.OPENDB_ENCRYPTED = True
@@ -48,6 +52,24 @@ Public Class AxCryptTests
                  Assert.True(sV.AUTHENTICATION.DB_AUTH.OPENDB_ENCRYPTED)
                  ' Later tests must not encrypt on close.
                  sV.AUTHENTICATION.DB_AUTH.OPENDB_ENCRYPTED = False
+                 Global.MedRec.My.Settings.CurrentDBIsEncrypted = False
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EncryptedOfAnotherVersion_NotOpened_IsEncryptedAgainAtOnce()
+        OnUI(Sub()
+                 Dim axx As String = EncryptedDatabase("pw", 2)
+                 Dim db As String = axx.Substring(0, axx.Length - 8) & ".sdf"
+                 Global.MedRec.My.Settings.CurrentDBFullPath = db
+                 Global.MedRec.My.Settings.CurrentDBIsEncrypted = True
+                 Using d = Typing("pw")
+                     d.Answer = DialogResult.No
+                     pInitializeDB()
+                     Assert.Contains(d.Seen, Function(s) s.Contains("Found database version: 2"))
+                 End Using
+                 Assert.True(File.Exists(axx))
+                 Assert.False(File.Exists(db))
                  Global.MedRec.My.Settings.CurrentDBIsEncrypted = False
              End Sub)
     End Sub

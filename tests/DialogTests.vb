@@ -198,6 +198,21 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub Dialogs_OfAGuardedPerson_CloseQuietlyOnACancelledPassword()
+        OnUI(Sub()
+                 NewDatabase()
+                 sV.CUR_GUID.SELECTED_PERSON_GUID = dbPerson_Create("Ann", "right", "")
+                 sV.AUTHENTICATION.AUTH_CACHE = Nothing
+                 For Each f As Form In {New frmPHYSICIANS(), New frmMEDICINE(), New frmMEDICINE_AE(), New frmPHYSICIAN_AE(), New frmPIT_AE(), New frmPIT_ENTRIES_AE(), New frmTOPICGROUP_AE(), New frmFILES_AE()}
+                     Using d As New DialogDriver()
+                         Assert.Equal(DialogResult.Cancel, f.ShowDialog())
+                         Assert.Single(d.Seen)
+                     End Using
+                 Next
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CancelledDatabasePasswordPrompt_DoesNotLetAnyPasswordIn()
         OnUI(Sub()
                  NewDatabase()

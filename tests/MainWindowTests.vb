@@ -222,6 +222,22 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub Search_ForTextWithBracketsOrAnAsterisk_FindsIt()
+        OnMain(Sub()
+                   Dim r As sENTRY_TYPE = dbEntry(E)
+                   r.TITLE = "Visit [left] *"
+                   dbEntry(E) = r
+               End Sub,
+               Sub(f, d)
+                   f.tst_MAN_SEARCH.PerformClick()
+                   f.txtSEARCH.Text = "[left] *"
+                   f.btnSEARCH.PerformClick()
+                   Assert.Equal(ePANEL_PROFILE.SEARCH, sV.CUR_OTHER.SELECTED_ENTRY_PANEL)
+                   Row(f.lstSEARCH, "TOPIC")
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SearchResult_DoubleClicked_OpensTheEntry_AlsoWhenItIsSelected()
         OnMain(Nothing, Sub(f, d)
                             Topic(f, C).Selected = True
@@ -311,14 +327,20 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub AdvancedOverview_ExportToCsv_WritesEveryRow()
+    Public Sub AdvancedOverview_ExportToCsv_WritesEveryRow_QuotingASeparator()
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".csv")
-        OnMain(Nothing, Sub(f, d)
-                            AdvancedFilter(f, 0)
-                            f.tst_OV_EXP.PerformClick()
-                            Assert.Equal(2, IO.File.ReadAllLines(file).Length)
-                            Assert.Contains(d.Seen, Function(s) s.Contains("exported successfully"))
-                        End Sub,
+        OnMain(Sub()
+                   Dim r As sENTRY_TYPE = dbEntry(E)
+                   r.TITLE = "Visit, check-up"
+                   dbEntry(E) = r
+               End Sub,
+               Sub(f, d)
+                   AdvancedFilter(f, 0)
+                   f.tst_OV_EXP.PerformClick()
+                   Assert.Equal(2, IO.File.ReadAllLines(file).Length)
+                   Assert.Contains(",""Visit, check-up"",", IO.File.ReadAllLines(file)(1))
+                   Assert.Contains(d.Seen, Function(s) s.Contains("exported successfully"))
+               End Sub,
                Function(frm)
                    Dim dt = TryCast(frm, frmOVERVIEW_DTSEL)
                    If dt Is Nothing Then Return AnswerFileDialog(frm, file)

@@ -99,7 +99,7 @@ Public Class OutsideProgramsTests
     Public Sub AddingAFile_KeepsItsNameWithoutTheFolder()
         Dim src As String = Path.Combine(Path.GetTempPath(), "scan-" & Guid.NewGuid.ToString("N") & ".txt")
         File.WriteAllText(src, "x")
-        Dim name As String = Nothing
+        Dim name As String = Nothing, nameless As Boolean = True
         OnUI(Sub()
                  NewDatabase()
                  NewData()
@@ -109,6 +109,8 @@ Public Class OutsideProgramsTests
                                                  If a Is Nothing Then Return AnswerFileDialog(frm, src)
                                                  ' Posted, so the file dialog it opens is answered outside this handler.
                                                  a.BeginInvoke(Sub()
+                                                                   a.txtPATH.Text = src
+                                                                   nameless = a.btnADDUPDATE.Enabled
                                                                    a.btnOPEN.PerformClick()
                                                                    name = a.txtNAME.Text
                                                                    a.btnCANCEL.PerformClick()
@@ -120,6 +122,7 @@ Public Class OutsideProgramsTests
                  End Using
              End Sub)
         Assert.Equal(Path.GetFileName(src), name)
+        Assert.False(nameless)
     End Sub
 
     <Fact>
