@@ -1,4 +1,0 @@
-Partial Public Class frmMAIN
-    Inherits System.Windows.Forms.Form
-
-End Class
