@@ -178,7 +178,7 @@ Module modDB_PHYSICIANS
                     "SELECT DISTINCT SPECIALIZATION FROM PHYSICIANS WHERE PERSON_GUID=@pGUID"
                 PREADER = .ExecuteReader()
                 While PREADER.Read
-                    PAUTOCOMPLETE.AddRange(New String() {Decrypt(CType(PREADER(0), Object))})
+                    PAUTOCOMPLETE.AddRange(New String() {Decrypt(PREADER(0))})
                 End While
                 PREADER.Close()
                 PREADER.Dispose()
@@ -220,7 +220,7 @@ Module modDB_PHYSICIANS
                     "SELECT DISTINCT MEDINSTITUTE_NAME FROM PHYSICIANS WHERE PERSON_GUID=@pGUID"
                 PREADER = .ExecuteReader()
                 While PREADER.Read
-                    PAUTOCOMPLETE.AddRange(New String() {Decrypt(CType(PREADER(0), Object))})
+                    PAUTOCOMPLETE.AddRange(New String() {Decrypt(PREADER(0))})
                 End While
                 PREADER.Close()
                 PREADER.Dispose()

@@ -132,7 +132,7 @@ Public Class frmDB_EXPORT
     End Sub
 
     Private Sub frmDB_EXPORT_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        If e.KeyCode = 27 Then Call Me.Close() 'ESC
+        If e.KeyCode = Keys.Escape Then Call Me.Close()
     End Sub
 
     Private Sub frmDB_EXPORT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load

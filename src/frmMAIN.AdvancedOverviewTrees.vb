@@ -129,7 +129,7 @@ Partial Public Class frmMAIN
                 End If
                 ' Tag must be set on every node. If it is Nothing, ToString throws and the Catch
                 ' below runs after the controls were already re-enabled.
-                OP_ADV_LASTCHECKEDNODE = CStr(e.Node.Tag.ToString)
+                OP_ADV_LASTCHECKEDNODE = e.Node.Tag.ToString
                 Call pOP_ADV_UPDATE_CTRLS()
             End If
         Catch ex As Exception
@@ -156,7 +156,7 @@ Partial Public Class frmMAIN
         Application.DoEvents()
         If trvOVERVIEW_p1.Enabled = True Then
             If OP_ADV_BUSY = False Then
-                If CStr(e.Node.Tag.ToString) <> OP_ADV_LASTCHECKEDNODE Then
+                If e.Node.Tag.ToString <> OP_ADV_LASTCHECKEDNODE Then
                     If e.Node.Checked = True Then
                         e.Node.Checked = False
                     Else
@@ -173,7 +173,7 @@ Partial Public Class frmMAIN
     Private Sub trvOVERVIEW_p2_p3_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles trvOVERVIEW_p2.NodeMouseClick, trvOVERVIEW_p3.NodeMouseClick
         Application.DoEvents()
         If e.Node.TreeView.Enabled = True AndAlso OP_ADV_BUSY = False Then
-            If CStr(e.Node.Tag.ToString) <> OP_ADV_LASTCHECKEDNODE Then e.Node.Checked = Not e.Node.Checked
+            If e.Node.Tag.ToString <> OP_ADV_LASTCHECKEDNODE Then e.Node.Checked = Not e.Node.Checked
         End If
     End Sub
 
@@ -282,7 +282,7 @@ Partial Public Class frmMAIN
                     Me.Cursor = Cursors.Default
                 End If
                 ' Tag must be set on every node, or ToString throws into the Catch below.
-                OP_ADV_LASTCHECKEDNODE = CStr(e.Node.Tag.ToString)
+                OP_ADV_LASTCHECKEDNODE = e.Node.Tag.ToString
                 pOP_ADV_UPDATE_CTRLS()
             End If
         Catch ex As Exception
@@ -400,7 +400,7 @@ Partial Public Class frmMAIN
                     Me.Cursor = Cursors.Default
                 End If
                 ' Tag must be set on every node, or ToString throws into the Catch below.
-                OP_ADV_LASTCHECKEDNODE = CStr(e.Node.Tag.ToString)
+                OP_ADV_LASTCHECKEDNODE = e.Node.Tag.ToString
                 Call pOP_ADV_UPDATE_CTRLS()
             End If
         Catch ex As Exception

@@ -92,7 +92,7 @@ Partial Public Class frmMAIN
                     ' while yesterday gives -1 and runs, so active checks happen at most once per
                     ' calendar day.
                     tsLastCheck = Convert.ToDateTime(My.Settings.AutoUpdateLastCheckDate).Subtract(Convert.ToDateTime(datToday_str))
-                    If Convert.ToInt32(tsLastCheck.Days) = 0 Then
+                    If tsLastCheck.Days = 0 Then
                         dostep_Start = False
                     Else
                         dostep_Start = True
@@ -106,8 +106,8 @@ Partial Public Class frmMAIN
                     tsPostpone = Convert.ToDateTime(My.Settings.AutoUpdatePostponeFromDate).Subtract(Convert.ToDateTime(datToday_str))
                     ' Either sign counts: postponed on the 1st and today the 8th gives -7 and
                     ' checks again, while today the 5th gives -4 and stays quiet.
-                    If Convert.ToInt32(tsPostpone.Days) >= 7 Or
-                            Convert.ToInt32(tsPostpone.Days) <= -7 Then
+                    If tsPostpone.Days >= 7 Or
+                            tsPostpone.Days <= -7 Then
                         dostep_Start = True
                     Else
                         dostep_Start = False

@@ -50,7 +50,7 @@ Public Class frmOUTLOOK
 
     Private Sub btnADDUPDATE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnADDUPDATE.Click
         ' Strict comparison, so an end equal to the start is accepted.
-        If Convert.ToDateTime(dtEND.Value) < Convert.ToDateTime(dtSTART.Value) Then
+        If dtEND.Value < dtSTART.Value Then
             MsgBox(modFUNC.pDisplayText("The end date cannot proceed the start date.", 235), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -76,7 +76,7 @@ Public Class frmOUTLOOK
         If chkREM.Checked Then
             'only enable min. before agenda start if agenda start
             'is AFTER current time (otherwise do not allow)
-            If Convert.ToDateTime(dtSTART.Value) > Date.Now Then
+            If dtSTART.Value > Date.Now Then
                 If numMIN.Enabled = False Then numMIN.Enabled = True
             Else
                 'disable numMIN
@@ -105,7 +105,7 @@ Public Class frmOUTLOOK
         If bLOADING Then Exit Sub
         'only enable min. before entry date if appto entry date
         'is AFTER current time (otherwise do not allow)
-        If Convert.ToDateTime(dtSTART.Value) > Date.Now Then
+        If dtSTART.Value > Date.Now Then
             numMIN.Enabled = chkREM.Checked
         Else
             numMIN.Enabled = False
