@@ -309,7 +309,7 @@ Public Class frmDB_EXPORT
                         ' @GUID.
                         eCMD.CommandText = "SELECT * FROM " & EXPORTLST(i).eTABLE_NAME & " WHERE PERSON_GUID=@GUID"
                     End If
-                    sV.DATA.DB_DataSet = eCMD.ExecuteReader()
+                    sV.DATA.DB_Reader = eCMD.ExecuteReader()
 
                     'selected cancel?
                     If BackGW.CancellationPending = True Then
@@ -325,7 +325,7 @@ Public Class frmDB_EXPORT
                     'Check if file exists 
                     If DoesFileExists(EXPORT_PATH) Then
                         EXPORTLST(i).eERROR_MSG = pDisplayText("File already exists.", 273)
-                    ElseIf ExportDataTableToCSV(EXPORT_PATH, ConvertDecryptDataReader2DataTable(sV.DATA.DB_DataSet), True, False) = True Then
+                    ElseIf ExportDataTableToCSV(EXPORT_PATH, ConvertDecryptDataReader2DataTable(sV.DATA.DB_Reader), True, False) = True Then
                         EXPORTLST(i).eEXPORTEDOK = True
                     Else
                         EXPORTLST(i).eEXPORTEDOK = False

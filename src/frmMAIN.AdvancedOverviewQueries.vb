@@ -514,7 +514,7 @@ Partial Public Class frmMAIN
 
             sCMD.CommandText = insSQL
             ' The reader returned here is what ConvertDataTableToDataView receives below.
-            sV.DATA.DB_DataSet = sCMD.ExecuteReader
+            sV.DATA.DB_Reader = sCMD.ExecuteReader
             sCMD.Dispose() : sCMD = Nothing
 
             ' LockWindowUpdate stops the form from repainting while columns are rebuilt. Windows
@@ -525,7 +525,7 @@ Partial Public Class frmMAIN
             ' columns of the new query.
             dgvOVERVIEW.Columns.Clear()
             '## DataTable TO DataView CONVERSION:
-            dgvOVERVIEW.DataSource = ConvertDataTableToDataView(sV.DATA.DB_DataSet, Nothing, True)
+            dgvOVERVIEW.DataSource = ConvertDataTableToDataView(sV.DATA.DB_Reader, Nothing, True)
 
             For c As Integer = 0 To dgvOVERVIEW.ColumnCount - 1
                 ' PWD, UNLOCKED and ISDEFAULT are always hidden, whatever OP_ADV_SHOWGUIDKEYS

@@ -255,7 +255,7 @@ Partial Public Class frmMAIN
             bLOADING_RECS = True
 
             dbEntry_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID, eTABLETYPE_GUIDS.BY_CONDITION, sV.CUR_GUID.SELECTED_CONDITION_GUID)
-            If sV.DATA.DB_DataSet IsNot Nothing Then
+            If sV.DATA.DB_Reader IsNot Nothing Then
                 Dim varITMS(0) As ListViewItem
                 Dim itm As ListViewItem
                 Dim j As Integer
@@ -266,11 +266,11 @@ Partial Public Class frmMAIN
                 ' The outer loop walks every result set the reader returns. The inner loop reads
                 ' the rows of each set.
                 Do While bHAS_ITEMS
-                    Do While sV.DATA.DB_DataSet.Read
+                    Do While sV.DATA.DB_Reader.Read
                         Dim sVAL As String
 
                         If varITMS(0) IsNot Nothing Then ReDim Preserve varITMS(varITMS.GetUpperBound(0) + 1)
-                        dMAIN = Convert.ToDateTime(sV.DATA.DB_DataSet("DATE"))
+                        dMAIN = Convert.ToDateTime(sV.DATA.DB_Reader("DATE"))
 
 
                         ' Only the date parts are compared. An entry dated today gives j = 0 and
@@ -298,14 +298,14 @@ Partial Public Class frmMAIN
 
                         ' The GUID string stored in Tag is what the move and copy handlers parse
                         ' back into a Guid.
-                        itm.Tag = sV.DATA.DB_DataSet("GUID").ToString
-                        sVAL = Decrypt(sV.DATA.DB_DataSet("TITLE"))
+                        itm.Tag = sV.DATA.DB_Reader("GUID").ToString
+                        sVAL = Decrypt(sV.DATA.DB_Reader("TITLE"))
                         itm.SubItems.Add(sVAL).Name = "TITLE"
                         varITMS(varITMS.GetUpperBound(0)) = itm
 
                         itm = Nothing
                     Loop
-                    bHAS_ITEMS = sV.DATA.DB_DataSet.NextResult
+                    bHAS_ITEMS = sV.DATA.DB_Reader.NextResult
                 Loop
 
                 ' Files go into the same array as entries, so both are added to the list in one
@@ -315,24 +315,24 @@ Partial Public Class frmMAIN
 
                 bHAS_ITEMS = True
                 Do While bHAS_ITEMS
-                    Do While sV.DATA.DB_DataSet.Read
+                    Do While sV.DATA.DB_Reader.Read
                         Dim sVAL As String
                         If varITMS(0) IsNot Nothing Then ReDim Preserve varITMS(varITMS.GetUpperBound(0) + 1)
 
-                        dtFILEDATE = Convert.ToDateTime(sV.DATA.DB_DataSet("FILEDATE"))
+                        dtFILEDATE = Convert.ToDateTime(sV.DATA.DB_Reader("FILEDATE"))
                         itm = New System.Windows.Forms.ListViewItem(New String(dtFILEDATE.ToString(CultureInfo.CurrentUICulture.DateTimeFormat.ShortDatePattern).ToCharArray))
 
                         itm.Name = "FILE"
                         ' Files always go to GRP_FILES, whatever their date.
                         itm.Group = Me.lstCOND_ITEMS.Groups("GRP_FILES")
-                        itm.Tag = sV.DATA.DB_DataSet("GUID").ToString
-                        sVAL = Decrypt(sV.DATA.DB_DataSet("FILENAME"))
+                        itm.Tag = sV.DATA.DB_Reader("GUID").ToString
+                        sVAL = Decrypt(sV.DATA.DB_Reader("FILENAME"))
                         itm.SubItems.Add(sVAL).Name = "TITLE"
 
                         varITMS(varITMS.GetUpperBound(0)) = itm
                         itm = Nothing
                     Loop
-                    bHAS_ITEMS = sV.DATA.DB_DataSet.NextResult
+                    bHAS_ITEMS = sV.DATA.DB_Reader.NextResult
                 Loop
 
                 If varITMS(0) IsNot Nothing Then
@@ -341,8 +341,8 @@ Partial Public Class frmMAIN
                 End If
 
                 varITMS = Nothing
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
 
                 ' The menus are rebuilt after every load so they always leave out the condition
                 ' now selected.

@@ -25,17 +25,17 @@ Partial Public Class frmMAIN
 
             'FILES
             Dim sProgID As String = ""
-            If sV.DATA.DB_DataSet IsNot Nothing Then
+            If sV.DATA.DB_Reader IsNot Nothing Then
                 ' The outer loop walks every result set through NextResult, and the inner loop
                 ' reads the rows of each set.
                 While bHAS_RECS = True
-                    While sV.DATA.DB_DataSet.Read
+                    While sV.DATA.DB_Reader.Read
 
                         If LI(0) IsNot Nothing Then
                             ReDim Preserve LI(LI.GetUpperBound(0) + 1)
                         End If
 
-                        Dim sFILENAME As String = Decrypt(sV.DATA.DB_DataSet.Item("FILENAME")).ToString
+                        Dim sFILENAME As String = Decrypt(sV.DATA.DB_Reader.Item("FILENAME")).ToString
                         Dim sEx() As String
                         Dim filName As String
 
@@ -64,22 +64,22 @@ skip_addimg:
                         sEx = Nothing
 
                         ' The image key sProgID links the row to the icon added above.
-                        LI(LI.GetUpperBound(0)) = New ListViewItem(Decrypt(sV.DATA.DB_DataSet.Item("FILENAME")), sProgID)
+                        LI(LI.GetUpperBound(0)) = New ListViewItem(Decrypt(sV.DATA.DB_Reader.Item("FILENAME")), sProgID)
                         LI(LI.GetUpperBound(0)).Name = "FILENAME"
                         LI(LI.GetUpperBound(0)).Group = lstENTRYCHILDREN.Groups("GRP_FILES")
-                        LI(LI.GetUpperBound(0)).Tag = sV.DATA.DB_DataSet.Item("GUID").ToString
+                        LI(LI.GetUpperBound(0)).Tag = sV.DATA.DB_Reader.Item("GUID").ToString
 
-                        LI(LI.GetUpperBound(0)).SubItems.Add(FormatFileSize(Convert.ToInt32(sV.DATA.DB_DataSet.Item("FILESIZE")))).Name = "FILESIZE"
+                        LI(LI.GetUpperBound(0)).SubItems.Add(FormatFileSize(Convert.ToInt32(sV.DATA.DB_Reader.Item("FILESIZE")))).Name = "FILESIZE"
 
                         ' File rows always get two more subitems, with or without a comment, so
                         ' every file row has the same column layout.
-                        If sV.DATA.DB_DataSet.Item("COMMENTS") IsNot DBNull.Value Then
-                            If Decrypt(sV.DATA.DB_DataSet.Item("COMMENTS")) <> String.Empty Then
+                        If sV.DATA.DB_Reader.Item("COMMENTS") IsNot DBNull.Value Then
+                            If Decrypt(sV.DATA.DB_Reader.Item("COMMENTS")) <> String.Empty Then
                                 ' The "{N}" tag is the marker the icon loop below looks for. The
                                 ' other branches set an empty tag so Tag.ToString there always has
                                 ' a value.
                                 LI(LI.GetUpperBound(0)).SubItems.Add("").Tag = "{N}"
-                                LI(LI.GetUpperBound(0)).ToolTipText = Decrypt(sV.DATA.DB_DataSet.Item("COMMENTS"))
+                                LI(LI.GetUpperBound(0)).ToolTipText = Decrypt(sV.DATA.DB_Reader.Item("COMMENTS"))
                                 LI(LI.GetUpperBound(0)).SubItems.Add("")
                             Else
                                 LI(LI.GetUpperBound(0)).SubItems.Add("").Tag = ""
@@ -91,39 +91,39 @@ skip_addimg:
                         End If
 
                     End While
-                    bHAS_RECS = sV.DATA.DB_DataSet.NextResult
+                    bHAS_RECS = sV.DATA.DB_Reader.NextResult
                 End While
 
                 ' The reader is closed and cleared before the next query, which stores its own
-                ' reader in the same sV.DATA.DB_DataSet.
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                ' reader in the same sV.DATA.DB_Reader.
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
 
             'MEDICINES
             modDB_MEDICINE_ENTRY.dbMedicineEntry_GetAllByEntry(sV.CUR_GUID.SELECTED_PERSON_GUID, sV.CUR_GUID.SELECTED_ENTRY_GUID)
-            If sV.DATA.DB_DataSet IsNot Nothing Then
+            If sV.DATA.DB_Reader IsNot Nothing Then
                 bHAS_RECS = True
                 While bHAS_RECS = True
-                    While sV.DATA.DB_DataSet.Read
+                    While sV.DATA.DB_Reader.Read
 
                         If LI(0) IsNot Nothing Then
                             ReDim Preserve LI(LI.GetUpperBound(0) + 1)
                         End If
 
-                        LI(LI.GetUpperBound(0)) = New ListViewItem(Decrypt(sV.DATA.DB_DataSet.Item("NAME")), "CurMedICO")
+                        LI(LI.GetUpperBound(0)) = New ListViewItem(Decrypt(sV.DATA.DB_Reader.Item("NAME")), "CurMedICO")
                         LI(LI.GetUpperBound(0)).Name = "MEDICINENAME"
                         LI(LI.GetUpperBound(0)).Group = lstENTRYCHILDREN.Groups("GRP_MEDICINE")
-                        LI(LI.GetUpperBound(0)).Tag = sV.DATA.DB_DataSet.Item("GUID").ToString
+                        LI(LI.GetUpperBound(0)).Tag = sV.DATA.DB_Reader.Item("GUID").ToString
 
-                        LI(LI.GetUpperBound(0)).SubItems.Add(Decrypt(sV.DATA.DB_DataSet.Item("CONCENTRATION"))).Name = "CONCENTRATION"
+                        LI(LI.GetUpperBound(0)).SubItems.Add(Decrypt(sV.DATA.DB_Reader.Item("CONCENTRATION"))).Name = "CONCENTRATION"
                         Dim sQUANTITY As String = ""
                         Dim intCheckDate As Integer
 
-                        If sV.DATA.DB_DataSet.Item("UNIT") IsNot DBNull.Value Then
-                            sQUANTITY = Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY")) & " " & Decrypt(sV.DATA.DB_DataSet.Item("UNIT"))
+                        If sV.DATA.DB_Reader.Item("UNIT") IsNot DBNull.Value Then
+                            sQUANTITY = Decrypt(sV.DATA.DB_Reader.Item("QUANTITY")) & " " & Decrypt(sV.DATA.DB_Reader.Item("UNIT"))
                         Else
-                            sQUANTITY = Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY"))
+                            sQUANTITY = Decrypt(sV.DATA.DB_Reader.Item("QUANTITY"))
                         End If
                         LI(LI.GetUpperBound(0)).SubItems.Add(sQUANTITY).Name = "QUANT"
 
@@ -131,23 +131,23 @@ skip_addimg:
                         Dim dStartDate As Date
 
                         'Check start date first, if it is after the current date, then everything is different.
-                        intCheckDate = Date.Compare(Convert.ToDateTime(sV.DATA.DB_DataSet.Item("START_DATE")), Date.Now)
+                        intCheckDate = Date.Compare(Convert.ToDateTime(sV.DATA.DB_Reader.Item("START_DATE")), Date.Now)
                         If intCheckDate > 0 Then
 
-                            dStartDate = Convert.ToDateTime(sV.DATA.DB_DataSet.Item("START_DATE"))
+                            dStartDate = Convert.ToDateTime(sV.DATA.DB_Reader.Item("START_DATE"))
                             LI(LI.GetUpperBound(0)).SubItems.Add(pDisplayText("Prescription start date", 28) & ": " & dStartDate.ToString("dddd, dd MMMM yyyy")).Name = "STARTDATE"
 
                         Else
 
                             ' NO_END_DATE equal to 1 marks a prescription with no end, whatever
                             ' END_DATE holds.
-                            If Convert.ToByte(sV.DATA.DB_DataSet.Item("NO_END_DATE")) = 1 Then
+                            If Convert.ToByte(sV.DATA.DB_Reader.Item("NO_END_DATE")) = 1 Then
                                 LI(LI.GetUpperBound(0)).SubItems.Add(pDisplayText("Prescription is ongoing.", 55)).Name = "ENDDATE"
                             Else
 
                                 ' Only year, month and day are kept, without zero padding, so the
                                 ' end date is compared as midnight of that day.
-                                Dim sDate As String = Date.Parse(sV.DATA.DB_DataSet.Item("END_DATE").ToString.Trim).Year & "-" & Date.Parse(sV.DATA.DB_DataSet.Item("END_DATE").ToString.Trim).Month & "-" & Date.Parse(sV.DATA.DB_DataSet.Item("END_DATE").ToString.Trim).Day
+                                Dim sDate As String = Date.Parse(sV.DATA.DB_Reader.Item("END_DATE").ToString.Trim).Year & "-" & Date.Parse(sV.DATA.DB_Reader.Item("END_DATE").ToString.Trim).Month & "-" & Date.Parse(sV.DATA.DB_Reader.Item("END_DATE").ToString.Trim).Day
                                 intCheckDate = Date.Compare(Convert.ToDateTime(sDate), Date.Now)
 
                                 'END DATE IS EARLIER THAN THE CURRENT DATE
@@ -170,36 +170,36 @@ skip_addimg:
                         End If
 
                     End While
-                    bHAS_RECS = sV.DATA.DB_DataSet.NextResult
+                    bHAS_RECS = sV.DATA.DB_Reader.NextResult
                 End While
 
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
 
             'PIT
             modDB_PIT.dbPIT_GetAll(sV.CUR_GUID.SELECTED_ENTRY_GUID)
-            If sV.DATA.DB_DataSet IsNot Nothing Then
+            If sV.DATA.DB_Reader IsNot Nothing Then
                 bHAS_RECS = True
                 While bHAS_RECS = True
-                    While sV.DATA.DB_DataSet.Read
+                    While sV.DATA.DB_Reader.Read
 
                         If LI(0) IsNot Nothing Then
                             ReDim Preserve LI(LI.GetUpperBound(0) + 1)
                         End If
 
-                        LI(LI.GetUpperBound(0)) = New ListViewItem(Decrypt(sV.DATA.DB_DataSet.Item("PIT_NAME")), "PITICO")
+                        LI(LI.GetUpperBound(0)) = New ListViewItem(Decrypt(sV.DATA.DB_Reader.Item("PIT_NAME")), "PITICO")
                         LI(LI.GetUpperBound(0)).Name = "PITNAME"
                         LI(LI.GetUpperBound(0)).Group = lstENTRYCHILDREN.Groups("GRP_PTIME")
-                        LI(LI.GetUpperBound(0)).Tag = sV.DATA.DB_DataSet.Item("GUID").ToString
+                        LI(LI.GetUpperBound(0)).Tag = sV.DATA.DB_Reader.Item("GUID").ToString
 
-                        If sV.DATA.DB_DataSet.Item("PIT_UNIT") IsNot DBNull.Value Then
-                            LI(LI.GetUpperBound(0)).SubItems.Add(Decrypt(sV.DATA.DB_DataSet.Item("PIT_UNIT"))).Name = "PITUNIT"
+                        If sV.DATA.DB_Reader.Item("PIT_UNIT") IsNot DBNull.Value Then
+                            LI(LI.GetUpperBound(0)).SubItems.Add(Decrypt(sV.DATA.DB_Reader.Item("PIT_UNIT"))).Name = "PITUNIT"
                         Else
                             LI(LI.GetUpperBound(0)).SubItems.Add("").Name = "PITUNIT"
                         End If
 
-                        If Convert.ToBoolean(sV.DATA.DB_DataSet.Item("PIT_ACTIVE")) = True Then
+                        If Convert.ToBoolean(sV.DATA.DB_Reader.Item("PIT_ACTIVE")) = True Then
                             LI(LI.GetUpperBound(0)).SubItems.Add(pDisplayText("Active", 58)).Name = "PITACTIVE"
                         Else
                             LI(LI.GetUpperBound(0)).SubItems.Add(pDisplayText("Not active", 59)).Name = "PITACTIVE"
@@ -208,11 +208,11 @@ skip_addimg:
 
                         ' A point-in-time row gets its comment marker in subitem 3, after unit and
                         ' active state.
-                        If sV.DATA.DB_DataSet.Item("PIT_COMMENTS") IsNot DBNull.Value Then
-                            If Decrypt(sV.DATA.DB_DataSet.Item("PIT_COMMENTS")) <> String.Empty Then
+                        If sV.DATA.DB_Reader.Item("PIT_COMMENTS") IsNot DBNull.Value Then
+                            If Decrypt(sV.DATA.DB_Reader.Item("PIT_COMMENTS")) <> String.Empty Then
                                 LI(LI.GetUpperBound(0)).SubItems.Add("").Tag = "{N}"
                                 LI(LI.GetUpperBound(0)).SubItems.Add("")
-                                LI(LI.GetUpperBound(0)).ToolTipText = Decrypt(sV.DATA.DB_DataSet.Item("PIT_COMMENTS"))
+                                LI(LI.GetUpperBound(0)).ToolTipText = Decrypt(sV.DATA.DB_Reader.Item("PIT_COMMENTS"))
                             Else
                                 LI(LI.GetUpperBound(0)).SubItems.Add("").Tag = ""
                             End If
@@ -221,11 +221,11 @@ skip_addimg:
                         End If
 
                     End While
-                    bHAS_RECS = sV.DATA.DB_DataSet.NextResult
+                    bHAS_RECS = sV.DATA.DB_Reader.NextResult
                 End While
 
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
 
 

@@ -55,8 +55,8 @@ Partial Public Class frmMAIN
             dbEntry_GetAllFutAppByPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
 
             bHasRecords = False
-            If Not sV.DATA.DB_DataSet Is Nothing Then
-                Do While sV.DATA.DB_DataSet.Read
+            If Not sV.DATA.DB_Reader Is Nothing Then
+                Do While sV.DATA.DB_Reader.Read
                     bHasRecords = True
                     ' Growth rule shared by all three sections: slot 0 being Nothing means the
                     ' array is empty. The array grows only once slot 0 is filled, and each new
@@ -66,11 +66,11 @@ Partial Public Class frmMAIN
                     ' Rebuilding the date from year, month and day drops the time of day. The
                     ' countdown below then counts from now to that day's midnight, so an
                     ' appointment at 14:30 or at 08:00 gives the same day count.
-                    sDateAuth = DateTime.Parse(sV.DATA.DB_DataSet.Item("DATE").ToString.Trim).Year &
+                    sDateAuth = DateTime.Parse(sV.DATA.DB_Reader.Item("DATE").ToString.Trim).Year &
                                     "-" &
-                                    DateTime.Parse(sV.DATA.DB_DataSet.Item("DATE").ToString.Trim).Month &
+                                    DateTime.Parse(sV.DATA.DB_Reader.Item("DATE").ToString.Trim).Month &
                                     "-" &
-                                    DateTime.Parse(sV.DATA.DB_DataSet.Item("DATE").ToString.Trim).Day
+                                    DateTime.Parse(sV.DATA.DB_Reader.Item("DATE").ToString.Trim).Day
 
 
                     dDate = Convert.ToDateTime(sDateAuth)
@@ -126,7 +126,7 @@ Partial Public Class frmMAIN
 
                         ' The raw DATE is read again because sDateAuth no longer has the time of
                         ' day. The time is shown only for appointments flagged as within one week.
-                        dDate2 = Convert.ToDateTime(sV.DATA.DB_DataSet.Item("DATE"))
+                        dDate2 = Convert.ToDateTime(sV.DATA.DB_Reader.Item("DATE"))
                         sDateAuth = sDateAuth &
                                         " " &
                                         pDisplayText("at", 26) &
@@ -139,7 +139,7 @@ Partial Public Class frmMAIN
 
                     End If
 
-                    sSelPerson = Decrypt(sV.DATA.DB_DataSet.Item("TITLE"))
+                    sSelPerson = Decrypt(sV.DATA.DB_Reader.Item("TITLE"))
                     ' Titles are cut to 40 characters plus "...", so at most 43 characters reach
                     ' the list.
                     If sSelPerson.Length > 40 Then sSelPerson = sSelPerson.Substring(0, 40) & "..."
@@ -166,21 +166,21 @@ Partial Public Class frmMAIN
                     item.Group = lstMAIN.Groups("GRP_APPUPCOMING")
                     ' Appointment tags hold "GUID|condition". Medicine and point-in-time tags hold
                     ' only the GUID. Placeholders hold "NOAPP".
-                    item.Tag = sV.DATA.DB_DataSet.Item("GUID").ToString & "|" & Decrypt(sV.DATA.DB_DataSet.Item("CONDITION"))
+                    item.Tag = sV.DATA.DB_Reader.Item("GUID").ToString & "|" & Decrypt(sV.DATA.DB_Reader.Item("CONDITION"))
 
                     If bIsWithin1Week Then item.ForeColor = Color.MediumVioletRed
 
-                    sKey = Decrypt(sV.DATA.DB_DataSet.Item("CONDITION")) &
+                    sKey = Decrypt(sV.DATA.DB_Reader.Item("CONDITION")) &
                                     vbNewLine &
-                                    Decrypt(sV.DATA.DB_DataSet.Item("NAME"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("NAME"))
 
-                    If Decrypt(sV.DATA.DB_DataSet.Item("CONDITION")).Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_DataSet.Item("CONDITION"))
-                    If Decrypt(sV.DATA.DB_DataSet.Item("NAME")).Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_DataSet.Item("NAME"))
+                    If Decrypt(sV.DATA.DB_Reader.Item("CONDITION")).Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_Reader.Item("CONDITION"))
+                    If Decrypt(sV.DATA.DB_Reader.Item("NAME")).Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_Reader.Item("NAME"))
                     item.SubItems.Add(sKey).Name = "TOPIC_PHYS"
 
-                    sSelPerson = Decrypt(sV.DATA.DB_DataSet.Item("MEDINSTITUTE_NAME")) &
+                    sSelPerson = Decrypt(sV.DATA.DB_Reader.Item("MEDINSTITUTE_NAME")) &
                                     vbNewLine &
-                                    Decrypt(sV.DATA.DB_DataSet.Item("TEL"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("TEL"))
 
                     item.SubItems.Add(sSelPerson).Name = "INST_TEL"
 
@@ -191,9 +191,9 @@ Partial Public Class frmMAIN
 
                 Loop
                 ' The reader is closed and the shared field cleared because the next db call
-                ' reuses sV.DATA.DB_DataSet.
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                ' reuses sV.DATA.DB_Reader.
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
 
             End If
 
@@ -215,55 +215,55 @@ Partial Public Class frmMAIN
             dbMedicineEntries_GetAllCurMedByPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
 
             bHasRecords = False
-            If Not sV.DATA.DB_DataSet Is Nothing Then
-                Do While sV.DATA.DB_DataSet.Read
+            If Not sV.DATA.DB_Reader Is Nothing Then
+                Do While sV.DATA.DB_Reader.Read
                     bHasRecords = True
                     If Not sLVITEM_OVERVIEW_APP_ITEM(0) Is Nothing Then ReDim Preserve sLVITEM_OVERVIEW_APP_ITEM(sLVITEM_OVERVIEW_APP_ITEM.GetUpperBound(0) + 1)
 
-                    sSelPerson = Decrypt(sV.DATA.DB_DataSet.Item("CONCENTRATION"))
-                    If sV.DATA.DB_DataSet.Item("MEDTYPE") IsNot DBNull.Value Then
-                        If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_DataSet.Item("MEDTYPE"))) Then
-                            sSelPerson = sSelPerson & " (" & Decrypt(sV.DATA.DB_DataSet.Item("MEDTYPE")) & ")"
+                    sSelPerson = Decrypt(sV.DATA.DB_Reader.Item("CONCENTRATION"))
+                    If sV.DATA.DB_Reader.Item("MEDTYPE") IsNot DBNull.Value Then
+                        If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_Reader.Item("MEDTYPE"))) Then
+                            sSelPerson = sSelPerson & " (" & Decrypt(sV.DATA.DB_Reader.Item("MEDTYPE")) & ")"
                         End If
                     End If
-                    sSelPerson = Decrypt(sV.DATA.DB_DataSet.Item("NAME")) &
+                    sSelPerson = Decrypt(sV.DATA.DB_Reader.Item("NAME")) &
                                     vbNewLine &
                                     sSelPerson
 
                     item = New ListViewItem(New String(sSelPerson.ToArray), "PILL")
                     item.Name = "MEDNAME"
                     item.Group = lstMAIN.Groups("GRP_MED")
-                    item.Tag = sV.DATA.DB_DataSet.Item("GUID").ToString
+                    item.Tag = sV.DATA.DB_Reader.Item("GUID").ToString
 
                     ' A missing or empty CONDITION_GUID makes the Guid constructor throw. That
                     ' ends the whole overview load in the Catch below, so nothing is added to the
                     ' list.
-                    Dim gCondGuid As Guid = New Guid(sV.DATA.DB_DataSet.Item("CONDITION_GUID").ToString)
+                    Dim gCondGuid As Guid = New Guid(sV.DATA.DB_Reader.Item("CONDITION_GUID").ToString)
                     sTOPIC = dbCondition(gCondGuid)
 
-                    If sV.DATA.DB_DataSet.Item("UNIT") IsNot DBNull.Value Then
+                    If sV.DATA.DB_Reader.Item("UNIT") IsNot DBNull.Value Then
                         sMEDNAME = sTOPIC.CONDITION_NAME &
                                     vbNewLine &
-                                    Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY")) &
+                                    Decrypt(sV.DATA.DB_Reader.Item("QUANTITY")) &
                                     " " &
-                                    Decrypt(sV.DATA.DB_DataSet.Item("UNIT")) &
+                                    Decrypt(sV.DATA.DB_Reader.Item("UNIT")) &
                                     " - " &
-                                    Decrypt(sV.DATA.DB_DataSet.Item("SCHEDULE"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("SCHEDULE"))
                     Else
                         sMEDNAME = sTOPIC.CONDITION_NAME &
                                     vbNewLine &
-                                    Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY")) &
+                                    Decrypt(sV.DATA.DB_Reader.Item("QUANTITY")) &
                                     " - " &
-                                    Decrypt(sV.DATA.DB_DataSet.Item("SCHEDULE"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("SCHEDULE"))
                     End If
 
                     If sTOPIC.CONDITION_NAME.Length > sCOND_NAME.Length Then sCOND_NAME = sTOPIC.CONDITION_NAME
-                    If Decrypt(sV.DATA.DB_DataSet.Item("SCHEDULE")).Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_DataSet.Item("SCHEDULE"))
+                    If Decrypt(sV.DATA.DB_Reader.Item("SCHEDULE")).Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_Reader.Item("SCHEDULE"))
 
                     sTOPIC = Nothing
                     item.SubItems.Add(sMEDNAME).Name = "CONDGUID"
 
-                    dDate = Convert.ToDateTime(sV.DATA.DB_DataSet.Item("START_DATE"))
+                    dDate = Convert.ToDateTime(sV.DATA.DB_Reader.Item("START_DATE"))
                     ' Only a start date still in the future gets the countdown and red text.
                     ' Otherwise the decrypted comments are shown, if there are any.
                     If dDate > Date.Now Then
@@ -313,8 +313,8 @@ Partial Public Class frmMAIN
 
                         oDateDiff = Nothing
 
-                    ElseIf sV.DATA.DB_DataSet.Item("COMMENTS") IsNot DBNull.Value AndAlso Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_DataSet.Item("COMMENTS"))) Then
-                        item.SubItems.Add(Decrypt(sV.DATA.DB_DataSet.Item("COMMENTS"))).Name = "COMMENTS"
+                    ElseIf sV.DATA.DB_Reader.Item("COMMENTS") IsNot DBNull.Value AndAlso Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_Reader.Item("COMMENTS"))) Then
+                        item.SubItems.Add(Decrypt(sV.DATA.DB_Reader.Item("COMMENTS"))).Name = "COMMENTS"
 
                     End If
 
@@ -323,8 +323,8 @@ Partial Public Class frmMAIN
                     oDateDiff = Nothing
 
                 Loop
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
 
             End If
 
@@ -344,40 +344,40 @@ Partial Public Class frmMAIN
             dbPIT_GetAllActiveByPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
 
             bHasRecords = False
-            If Not sV.DATA.DB_DataSet Is Nothing Then
-                Do While sV.DATA.DB_DataSet.Read
+            If Not sV.DATA.DB_Reader Is Nothing Then
+                Do While sV.DATA.DB_Reader.Read
 
                     bHasRecords = True
                     If Not sLVITEM_OVERVIEW_APP_ITEM(0) Is Nothing Then ReDim Preserve sLVITEM_OVERVIEW_APP_ITEM(sLVITEM_OVERVIEW_APP_ITEM.GetUpperBound(0) + 1)
 
                     sPIT_TEXT =
-                                    Decrypt(sV.DATA.DB_DataSet.Item("PIT_NAME")) &
+                                    Decrypt(sV.DATA.DB_Reader.Item("PIT_NAME")) &
                                     vbNewLine &
                                     pDisplayText("in", 31) &
                                     " " &
-                                    Decrypt(sV.DATA.DB_DataSet.Item("PIT_UNIT"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("PIT_UNIT"))
 
                     item = New ListViewItem(New String(sPIT_TEXT.ToArray), "PIT")
                     item.Name = "PITNAME"
                     item.Group = lstMAIN.Groups("GRP_PIT")
-                    item.Tag = sV.DATA.DB_DataSet.Item("GUID").ToString
+                    item.Tag = sV.DATA.DB_Reader.Item("GUID").ToString
 
-                    If Decrypt(sV.DATA.DB_DataSet.Item("PIT_NAME")).ToString.Length > dAPP_DATE.Length Then dAPP_DATE = item.Text
+                    If Decrypt(sV.DATA.DB_Reader.Item("PIT_NAME")).ToString.Length > dAPP_DATE.Length Then dAPP_DATE = item.Text
 
                     sPIT_TEXT =
-                                    Decrypt(sV.DATA.DB_DataSet.Item("CONDITION")) &
+                                    Decrypt(sV.DATA.DB_Reader.Item("CONDITION")) &
                                     vbNewLine &
-                                    Decrypt(sV.DATA.DB_DataSet.Item("TITLE"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("TITLE"))
 
                     ' The subitem's Name carries ENTRY_GUID, so the linked entry can be found from
                     ' the second column.
-                    item.SubItems.Add(sPIT_TEXT).Name = sV.DATA.DB_DataSet.Item("ENTRY_GUID").ToString
+                    item.SubItems.Add(sPIT_TEXT).Name = sV.DATA.DB_Reader.Item("ENTRY_GUID").ToString
 
-                    If Decrypt(sV.DATA.DB_DataSet.Item("CONDITION")).ToString.Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_DataSet.Item("CONDITION"))
-                    If Decrypt(sV.DATA.DB_DataSet.Item("TITLE")).ToString.Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_DataSet.Item("TITLE"))
+                    If Decrypt(sV.DATA.DB_Reader.Item("CONDITION")).ToString.Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_Reader.Item("CONDITION"))
+                    If Decrypt(sV.DATA.DB_Reader.Item("TITLE")).ToString.Length > sCOND_NAME.Length Then sCOND_NAME = Decrypt(sV.DATA.DB_Reader.Item("TITLE"))
 
-                    If sV.DATA.DB_DataSet.Item("PIT_COMMENTS") IsNot DBNull.Value Then
-                        sPIT_TEXT = Decrypt(sV.DATA.DB_DataSet.Item("PIT_COMMENTS"))
+                    If sV.DATA.DB_Reader.Item("PIT_COMMENTS") IsNot DBNull.Value Then
+                        sPIT_TEXT = Decrypt(sV.DATA.DB_Reader.Item("PIT_COMMENTS"))
                         If Not String.IsNullOrEmpty(sPIT_TEXT) Then item.SubItems.Add(sPIT_TEXT).Name = "PITCOMMENTS"
                     End If
 
@@ -388,8 +388,8 @@ Partial Public Class frmMAIN
                     oDateDiff = Nothing
 
                 Loop
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
 
             End If
 
@@ -449,9 +449,9 @@ Partial Public Class frmMAIN
         Catch ex As Exception
             sTOPIC = Nothing
             If fTEXT IsNot Nothing Then fTEXT.Dispose()
-            If sV.DATA.DB_DataSet IsNot Nothing Then
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+            If sV.DATA.DB_Reader IsNot Nothing Then
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
             ' This balances SuspendLayout in case the exception was raised after it.
             Me.ResumeLayout()
@@ -510,24 +510,24 @@ Partial Public Class frmMAIN
                 bLOADING_RECS = True
 
                 dbEntry_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID, eTABLETYPE_GUIDS.BY_CONDITION, sV.CUR_GUID.SELECTED_CONDITION_GUID)
-                If Not sV.DATA.DB_DataSet Is Nothing Then
+                If Not sV.DATA.DB_Reader Is Nothing Then
                     lstCOND_ITEMS.Items.Clear()
                     ReDim sITEM_ARRAY(0)
 
                     ' The inner loop reads every row of a result set. The outer loop moves on
                     ' while NextResult reports another set.
                     Do While bIsReading
-                        Do While sV.DATA.DB_DataSet.Read
+                        Do While sV.DATA.DB_Reader.Read
 
                             If Not sITEM_ARRAY(0) Is Nothing Then ReDim Preserve sITEM_ARRAY(sITEM_ARRAY.GetUpperBound(0) + 1)
 
                             ' The date text has no leading zeros, so month 3, day 7 shows as
                             ' "-3-7".
-                            sSTR = DateTime.Parse(sV.DATA.DB_DataSet.Item("DATE").ToString.Trim).Year &
+                            sSTR = DateTime.Parse(sV.DATA.DB_Reader.Item("DATE").ToString.Trim).Year &
                                         "-" &
-                                        DateTime.Parse(sV.DATA.DB_DataSet.Item("DATE").ToString.Trim).Month &
+                                        DateTime.Parse(sV.DATA.DB_Reader.Item("DATE").ToString.Trim).Month &
                                         "-" &
-                                        DateTime.Parse(sV.DATA.DB_DataSet.Item("DATE").ToString.Trim).Day
+                                        DateTime.Parse(sV.DATA.DB_Reader.Item("DATE").ToString.Trim).Day
 
                             ' The entry date is cut to midnight before comparing, so an entry
                             ' dated today counts as past (midnight is already behind Date.Now) and
@@ -541,7 +541,7 @@ Partial Public Class frmMAIN
                                 bIsInFuture = True
                             End If
 
-                            sUPCOMING_APP = sSTR & " - " & Decrypt(sV.DATA.DB_DataSet.Item("TITLE"))
+                            sUPCOMING_APP = sSTR & " - " & Decrypt(sV.DATA.DB_Reader.Item("TITLE"))
 
                             sitem = New ListViewItem(New String(sUPCOMING_APP.ToArray))
                             sitem.Name = "ENTRY"
@@ -552,13 +552,13 @@ Partial Public Class frmMAIN
                                 sitem.Group = lstCOND_ITEMS.Groups("GRP_ENTRIES")
                             End If
 
-                            sitem.Tag = sV.DATA.DB_DataSet.Item("GUID").ToString
+                            sitem.Tag = sV.DATA.DB_Reader.Item("GUID").ToString
 
                             sITEM_ARRAY(sITEM_ARRAY.GetUpperBound(0)) = sitem
                             sitem = Nothing
 
                         Loop
-                        bIsReading = sV.DATA.DB_DataSet.NextResult
+                        bIsReading = sV.DATA.DB_Reader.NextResult
 
                     Loop
 
@@ -566,21 +566,21 @@ Partial Public Class frmMAIN
                     ' The reset is needed because the entry loop above left bIsReading False.
                     bIsReading = True
                     Do While bIsReading
-                        Do While sV.DATA.DB_DataSet.Read
+                        Do While sV.DATA.DB_Reader.Read
 
                             If Not sITEM_ARRAY(0) Is Nothing Then ReDim Preserve sITEM_ARRAY(sITEM_ARRAY.GetUpperBound(0) + 1)
 
-                            sitem = New ListViewItem(New String(Decrypt(sV.DATA.DB_DataSet.Item("FILENAME")).ToArray))
+                            sitem = New ListViewItem(New String(Decrypt(sV.DATA.DB_Reader.Item("FILENAME")).ToArray))
                             sitem.Name = "FILE"
                             sitem.Group = lstCOND_ITEMS.Groups("GRP_FILES")
 
-                            sitem.Tag = sV.DATA.DB_DataSet.Item("GUID").ToString
+                            sitem.Tag = sV.DATA.DB_Reader.Item("GUID").ToString
 
                             sITEM_ARRAY(sITEM_ARRAY.GetUpperBound(0)) = sitem
                             sitem = Nothing
 
                         Loop
-                        bIsReading = sV.DATA.DB_DataSet.NextResult
+                        bIsReading = sV.DATA.DB_Reader.NextResult
 
                     Loop
 
@@ -588,8 +588,8 @@ Partial Public Class frmMAIN
                     ' stays empty.
                     If Not sITEM_ARRAY(0) Is Nothing Then lstCOND_ITEMS.Items.AddRange(sITEM_ARRAY)
                     sITEM_ARRAY = Nothing
-                    sV.DATA.DB_DataSet.Close()
-                    sV.DATA.DB_DataSet = Nothing
+                    sV.DATA.DB_Reader.Close()
+                    sV.DATA.DB_Reader = Nothing
 
                 Else
                     ' With no reader returned, the list is still cleared, so items from the

@@ -93,7 +93,7 @@ Partial Public Class frmMAIN
 
                 dbCondition_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID)
 
-                If Not sV.DATA.DB_DataSet Is Nothing Then
+                If Not sV.DATA.DB_Reader Is Nothing Then
                     Dim blnGRP_EXISTS As Boolean
 
                     ' Slot 0 is filled before the array first grows, so after three rows the upper
@@ -103,17 +103,17 @@ Partial Public Class frmMAIN
                     While flg
                         ' Each result set is read in turn; NextResult at the bottom moves to the
                         ' next set and ends the outer loop when none remain.
-                        While sV.DATA.DB_DataSet.Read()
+                        While sV.DATA.DB_Reader.Read()
                             If Not itmARY(0) Is Nothing Then
                                 ReDim Preserve itmARY(itmARY.GetUpperBound(0) + 1)
                             End If
 
-                            itm = New ListViewItem(Decrypt(sV.DATA.DB_DataSet("CONDITION")))
+                            itm = New ListViewItem(Decrypt(sV.DATA.DB_Reader("CONDITION")))
                             itm.Name = "CONDITION"
-                            itm.Tag = sV.DATA.DB_DataSet("GUID")
+                            itm.Tag = sV.DATA.DB_Reader("GUID")
                             ' A null or empty group GUID leaves the item outside any group.
-                            If Not sV.DATA.DB_DataSet("GROUP_GUID") Is DBNull.Value Then
-                                Dim GRP_GUID As Guid = New Guid(sV.DATA.DB_DataSet("GROUP_GUID").ToString())
+                            If Not sV.DATA.DB_Reader("GROUP_GUID") Is DBNull.Value Then
+                                Dim GRP_GUID As Guid = New Guid(sV.DATA.DB_Reader("GROUP_GUID").ToString())
 
                                 If GRP_GUID <> Guid.Empty Then
                                     blnGRP_EXISTS = False
@@ -122,7 +122,7 @@ Partial Public Class frmMAIN
                                     ' group GUIDs with the same name share one group. On a match,
                                     ' cnt is left at that group's index.
                                     For cnt = 0 To lstCONDITIONS.Groups.Count - 1
-                                        If lstCONDITIONS.Groups(cnt).Header = Decrypt(sV.DATA.DB_DataSet("GROUP_NAME")) Then
+                                        If lstCONDITIONS.Groups(cnt).Header = Decrypt(sV.DATA.DB_Reader("GROUP_NAME")) Then
                                             blnGRP_EXISTS = True
                                             Exit For
                                         End If
@@ -131,9 +131,9 @@ Partial Public Class frmMAIN
                                     If blnGRP_EXISTS = True Then
                                         itm.Group = lstCONDITIONS.Groups(cnt)
                                     Else
-                                        Dim lstCOND_GRP = New ListViewGroup(Decrypt(sV.DATA.DB_DataSet("GROUP_NAME")))
+                                        Dim lstCOND_GRP = New ListViewGroup(Decrypt(sV.DATA.DB_Reader("GROUP_NAME")))
                                         ' The group GUID is kept as a string in the Tag.
-                                        lstCOND_GRP.Tag = sV.DATA.DB_DataSet("GROUP_GUID").ToString()
+                                        lstCOND_GRP.Tag = sV.DATA.DB_Reader("GROUP_GUID").ToString()
 
                                         lstCONDITIONS.Groups.Add(lstCOND_GRP)
                                         itm.Group = lstCOND_GRP
@@ -148,7 +148,7 @@ Partial Public Class frmMAIN
                             itm = Nothing
                         End While
 
-                        flg = sV.DATA.DB_DataSet.NextResult()
+                        flg = sV.DATA.DB_Reader.NextResult()
                     End While
 
                     If Not itmARY(0) Is Nothing Then
@@ -162,8 +162,8 @@ Partial Public Class frmMAIN
 
                     ' The reader is closed and cleared once all rows are added, before the groups
                     ' are sorted.
-                    sV.DATA.DB_DataSet.Close()
-                    sV.DATA.DB_DataSet = Nothing
+                    sV.DATA.DB_Reader.Close()
+                    sV.DATA.DB_Reader = Nothing
 
                     SortGroups(lstCONDITIONS, True)
 
@@ -197,9 +197,9 @@ Partial Public Class frmMAIN
 
             Return False
         Catch ex As Exception
-            If Not sV.DATA.DB_DataSet Is Nothing Then
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+            If Not sV.DATA.DB_Reader Is Nothing Then
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False

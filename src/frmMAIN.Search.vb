@@ -38,7 +38,7 @@ Partial Public Class frmMAIN
 
             'CONDITIONS
             dbCondition_GetAll_NOGROUPS(sV.CUR_GUID.SELECTED_PERSON_GUID)
-            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_DataSet, eTABLETYPE_GUIDS.BY_CONDITION)
+            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_Reader, eTABLETYPE_GUIDS.BY_CONDITION)
             If dTABLE IsNot Nothing Then
                 For II = 0 To (dTABLE.Count - 1)
                     ' The first row of the whole search fills slot 0 without a resize. Every later
@@ -72,7 +72,7 @@ Partial Public Class frmMAIN
 
             'ENTRIES
             dbEntry_GetAllEntriesFullInfoByPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
-            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_DataSet, eTABLETYPE_GUIDS.BY_ENTRY)
+            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_Reader, eTABLETYPE_GUIDS.BY_ENTRY)
             If dTABLE IsNot Nothing Then
                 For IIUB = 0 To (dTABLE.Count - 1)
                     If lvnewITEMS(0) IsNot Nothing Then
@@ -122,7 +122,7 @@ Partial Public Class frmMAIN
 
             'PHYSICIANS
             dbPhysician_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID)
-            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_DataSet, eTABLETYPE_GUIDS.BY_PHYSICIAN)
+            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_Reader, eTABLETYPE_GUIDS.BY_PHYSICIAN)
             If dTABLE IsNot Nothing Then
                 For II = 0 To (dTABLE.Count - 1)
                     If lvnewITEMS(0) IsNot Nothing Then
@@ -164,7 +164,7 @@ Partial Public Class frmMAIN
 
             'MEDICINE_ENTRIES
             dbMedicineEntries_GetAllMedicineEntriesFullInfoByPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
-            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_DataSet, eTABLETYPE_GUIDS.BY_MEDICINE_ENTRIES)
+            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_Reader, eTABLETYPE_GUIDS.BY_MEDICINE_ENTRIES)
             If dTABLE IsNot Nothing Then
                 For II = 0 To (dTABLE.Count - 1)
                     If lvnewITEMS(0) IsNot Nothing Then
@@ -241,7 +241,7 @@ Partial Public Class frmMAIN
 
             'MEDICINE
             dbMedicine_GetAllMedicineNotPresentInMedicineEntries(sV.CUR_GUID.SELECTED_PERSON_GUID)
-            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_DataSet, eTABLETYPE_GUIDS.BY_MEDICINE)
+            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_Reader, eTABLETYPE_GUIDS.BY_MEDICINE)
             If dTABLE IsNot Nothing Then
                 For II = 0 To (dTABLE.Count - 1)
                     If lvnewITEMS(0) IsNot Nothing Then
@@ -291,7 +291,7 @@ Partial Public Class frmMAIN
 
             'FILES
             dbFile_GetAllFilesFullInfoByPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
-            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_DataSet, eTABLETYPE_GUIDS.BY_FILES)
+            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_Reader, eTABLETYPE_GUIDS.BY_FILES)
             If dTABLE IsNot Nothing Then
                 For II = 0 To (dTABLE.Count - 1)
                     If lvnewITEMS(0) IsNot Nothing Then
@@ -362,7 +362,7 @@ Partial Public Class frmMAIN
 
             'PITS
             dbFile_GetAllPITSFullInfoByPerson(sV.CUR_GUID.SELECTED_PERSON_GUID)
-            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_DataSet, eTABLETYPE_GUIDS.BY_PIT)
+            dTABLE = pSEARCHDB_INTABLE(sV.DATA.DB_Reader, eTABLETYPE_GUIDS.BY_PIT)
             If dTABLE IsNot Nothing Then
 
                 Dim IB As Integer
@@ -408,11 +408,11 @@ Partial Public Class frmMAIN
             dRW = Nothing
             dTABLE = Nothing
 
-            ' Each pSEARCHDB_INTABLE call reads sV.DATA.DB_DataSet right after the load call
+            ' Each pSEARCHDB_INTABLE call reads sV.DATA.DB_Reader right after the load call
             ' before it, so every load must come before its read. After the last read the shared
             ' data set is dropped, and any later reader sees Nothing until something loads it
             ' again.
-            sV.DATA.DB_DataSet = Nothing
+            sV.DATA.DB_Reader = Nothing
 
             ' Slot 0 is still Nothing only when all seven sources returned no rows, so nothing is
             ' added and the list stays empty.

@@ -111,24 +111,24 @@ Partial Public Class frmMAIN
         Dim frm As New MedRec.frmOUTLOOK
 
         Try
-            ' The query leaves its reader in modVAR.sV.DATA.DB_DataSet. When that is Nothing, no
+            ' The query leaves its reader in modVAR.sV.DATA.DB_Reader. When that is Nothing, no
             ' dialog and no message are shown.
             modDB_Entries.dbEntry_GetRecToAPPOUTLOOK(modVAR.sV.CUR_GUID.SELECTED_ENTRY_GUID)
-            If Not modVAR.sV.DATA.DB_DataSet Is Nothing Then
+            If Not modVAR.sV.DATA.DB_Reader Is Nothing Then
                 ' Despite its name, btnCANCEL is the loop flag. It stays True while NextResult
                 ' reports another result set. Each set contributes at most its first row, and
                 ' later sets overwrite earlier values.
                 Do While btnCANCEL
-                    If modVAR.sV.DATA.DB_DataSet.Read() Then
+                    If modVAR.sV.DATA.DB_Reader.Read() Then
 
-                        modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.SUBJECT = modCRYPT.Decrypt(modVAR.sV.DATA.DB_DataSet("TITLE"))
+                        modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.SUBJECT = modCRYPT.Decrypt(modVAR.sV.DATA.DB_Reader("TITLE"))
 
                         ' The location becomes "INSTITUTE (NAME (SPECIALIZATION))" when a
                         ' specialization is present. Otherwise it is "INSTITUTE (NAME)".
-                        Dim locationText As String = modCRYPT.Decrypt(modVAR.sV.DATA.DB_DataSet("MEDINSTITUTE_NAME")) & " (" & modCRYPT.Decrypt(modVAR.sV.DATA.DB_DataSet("NAME"))
-                        If Not modVAR.sV.DATA.DB_DataSet("SPECIALIZATION") Is DBNull.Value Then
-                            If Not String.IsNullOrEmpty(modCRYPT.Decrypt(modVAR.sV.DATA.DB_DataSet("SPECIALIZATION"))) Then
-                                locationText = locationText & " (" & modCRYPT.Decrypt(modVAR.sV.DATA.DB_DataSet("SPECIALIZATION")) & "))"
+                        Dim locationText As String = modCRYPT.Decrypt(modVAR.sV.DATA.DB_Reader("MEDINSTITUTE_NAME")) & " (" & modCRYPT.Decrypt(modVAR.sV.DATA.DB_Reader("NAME"))
+                        If Not modVAR.sV.DATA.DB_Reader("SPECIALIZATION") Is DBNull.Value Then
+                            If Not String.IsNullOrEmpty(modCRYPT.Decrypt(modVAR.sV.DATA.DB_Reader("SPECIALIZATION"))) Then
+                                locationText = locationText & " (" & modCRYPT.Decrypt(modVAR.sV.DATA.DB_Reader("SPECIALIZATION")) & "))"
                             Else
                                 locationText = locationText & ")"
                             End If
@@ -139,20 +139,20 @@ Partial Public Class frmMAIN
 
                         ' The date is parsed from its string form, so the parse follows the
                         ' current culture.
-                        modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.APPSTART = Convert.ToDateTime(modVAR.sV.DATA.DB_DataSet("DATE").ToString)
+                        modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.APPSTART = Convert.ToDateTime(modVAR.sV.DATA.DB_Reader("DATE").ToString)
                         ' The end equals the start, so the appointment has zero length.
                         modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.APPEND = modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.APPSTART
                         modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.REMINDER = True
                         modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.REMINDERBEFOREMIN = 30
-                        modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.BODY = modCRYPT.Decrypt(modVAR.sV.DATA.DB_DataSet("CONTENT"))
+                        modVAR.sV.CUR_OTHER.ENTRY_APPTO_OUTLOOK.BODY = modCRYPT.Decrypt(modVAR.sV.DATA.DB_Reader("CONTENT"))
 
                     End If
-                    btnCANCEL = modVAR.sV.DATA.DB_DataSet.NextResult
+                    btnCANCEL = modVAR.sV.DATA.DB_Reader.NextResult
                 Loop
                 ' The shared reader is closed and cleared before the dialog opens, so later
                 ' callers find it empty.
-                modVAR.sV.DATA.DB_DataSet.Close()
-                modVAR.sV.DATA.DB_DataSet = Nothing
+                modVAR.sV.DATA.DB_Reader.Close()
+                modVAR.sV.DATA.DB_Reader = Nothing
 
                 frm.ShowDialog(Me)
                 If Not frm.IsDisposed Then
@@ -164,9 +164,9 @@ Partial Public Class frmMAIN
             End If
 
         Catch ex As Exception
-            If Not modVAR.sV.DATA.DB_DataSet Is Nothing Then
-                modVAR.sV.DATA.DB_DataSet.Close()
-                modVAR.sV.DATA.DB_DataSet = Nothing
+            If Not modVAR.sV.DATA.DB_Reader Is Nothing Then
+                modVAR.sV.DATA.DB_Reader.Close()
+                modVAR.sV.DATA.DB_Reader = Nothing
             End If
             ' The message title is the form name plus the method name, and the body adds the
             ' exception source and the failing method.

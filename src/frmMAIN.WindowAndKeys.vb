@@ -238,7 +238,7 @@ Partial Public Class frmMAIN
 
         sSTAT_p1.Text = pDisplayText("Closing database, one moment please...", 293)
 
-        sV.DATA.DB_DataSet = Nothing
+        sV.DATA.DB_Reader = Nothing
 
         Me.Cursor = Cursors.WaitCursor
         ' Lets the status text and wait cursor repaint before pCloseDB blocks the UI thread.

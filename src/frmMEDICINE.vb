@@ -21,7 +21,7 @@ Public Class frmMEDICINE
 
             ' load the data
             dbMedicine_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID)
-            If sV.DATA.DB_DataSet IsNot Nothing Then
+            If sV.DATA.DB_Reader IsNot Nothing Then
 
                 Dim lstItem As ListViewItem
                 ' Starts as one empty slot. mliARR(0) being Nothing marks "no rows yet", so the
@@ -36,29 +36,29 @@ Public Class frmMEDICINE
                 While bSuccess
 
                     ' LOOP through the records in the result set
-                    While sV.DATA.DB_DataSet.Read
+                    While sV.DATA.DB_Reader.Read
 
                         ' redim preservation of the array
                         If mliARR(0) IsNot Nothing Then ReDim Preserve mliARR(mliARR.GetUpperBound(0) + 1)
 
                         ' create new listviewitem
-                        lstItem = New ListViewItem(New String(Decrypt(sV.DATA.DB_DataSet.Item("NAME")).ToArray))
+                        lstItem = New ListViewItem(New String(Decrypt(sV.DATA.DB_Reader.Item("NAME")).ToArray))
                         lstItem.Name = "MEDICINE"
                         ' Every handler finds records through New Guid(Tag.ToString), so Tag must
                         ' keep a value whose string form parses as a GUID.
-                        lstItem.Tag = sV.DATA.DB_DataSet.Item("GUID")
+                        lstItem.Tag = sV.DATA.DB_Reader.Item("GUID")
 
                         ' handling of null columns
-                        lstItem.SubItems.Add(Decrypt(sV.DATA.DB_DataSet.Item("CONCENTRATION"))).Name = "CONCENTRATION"
+                        lstItem.SubItems.Add(Decrypt(sV.DATA.DB_Reader.Item("CONCENTRATION"))).Name = "CONCENTRATION"
                         ' MEDTYPE and MEDCLASS may be DBNull. An empty subitem is added instead,
                         ' so every row keeps four subitems in the same order as the columns added
                         ' in the Load handler.
-                        If sV.DATA.DB_DataSet("MEDTYPE") IsNot DBNull.Value Then
-                            lstItem.SubItems.Add(Decrypt(sV.DATA.DB_DataSet.Item("MEDTYPE"))).Name = "MEDTYPE"
+                        If sV.DATA.DB_Reader("MEDTYPE") IsNot DBNull.Value Then
+                            lstItem.SubItems.Add(Decrypt(sV.DATA.DB_Reader.Item("MEDTYPE"))).Name = "MEDTYPE"
                         Else : lstItem.SubItems.Add("").Name = "MEDTYPE"
                         End If
-                        If sV.DATA.DB_DataSet("MEDCLASS") IsNot DBNull.Value Then
-                            lstItem.SubItems.Add(Decrypt(sV.DATA.DB_DataSet.Item("MEDCLASS"))).Name = "MEDCLASS"
+                        If sV.DATA.DB_Reader("MEDCLASS") IsNot DBNull.Value Then
+                            lstItem.SubItems.Add(Decrypt(sV.DATA.DB_Reader.Item("MEDCLASS"))).Name = "MEDCLASS"
                         Else : lstItem.SubItems.Add("").Name = "MEDCLASS"
                         End If
                         ' add listviewitem to array
@@ -69,7 +69,7 @@ Public Class frmMEDICINE
                     ' Moves the reader to the next result set. The outer loop ends when NextResult
                     ' returns False, so rows from every set the query returns are gathered into
                     ' one list.
-                    bSuccess = sV.DATA.DB_DataSet.NextResult
+                    bSuccess = sV.DATA.DB_Reader.NextResult
                 End While
 
                 ' add array with records to listview
@@ -85,8 +85,8 @@ Public Class frmMEDICINE
                 lstMEDICINE.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
                 ' Closes the shared reader and clears it, so the next database call does not find
                 ' this one still open.
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
 
             End If
 

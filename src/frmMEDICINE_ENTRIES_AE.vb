@@ -13,7 +13,7 @@ Public Class frmMEDICINE_ENTRIES_AE
     Try
       
       dbMedicine_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID)
-      If sV.DATA.DB_DataSet IsNot Nothing Then
+      If sV.DATA.DB_Reader IsNot Nothing Then
         
         Dim lvi       As ListViewItem
         Dim lviArray()    As ListViewItem = New ListViewItem(0) {}
@@ -25,7 +25,7 @@ Public Class frmMEDICINE_ENTRIES_AE
           ' reports there are no more.
           While bFirst
             
-            While sV.DATA.DB_DataSet.Read()
+            While sV.DATA.DB_Reader.Read()
               
               ' The array starts with one empty slot and grows only when slot 0 is already filled,
               ' so n rows give exactly n items. With no rows, slot 0 stays Nothing.
@@ -35,28 +35,28 @@ Public Class frmMEDICINE_ENTRIES_AE
                 
               End If
               
-              lvi = New ListViewItem(New String(Decrypt(sV.DATA.DB_DataSet.Item("NAME")).ToArray))
+              lvi = New ListViewItem(New String(Decrypt(sV.DATA.DB_Reader.Item("NAME")).ToArray))
               lvi.Name = "MEDICINE"
               ' The Tag holds the medicine GUID. Other methods rebuild it with New
               ' Guid(Tag.ToString) to find or select a row, so it must stay a GUID value.
-              lvi.Tag = sV.DATA.DB_DataSet.Item("GUID")
+              lvi.Tag = sV.DATA.DB_Reader.Item("GUID")
               ' Sub-items keep a fixed order: 1 is concentration, 2 is type and 3 is class.
               ' lstMEDICINE_SelectedIndexChanged reads them by position, so this order must not
               ' change.
-              lvi.SubItems.Add(Decrypt(sV.DATA.DB_DataSet.Item("CONCENTRATION"))).Name = "CONCENTRATION"
+              lvi.SubItems.Add(Decrypt(sV.DATA.DB_Reader.Item("CONCENTRATION"))).Name = "CONCENTRATION"
               ' A missing type still adds an empty sub-item, so the class always stays at index 3.
-              If Not sV.DATA.DB_DataSet.Item("MEDTYPE") Is DBNull.Value Then
+              If Not sV.DATA.DB_Reader.Item("MEDTYPE") Is DBNull.Value Then
                 
-                lvi.SubItems.Add(Decrypt(sV.DATA.DB_DataSet.Item("MEDTYPE"))).Name = "MEDTYPE"
+                lvi.SubItems.Add(Decrypt(sV.DATA.DB_Reader.Item("MEDTYPE"))).Name = "MEDTYPE"
                 
               Else
                 
                 lvi.SubItems.Add("").Name = "MEDTYPE"
                 
               End If
-              If Not sV.DATA.DB_DataSet.Item("MEDCLASS") Is DBNull.Value Then
+              If Not sV.DATA.DB_Reader.Item("MEDCLASS") Is DBNull.Value Then
                 
-                lvi.SubItems.Add(Decrypt(sV.DATA.DB_DataSet.Item("MEDCLASS"))).Name = "MEDCLASS"
+                lvi.SubItems.Add(Decrypt(sV.DATA.DB_Reader.Item("MEDCLASS"))).Name = "MEDCLASS"
                 
               Else
                 
@@ -71,7 +71,7 @@ Public Class frmMEDICINE_ENTRIES_AE
             
             ' The return value of NextResult controls the outer loop, so it must be read only
             ' after the current result set has been fully consumed.
-            bFirst = sV.DATA.DB_DataSet.NextResult()
+            bFirst = sV.DATA.DB_Reader.NextResult()
             
           End While
           
@@ -91,8 +91,8 @@ Public Class frmMEDICINE_ENTRIES_AE
         
         ' The reader is shared through sV.DATA. It is closed and cleared here so the next database
         ' call starts without an open reader.
-        sV.DATA.DB_DataSet.Close()
-        sV.DATA.DB_DataSet = Nothing
+        sV.DATA.DB_Reader.Close()
+        sV.DATA.DB_Reader = Nothing
   
       End If
   

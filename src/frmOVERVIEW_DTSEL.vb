@@ -6,7 +6,7 @@ Public Class frmOVERVIEW_DTSEL
             ' Cleared first so the null check after the Select only sees a reader opened by this
             ' call. A table type with no case here (BY_DATE) leaves it Nothing, and the list is
             ' left untouched.
-            sV.DATA.DB_DataSet = Nothing
+            sV.DATA.DB_Reader = Nothing
             lstOVERVIEW.Columns.Clear()
 
             ' Each branch adds its own column headers, then asks for that person's rows. The row
@@ -32,52 +32,52 @@ Public Class frmOVERVIEW_DTSEL
                     dbMedicine_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID)
             End Select
 
-            If Not sV.DATA.DB_DataSet Is Nothing Then
+            If Not sV.DATA.DB_Reader Is Nothing Then
                 Dim cLV As ListViewItem
                 ' Starts with one empty slot that the first row fills; each later row grows the
                 ' array by one. Three rows end with an upper bound of 2. With no rows, slot 0
                 ' stays Nothing and AddRange is skipped.
                 Dim aLI() As ListViewItem = {Nothing}
                 lstOVERVIEW.Items.Clear()
-                Do While sV.DATA.DB_DataSet.Read
+                Do While sV.DATA.DB_Reader.Read
                     If Not aLI(0) Is Nothing Then ReDim Preserve aLI(aLI.GetUpperBound(0) + 1)
                     Select Case sV.OVERVIEW.DTSEL_TBL
                         Case eTABLETYPE_GUIDS.BY_CONDITION
-                            cLV = New ListViewItem(Decrypt(sV.DATA.DB_DataSet("CONDITION")))
+                            cLV = New ListViewItem(Decrypt(sV.DATA.DB_Reader("CONDITION")))
                             ' The GUID in Tag is what Load compares, as text, against the saved
                             ' selection arrays to re-check items.
-                            cLV.Tag = sV.DATA.DB_DataSet("GUID")
+                            cLV.Tag = sV.DATA.DB_Reader("GUID")
                             aLI(aLI.GetUpperBound(0)) = cLV
                             cLV = Nothing
                         Case eTABLETYPE_GUIDS.BY_PHYSICIAN
-                            cLV = New ListViewItem(Decrypt(sV.DATA.DB_DataSet("NAME")))
-                            cLV.Tag = sV.DATA.DB_DataSet("GUID")
-                            cLV.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("SPECIALIZATION")))
-                            cLV.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("MEDINSTITUTE_NAME")))
+                            cLV = New ListViewItem(Decrypt(sV.DATA.DB_Reader("NAME")))
+                            cLV.Tag = sV.DATA.DB_Reader("GUID")
+                            cLV.SubItems.Add(Decrypt(sV.DATA.DB_Reader("SPECIALIZATION")))
+                            cLV.SubItems.Add(Decrypt(sV.DATA.DB_Reader("MEDINSTITUTE_NAME")))
                             aLI(aLI.GetUpperBound(0)) = cLV
                             cLV = Nothing
                         Case eTABLETYPE_GUIDS.BY_ENTRY
-                            cLV = New ListViewItem(Decrypt(sV.DATA.DB_DataSet("TITLE")))
-                            cLV.Tag = sV.DATA.DB_DataSet("GUID")
+                            cLV = New ListViewItem(Decrypt(sV.DATA.DB_Reader("TITLE")))
+                            cLV.Tag = sV.DATA.DB_Reader("GUID")
                             ' The yyyy-MM-dd form makes the text order of the date column match
                             ' the order of the dates.
-                            Dim cENTRYDATE As DateTime = Convert.ToDateTime(sV.DATA.DB_DataSet("DATE"))
+                            Dim cENTRYDATE As DateTime = Convert.ToDateTime(sV.DATA.DB_Reader("DATE"))
                             cLV.SubItems.Add(cENTRYDATE.ToString("yyyy-MM-dd"))
-                            cLV.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("CONTENT")))
+                            cLV.SubItems.Add(Decrypt(sV.DATA.DB_Reader("CONTENT")))
                             aLI(aLI.GetUpperBound(0)) = cLV
                             cLV = Nothing
                         Case eTABLETYPE_GUIDS.BY_MEDICINE
-                            cLV = New ListViewItem(Decrypt(sV.DATA.DB_DataSet("NAME")))
-                            cLV.Tag = sV.DATA.DB_DataSet("GUID")
+                            cLV = New ListViewItem(Decrypt(sV.DATA.DB_Reader("NAME")))
+                            cLV.Tag = sV.DATA.DB_Reader("GUID")
                             ' NULL columns add no subitem, so such a row has fewer subitems than
                             ' the list has columns.
-                            If sV.DATA.DB_DataSet("CONCENTRATION") IsNot DBNull.Value Then
-                                cLV.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("CONCENTRATION")))
-                            ElseIf sV.DATA.DB_DataSet("MEDTYPE") IsNot DBNull.Value Then
+                            If sV.DATA.DB_Reader("CONCENTRATION") IsNot DBNull.Value Then
+                                cLV.SubItems.Add(Decrypt(sV.DATA.DB_Reader("CONCENTRATION")))
+                            ElseIf sV.DATA.DB_Reader("MEDTYPE") IsNot DBNull.Value Then
                                 cLV.SubItems.Add("")
                             End If
-                            If sV.DATA.DB_DataSet("MEDTYPE") IsNot DBNull.Value Then
-                                cLV.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("MEDTYPE")))
+                            If sV.DATA.DB_Reader("MEDTYPE") IsNot DBNull.Value Then
+                                cLV.SubItems.Add(Decrypt(sV.DATA.DB_Reader("MEDTYPE")))
                             End If
                             aLI(aLI.GetUpperBound(0)) = cLV
                             cLV = Nothing
@@ -93,15 +93,15 @@ Public Class frmOVERVIEW_DTSEL
                 lstOVERVIEW.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
 
                 ' Closed and cleared so the shared reader slot is not left open for the next load.
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
         Catch ex As Exception
             ' The error is only shown and not rethrown, so Load goes on with whatever rows were
             ' loaded.
-            If sV.DATA.DB_DataSet IsNot Nothing Then
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+            If sV.DATA.DB_Reader IsNot Nothing Then
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
             MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

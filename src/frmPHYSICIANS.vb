@@ -14,13 +14,13 @@ Public Class frmPHYSICIANS
     Try
       dbPhysician_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID)
 
-      If sV.DATA.DB_DataSet IsNot Nothing Then
+      If sV.DATA.DB_Reader IsNot Nothing Then
         Dim lstVWITEM_PHYSICIAN As ListViewItem
         Dim alstVWITEMS(0) As ListViewItem
 
         lstPHYSICIANS.Items.Clear()
         While bFETCH_ALL
-          While sV.DATA.DB_DataSet.Read()
+          While sV.DATA.DB_Reader.Read()
             ' The array starts with one empty slot and grows only once slot 0 is filled, so the
             ' last slot is always the one to write. On an empty result slot 0 stays Nothing and
             ' nothing is added to the list.
@@ -28,19 +28,19 @@ Public Class frmPHYSICIANS
               ReDim Preserve alstVWITEMS(alstVWITEMS.GetUpperBound(0) + 1)
             End If
 
-            lstVWITEM_PHYSICIAN = New ListViewItem(Decrypt(sV.DATA.DB_DataSet("NAME")).ToArray())
+            lstVWITEM_PHYSICIAN = New ListViewItem(Decrypt(sV.DATA.DB_Reader("NAME")).ToArray())
             lstVWITEM_PHYSICIAN.Name = "PHYSICIAN"
-            lstVWITEM_PHYSICIAN.Tag = sV.DATA.DB_DataSet("GUID")
+            lstVWITEM_PHYSICIAN.Tag = sV.DATA.DB_Reader("GUID")
 
             ' SPECIALIZATION may be DBNull. An empty subitem is added anyway so that INSTITUTE
             ' always lands in the third column.
-            If sV.DATA.DB_DataSet("SPECIALIZATION") IsNot DBNull.Value Then
-              lstVWITEM_PHYSICIAN.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("SPECIALIZATION"))).Name = "SPECIALIZATION"
+            If sV.DATA.DB_Reader("SPECIALIZATION") IsNot DBNull.Value Then
+              lstVWITEM_PHYSICIAN.SubItems.Add(Decrypt(sV.DATA.DB_Reader("SPECIALIZATION"))).Name = "SPECIALIZATION"
             Else
               lstVWITEM_PHYSICIAN.SubItems.Add("").Name = "SPECIALIZATION"
             End If
 
-            lstVWITEM_PHYSICIAN.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("MEDINSTITUTE_NAME"))).Name = "INSTITUTE"
+            lstVWITEM_PHYSICIAN.SubItems.Add(Decrypt(sV.DATA.DB_Reader("MEDINSTITUTE_NAME"))).Name = "INSTITUTE"
 
             alstVWITEMS(alstVWITEMS.GetUpperBound(0)) = lstVWITEM_PHYSICIAN
             lstVWITEM_PHYSICIAN = Nothing
@@ -48,7 +48,7 @@ Public Class frmPHYSICIANS
 
           ' Read() stops at the end of each result set, so NextResult moves on to any further set,
           ' and the outer loop ends when none is left.
-          bFETCH_ALL = sV.DATA.DB_DataSet.NextResult()
+          bFETCH_ALL = sV.DATA.DB_Reader.NextResult()
         End While
 
         If (Not alstVWITEMS(0) Is Nothing) Then
@@ -62,8 +62,8 @@ Public Class frmPHYSICIANS
         lstPHYSICIANS.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
 
         ' The shared reader is closed and cleared so the next data call starts from a fresh one.
-        sV.DATA.DB_DataSet.Close()
-        sV.DATA.DB_DataSet = Nothing
+        sV.DATA.DB_Reader.Close()
+        sV.DATA.DB_Reader = Nothing
       End If
 
     Catch ex As Exception

@@ -39,12 +39,12 @@ Public Class frmPIT_AE
         Try
             dbPIT_ENTRY_GetAll(sV.PIT_EVENTS.PIT_CUR_GUID, eORDER.DESCENDING, False)
 
-            If sV.DATA.DB_DataSet IsNot Nothing Then
+            If sV.DATA.DB_Reader IsNot Nothing Then
                 lstVALUES.Items.Clear()
 
-                With sV.DATA.DB_DataSet
+                With sV.DATA.DB_Reader
                     Do While bNEXTREC
-                        Do While sV.DATA.DB_DataSet.Read
+                        Do While sV.DATA.DB_Reader.Read
                             If arr(0) IsNot Nothing Then
                                 ' Grow by one slot before storing each row after the first.
                                 ReDim Preserve arr(arr.GetUpperBound(0) + 1)
@@ -52,10 +52,10 @@ Public Class frmPIT_AE
 
                             ' The item text is the stored value. CSV and XML export read it back
                             ' from here.
-                            arrSUBI = New ListViewItem(sV.DATA.DB_DataSet.Item("PIT_VALUE").ToString.ToArray)
+                            arrSUBI = New ListViewItem(sV.DATA.DB_Reader.Item("PIT_VALUE").ToString.ToArray)
                             arrSUBI.Name = "VALUE"
 
-                            With sV.DATA.DB_DataSet
+                            With sV.DATA.DB_Reader
                                 ' Tag holds the record GUID. Edit, delete and reselect all parse
                                 ' it back with New Guid(Tag.ToString).
                                 arrSUBI.Tag = .Item("GUID")
@@ -76,7 +76,7 @@ Public Class frmPIT_AE
                         Loop
                         ' NextResult moves to any further result set; the outer loop ends when
                         ' there is none.
-                        bNEXTREC = sV.DATA.DB_DataSet.NextResult
+                        bNEXTREC = sV.DATA.DB_Reader.NextResult
                     Loop
                 End With
 
@@ -85,10 +85,10 @@ Public Class frmPIT_AE
                 If arr(0) IsNot Nothing Then lstVALUES.Items.AddRange(arr)
                 arr = Nothing
                 lstVALUES.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
-                ' dbPIT_ENTRY_GetAll leaves its reader in the shared sV.DATA.DB_DataSet. It is
+                ' dbPIT_ENTRY_GetAll leaves its reader in the shared sV.DATA.DB_Reader. It is
                 ' closed and cleared here once read.
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
 
                 'UPDATE CONTROLS ON 'VALUE' TAB PAGE
                 pUPDATE_CONTROLS()
@@ -173,7 +173,7 @@ Public Class frmPIT_AE
                     'FIRST SUMMARIZE VALUES IN YEAR / MONTH ORGANIZED ARRAY
                     dbPIT_ENTRY_GetAll(sV.PIT_EVENTS.PIT_CUR_GUID, eORDER.DESCENDING, True)
 
-                    If sV.DATA.DB_DataSet IsNot Nothing Then
+                    If sV.DATA.DB_Reader IsNot Nothing Then
                         'FIRST READ VALUES, SUM AND ADD-COUNT PER MONTH
                         Dim sDATE As String
                         Dim iRECS As Integer
@@ -182,9 +182,9 @@ Public Class frmPIT_AE
                         ' first, and within each year months are appended newest first. Both lists
                         ' are reversed after reading so the chart runs oldest to newest.
                         Do While bNEXTREC
-                            Do While sV.DATA.DB_DataSet.Read
+                            Do While sV.DATA.DB_Reader.Read
                                 bFound = False
-                                sDATE = sV.DATA.DB_DataSet.Item("PIT_VALUE_DATETIME").ToString
+                                sDATE = sV.DATA.DB_Reader.Item("PIT_VALUE_DATETIME").ToString
 
                                 'CHECK IF CURRENT YEAR IS ALREADY LISTED, IF NOT ADD THE YEAR + CURRENT MONTH VALUES
                                 'If the year isn't listed yet, then also this must be the same 1st adding month
@@ -208,7 +208,7 @@ Public Class frmPIT_AE
                                             If Date.Parse(sDATE).Month = arrYEAR_MONAVG.Item(iI).MONTHRECvar.Item(iRECS).MONTHvar Then
                                                 bFound = True
                                                 'SUMMARIZE MONTHLY VALUES & TOTAL ADDS
-                                                arrYEAR_MONAVG.Item(iI).MONTHRECvar.Item(iRECS).VALUEvar += Convert.ToDouble(sV.DATA.DB_DataSet.Item("PIT_VALUE"))
+                                                arrYEAR_MONAVG.Item(iI).MONTHRECvar.Item(iRECS).VALUEvar += Convert.ToDouble(sV.DATA.DB_Reader.Item("PIT_VALUE"))
                                                 arrYEAR_MONAVG.Item(iI).MONTHRECvar.Item(iRECS).TOTALADDSvar += 1
                                             End If
                                         Next
@@ -225,7 +225,7 @@ Public Class frmPIT_AE
                                             For iRECS = 0 To arrYEAR_MONAVG.Item(iI).MONTHRECvar.Count - 1
                                                 If Date.Parse(sDATE).Month = arrYEAR_MONAVG.Item(iI).MONTHRECvar.Item(iRECS).MONTHvar Then
                                                     bFound = True
-                                                    arrYEAR_MONAVG.Item(iI).MONTHRECvar.Item(iRECS).VALUEvar += Convert.ToDouble(sV.DATA.DB_DataSet.Item("PIT_VALUE"))
+                                                    arrYEAR_MONAVG.Item(iI).MONTHRECvar.Item(iRECS).VALUEvar += Convert.ToDouble(sV.DATA.DB_Reader.Item("PIT_VALUE"))
                                                     arrYEAR_MONAVG.Item(iI).MONTHRECvar.Item(iRECS).TOTALADDSvar += 1
                                                     Exit For
                                                 End If
@@ -237,13 +237,13 @@ Public Class frmPIT_AE
                                     End If
                                 Next
                             Loop
-                            bNEXTREC = sV.DATA.DB_DataSet.NextResult
+                            bNEXTREC = sV.DATA.DB_Reader.NextResult
                         Loop
                     End If
 
                     'THIRD WE CLOSE AND RELEASE THE DB DATASET
-                    If sV.DATA.DB_DataSet IsNot Nothing Then sV.DATA.DB_DataSet.Close()
-                    sV.DATA.DB_DataSet = Nothing
+                    If sV.DATA.DB_Reader IsNot Nothing Then sV.DATA.DB_Reader.Close()
+                    sV.DATA.DB_Reader = Nothing
 
                     'FOURTH REVERSE NOW THAT THE YEAR AND MONTHLIES ARE WELL ORDERED
                     arrYEAR_MONAVG.Reverse()
@@ -294,30 +294,30 @@ Public Class frmPIT_AE
                     ' order.
                     dbPIT_ENTRY_GetAll(sV.PIT_EVENTS.PIT_CUR_GUID, eORDER.ASCENDING, False)
 
-                    If sV.DATA.DB_DataSet IsNot Nothing Then
-                        With sV.DATA.DB_DataSet
+                    If sV.DATA.DB_Reader IsNot Nothing Then
+                        With sV.DATA.DB_Reader
                             Do While bNEXTREC
-                                Do While sV.DATA.DB_DataSet.Read
+                                Do While sV.DATA.DB_Reader.Read
                                     i = lstVALUES.Items.Count - 1 - iI
 
                                     dpPOINT = New DataPoint()
                                     ' X is the short-date text in the current culture. Tag and
                                     ' ToolTip carry the same date.
-                                    dpPOINT.SetValueXY(FormatDateTime(Convert.ToDateTime(sV.DATA.DB_DataSet.Item("PIT_VALUE_DATETIME").ToString), DateFormat.ShortDate), _
-                                                         Convert.ToDouble(sV.DATA.DB_DataSet.Item("PIT_VALUE")))
-                                    dpPOINT.Tag = FormatDateTime(Convert.ToDateTime(sV.DATA.DB_DataSet.Item("PIT_VALUE_DATETIME").ToString), DateFormat.ShortDate)
-                                    dpPOINT.ToolTip = pDisplayText("Date", 44) & ": " & FormatDateTime(Convert.ToDateTime(sV.DATA.DB_DataSet.Item("PIT_VALUE_DATETIME").ToString), DateFormat.ShortDate).ToString() & vbCrLf & Convert.ToDouble(sV.DATA.DB_DataSet.Item("PIT_VALUE")).ToString & " " & txtUNIT.Text
+                                    dpPOINT.SetValueXY(FormatDateTime(Convert.ToDateTime(sV.DATA.DB_Reader.Item("PIT_VALUE_DATETIME").ToString), DateFormat.ShortDate), _
+                                                         Convert.ToDouble(sV.DATA.DB_Reader.Item("PIT_VALUE")))
+                                    dpPOINT.Tag = FormatDateTime(Convert.ToDateTime(sV.DATA.DB_Reader.Item("PIT_VALUE_DATETIME").ToString), DateFormat.ShortDate)
+                                    dpPOINT.ToolTip = pDisplayText("Date", 44) & ": " & FormatDateTime(Convert.ToDateTime(sV.DATA.DB_Reader.Item("PIT_VALUE_DATETIME").ToString), DateFormat.ShortDate).ToString() & vbCrLf & Convert.ToDouble(sV.DATA.DB_Reader.Item("PIT_VALUE")).ToString & " " & txtUNIT.Text
                                     chartPIT.Series(txtNAME.Text).Points.Add(dpPOINT)
                                     dpPOINT = Nothing
                                 Loop
-                                bNEXTREC = sV.DATA.DB_DataSet.NextResult
+                                bNEXTREC = sV.DATA.DB_Reader.NextResult
                             Loop
                         End With
                     End If
 
                     'THIRD WE CLOSE AND RELEASE THE DB DATASET!!!!!
-                    If sV.DATA.DB_DataSet IsNot Nothing Then sV.DATA.DB_DataSet.Close()
-                    sV.DATA.DB_DataSet = Nothing
+                    If sV.DATA.DB_Reader IsNot Nothing Then sV.DATA.DB_Reader.Close()
+                    sV.DATA.DB_Reader = Nothing
 
                     chartPIT.Series(txtNAME.Text).XValueType = DataVisualization.Charting.ChartValueType.DateTime
                     chartPIT.Series(txtNAME.Text).YValueType = DataVisualization.Charting.ChartValueType.Double

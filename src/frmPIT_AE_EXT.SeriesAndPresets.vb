@@ -297,25 +297,25 @@ Partial Public Class frmPIT_AE_EXT
             If My.Settings.PITAdvSavePreset = False Then Exit Sub
 
             dbPIT_ENTRY_PRESET_GetAll(sV.PIT_EVENTS.PIT_CUR_GUID)
-            If sV.DATA.DB_DataSet Is Nothing Then Exit Sub
+            If sV.DATA.DB_Reader Is Nothing Then Exit Sub
             With sV.PIT_ENTRIES_EVENTS
                 .PIT_ADVVIEW_EVENTS = Nothing
-                Do While sV.DATA.DB_DataSet.Read
-                    gCHILD = New Guid(sV.DATA.DB_DataSet("CHILD_PIT_GUID").ToString)
+                Do While sV.DATA.DB_Reader.Read
+                    gCHILD = New Guid(sV.DATA.DB_Reader("CHILD_PIT_GUID").ToString)
                     If gCHILD <> Guid.Empty Then
                         oPIT = dbPIT(gCHILD)
                         ReDim Preserve .PIT_ADVVIEW_DTS(.PIT_ADVVIEW_DTS.Length)
                         .PIT_ADVVIEW_DTS(.PIT_ADVVIEW_DTS.Length - 1) = New sPIT_DATASETS With {.PIT_GUID = gCHILD, .PIT_NAME = oPIT.PIT_NAME, .PIT_UNIT = oPIT.PIT_UNIT, .PERSON_OWNER_GUID = oPIT.PERSON_GUID, .PERSON_OWNER_NAME = dbPerson(oPIT.PERSON_GUID).NAME}
                     End If
-                    gCHILD = New Guid(sV.DATA.DB_DataSet("CHILD_ENTRY_GUID").ToString)
+                    gCHILD = New Guid(sV.DATA.DB_Reader("CHILD_ENTRY_GUID").ToString)
                     If gCHILD <> Guid.Empty Then
                         If .PIT_ADVVIEW_EVENTS Is Nothing Then ReDim .PIT_ADVVIEW_EVENTS(0) Else ReDim Preserve .PIT_ADVVIEW_EVENTS(.PIT_ADVVIEW_EVENTS.GetUpperBound(0) + 1)
                         .PIT_ADVVIEW_EVENTS(.PIT_ADVVIEW_EVENTS.GetUpperBound(0)).oTOPIC = dbCondition(gCHILD)
                     End If
                 Loop
             End With
-            sV.DATA.DB_DataSet.Close()
-            sV.DATA.DB_DataSet = Nothing
+            sV.DATA.DB_Reader.Close()
+            sV.DATA.DB_Reader = Nothing
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -69,26 +69,26 @@ Public Class frmPIT_AE_EXT_DS
         Dim bCONT_READ As Boolean = True
         Try
             dbPIT_GetAllByPerson(pGUID)
-            If sV.DATA.DB_DataSet IsNot Nothing Then
+            If sV.DATA.DB_Reader IsNot Nothing Then
                 Dim lviTEMP() As ListViewItem = Nothing
                 Dim lvi As ListViewItem
                 ReDim lviTEMP(0)
 
                 lstPITDS_ALL.Items.Clear()
                 Do While bCONT_READ = True
-                    Do While sV.DATA.DB_DataSet.Read()
+                    Do While sV.DATA.DB_Reader.Read()
                         If lviTEMP(0) IsNot Nothing Then ReDim Preserve lviTEMP(lviTEMP.GetUpperBound(0) + 1)
                         ' Name and unit are stored encrypted and are decrypted for display; the
                         ' active flag is shown as stored.
-                        lvi = New ListViewItem(New String(Decrypt(sV.DATA.DB_DataSet("PIT_NAME")).ToArray))
-                        lvi.Tag = sV.DATA.DB_DataSet("GUID")
-                        lvi.SubItems.Add(Decrypt(sV.DATA.DB_DataSet("PIT_UNIT")))
-                        lvi.SubItems.Add(sV.DATA.DB_DataSet("PIT_ACTIVE").ToString)
+                        lvi = New ListViewItem(New String(Decrypt(sV.DATA.DB_Reader("PIT_NAME")).ToArray))
+                        lvi.Tag = sV.DATA.DB_Reader("GUID")
+                        lvi.SubItems.Add(Decrypt(sV.DATA.DB_Reader("PIT_UNIT")))
+                        lvi.SubItems.Add(sV.DATA.DB_Reader("PIT_ACTIVE").ToString)
                         lviTEMP(lviTEMP.GetUpperBound(0)) = lvi
                         lvi = Nothing
                     Loop
                     ' Moves to the next result set; the outer loop ends when there is none left.
-                    bCONT_READ = sV.DATA.DB_DataSet.NextResult()
+                    bCONT_READ = sV.DATA.DB_Reader.NextResult()
                 Loop
                 If lviTEMP(0) IsNot Nothing Then lstPITDS_ALL.Items.AddRange(lviTEMP)
                 lviTEMP = Nothing
@@ -97,8 +97,8 @@ Public Class frmPIT_AE_EXT_DS
                 lstPITDS_ALL.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
                 ' The shared reader is closed and cleared so the next query starts without an open
                 ' reader.
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbNewLine & vbNewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]", Me.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -547,46 +547,46 @@ Public Class frmPRINT
                 If Not bGOTONEXTPAGE Then
                     'MEDICINE
                     If sPRINT.SINGLE_APPOINTMENT_EVENTS.MEDICINE_WASDRAWED = False Then
-                        ' The query leaves its reader in sV.DATA.DB_DataSet. Every result set is
+                        ' The query leaves its reader in sV.DATA.DB_Reader. Every result set is
                         ' read through NextResult, and rows are numbered 1., 2., ... across all of
                         ' them.
                         dbMedicineEntry_GetAllByEntry(sV.CUR_GUID.SELECTED_PERSON_GUID, oENTRY.GUID)
                         sPRINT.SINGLE_APPOINTMENT_EVENTS.MEDICINE_HASRECORDS = False
-                        If sV.DATA.DB_DataSet IsNot Nothing Then
+                        If sV.DATA.DB_Reader IsNot Nothing Then
                             fNextResult = True
                             StrInterim = String.Empty
                             counter = 0
                             Do While fNextResult = True
-                                Do While sV.DATA.DB_DataSet.Read = True
+                                Do While sV.DATA.DB_Reader.Read = True
                                     If StrInterim <> String.Empty Then StrInterim = StrInterim & vbCrLf
                                     counter += 1
                                     StrInterim = StrInterim & counter.ToString & ". " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("NAME")) & " " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("CONCENTRATION"))
-                                    If Not sV.DATA.DB_DataSet.Item("UNIT") Is DBNull.Value Then
-                                        StrInterim = StrInterim & " (" & Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY")) & " " & Decrypt(sV.DATA.DB_DataSet.Item("UNIT"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("NAME")) & " " & _
+                                    Decrypt(sV.DATA.DB_Reader.Item("CONCENTRATION"))
+                                    If Not sV.DATA.DB_Reader.Item("UNIT") Is DBNull.Value Then
+                                        StrInterim = StrInterim & " (" & Decrypt(sV.DATA.DB_Reader.Item("QUANTITY")) & " " & Decrypt(sV.DATA.DB_Reader.Item("UNIT"))
                                     Else
-                                        StrInterim = StrInterim & " (" & Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY"))
+                                        StrInterim = StrInterim & " (" & Decrypt(sV.DATA.DB_Reader.Item("QUANTITY"))
                                     End If
                                     'START_DATE
                                     StrInterim = StrInterim & " -"
                                     ' A start date later than now shows the start date instead of
                                     ' an end status.
-                                    intDATE_COMP = Date.Compare(Convert.ToDateTime(sV.DATA.DB_DataSet.Item("START_DATE")), Date.Now)
+                                    intDATE_COMP = Date.Compare(Convert.ToDateTime(sV.DATA.DB_Reader.Item("START_DATE")), Date.Now)
                                     If intDATE_COMP > 0 Then
-                                        sDATE = Convert.ToDateTime(sV.DATA.DB_DataSet.Item("START_DATE"))
+                                        sDATE = Convert.ToDateTime(sV.DATA.DB_Reader.Item("START_DATE"))
                                         StrInterim = StrInterim & " " & modFUNC.pDisplayText("Prescription start date", 28) & _
                                     ": " & sDATE.ToLongDateString.ToString
                                     Else
                                         ' NO_END_DATE is read as a byte; 1 means ongoing with no
                                         ' end date.
-                                        If Convert.ToByte(sV.DATA.DB_DataSet.Item("NO_END_DATE")) = 1 Then
+                                        If Convert.ToByte(sV.DATA.DB_Reader.Item("NO_END_DATE")) = 1 Then
                                             StrInterim = StrInterim & " " & modFUNC.pDisplayText("Prescription is ongoing.", 55)
                                         Else
                                             'END_DATE
-                                            strDATE = CStr(DateTime.Parse(sV.DATA.DB_DataSet.Item("END_DATE").ToString.Trim).Year) & "-" & _
-                                                          CStr(DateTime.Parse(sV.DATA.DB_DataSet.Item("END_DATE").ToString.Trim).Month) & "-" & _
-                                                          CStr(DateTime.Parse(sV.DATA.DB_DataSet.Item("END_DATE").ToString.Trim).Day)
+                                            strDATE = CStr(DateTime.Parse(sV.DATA.DB_Reader.Item("END_DATE").ToString.Trim).Year) & "-" & _
+                                                          CStr(DateTime.Parse(sV.DATA.DB_Reader.Item("END_DATE").ToString.Trim).Month) & "-" & _
+                                                          CStr(DateTime.Parse(sV.DATA.DB_Reader.Item("END_DATE").ToString.Trim).Day)
                                             intDATE_COMP = Date.Compare(Convert.ToDateTime(strDATE), Date.Now)
                                             If intDATE_COMP < 0 Then
                                                 bDATE_FUTURE = False
@@ -603,12 +603,12 @@ Public Class frmPRINT
                                     StrInterim = StrInterim & ")"
                                     sPRINT.SINGLE_APPOINTMENT_EVENTS.MEDICINE_HASRECORDS = True
                                 Loop
-                                fNextResult = sV.DATA.DB_DataSet.NextResult
+                                fNextResult = sV.DATA.DB_Reader.NextResult
                             Loop
                             ' The reader is shared through sV.DATA, so it is closed and cleared
                             ' before the files and point-in-time queries put theirs there.
-                            sV.DATA.DB_DataSet.Close()
-                            sV.DATA.DB_DataSet = Nothing
+                            sV.DATA.DB_Reader.Close()
+                            sV.DATA.DB_Reader = Nothing
                             If sPRINT.SINGLE_APPOINTMENT_EVENTS.MEDICINE_HASRECORDS Then
                                 'get the length of the string with milliGraphics.MeasureString(string, font, size)
                                 e.Graphics.MeasureString(StrInterim, RegularNonBold, New SizeF(pageWidth, pageHeight - Y), fmt, charsother, lines)
@@ -636,22 +636,22 @@ Public Class frmPRINT
                     If sPRINT.SINGLE_APPOINTMENT_EVENTS.FILES_WASDRAWED = False Then
                         dbFile_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID, eTABLETYPE_GUIDS.BY_ENTRY, oENTRY.GUID)
                         sPRINT.SINGLE_APPOINTMENT_EVENTS.FILES_HASRECORDS = False
-                        If sV.DATA.DB_DataSet IsNot Nothing Then
+                        If sV.DATA.DB_Reader IsNot Nothing Then
                             fNextResult = True
                             StrInterim = String.Empty
                             counter = 0
                             Do While fNextResult = True
-                                Do While sV.DATA.DB_DataSet.Read = True
+                                Do While sV.DATA.DB_Reader.Read = True
                                     If StrInterim <> String.Empty Then StrInterim = StrInterim & vbCrLf
                                     counter += 1
                                     StrInterim = StrInterim & counter.ToString & ". " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("FILENAME"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("FILENAME"))
                                     sPRINT.SINGLE_APPOINTMENT_EVENTS.FILES_HASRECORDS = True
                                 Loop
-                                fNextResult = sV.DATA.DB_DataSet.NextResult
+                                fNextResult = sV.DATA.DB_Reader.NextResult
                             Loop
-                            sV.DATA.DB_DataSet.Close()
-                            sV.DATA.DB_DataSet = Nothing
+                            sV.DATA.DB_Reader.Close()
+                            sV.DATA.DB_Reader = Nothing
                             If sPRINT.SINGLE_APPOINTMENT_EVENTS.FILES_HASRECORDS Then
                                 'get the length of the string with milliGraphics.MeasureString(string, font, size)
                                 e.Graphics.MeasureString(StrInterim, RegularNonBold, New SizeF(pageWidth, pageHeight - Y), fmt, charsother, lines)
@@ -674,23 +674,23 @@ Public Class frmPRINT
                     'PIT
                     dbPIT_GetAll(oENTRY.GUID)
                     sPRINT.SINGLE_APPOINTMENT_EVENTS.PIT_HASRECORDS = False
-                    If sV.DATA.DB_DataSet IsNot Nothing Then
+                    If sV.DATA.DB_Reader IsNot Nothing Then
                         fNextResult = True
                         StrInterim = String.Empty
                         counter = 0
                         Do While fNextResult = True
                             fNextResult = True
-                            Do While sV.DATA.DB_DataSet.Read = True
+                            Do While sV.DATA.DB_Reader.Read = True
                                 If StrInterim <> String.Empty Then StrInterim = StrInterim & vbCrLf
                                 counter += 1
                                 StrInterim = StrInterim & counter.ToString & ". " & _
-                                Decrypt(sV.DATA.DB_DataSet.Item("PIT_NAME"))
+                                Decrypt(sV.DATA.DB_Reader.Item("PIT_NAME"))
                                 sPRINT.SINGLE_APPOINTMENT_EVENTS.PIT_HASRECORDS = True
                             Loop
-                            fNextResult = sV.DATA.DB_DataSet.NextResult
+                            fNextResult = sV.DATA.DB_Reader.NextResult
                         Loop
-                        sV.DATA.DB_DataSet.Close()
-                        sV.DATA.DB_DataSet = Nothing
+                        sV.DATA.DB_Reader.Close()
+                        sV.DATA.DB_Reader = Nothing
                         If sPRINT.SINGLE_APPOINTMENT_EVENTS.PIT_HASRECORDS Then
                             'get the length of the string with milliGraphics.MeasureString(string, font, size)
                             e.Graphics.MeasureString(StrInterim, RegularNonBold, New SizeF(pageWidth, pageHeight - Y), fmt, charsother, lines)
@@ -762,8 +762,8 @@ next_section:
                 'reset
                 intCURRENTREC = 0
 
-                If Not sV.DATA.DB_DataSet Is Nothing Then
-                    Do While sV.DATA.DB_DataSet.Read = True
+                If Not sV.DATA.DB_Reader Is Nothing Then
+                    Do While sV.DATA.DB_Reader.Read = True
                         If bGOTONEXTPAGE = False Then
                             intCURRENTREC += 1
                             ' The query runs again on every page. CURRENT_MED_NUMBER counts
@@ -771,18 +771,18 @@ next_section:
                             ' on this page, so rows up to that count are skipped. Example: with 4
                             ' drawn on page 1, page 2 skips rows 1 to 4 and starts at row 5.
                             If intCURRENTREC > sPRINT.CURRENT_MEDICINE_USAGE_EVENTS.CURRENT_MED_NUMBER Then
-                                MEDTITLE = Decrypt(sV.DATA.DB_DataSet.Item("NAME")) & " " & _
-                                Decrypt(sV.DATA.DB_DataSet.Item("CONCENTRATION"))
-                                If Not sV.DATA.DB_DataSet.Item("MEDTYPE") Is DBNull.Value Then
-                                    If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_DataSet.Item("MEDTYPE"))) Then
-                                        MEDTITLE = MEDTITLE & " (" & Decrypt(sV.DATA.DB_DataSet.Item("MEDTYPE")) & ")"
+                                MEDTITLE = Decrypt(sV.DATA.DB_Reader.Item("NAME")) & " " & _
+                                Decrypt(sV.DATA.DB_Reader.Item("CONCENTRATION"))
+                                If Not sV.DATA.DB_Reader.Item("MEDTYPE") Is DBNull.Value Then
+                                    If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_Reader.Item("MEDTYPE"))) Then
+                                        MEDTITLE = MEDTITLE & " (" & Decrypt(sV.DATA.DB_Reader.Item("MEDTYPE")) & ")"
                                     End If
                                 End If
                                 ' StrInterim starts with a line break, so the body's first line is
                                 ' blank. The bold MEDTITLE, drawn at the same Y, sits in that gap.
                                 StrInterim = ""
                                 'START_DATE
-                                sDATE = Convert.ToDateTime(sV.DATA.DB_DataSet.Item("START_DATE"))
+                                sDATE = Convert.ToDateTime(sV.DATA.DB_Reader.Item("START_DATE"))
                                 ' Duration reads not active yet for a future start, else start to
                                 ' now. When an end date exists, it is replaced below by start to
                                 ' end.
@@ -796,31 +796,31 @@ next_section:
                                     strDURATION = modFUNC.CalculateTimeSpanBetween2dates(Date.Now, sDATE)
                                 End If
                                 'END_DATE
-                                If Not sV.DATA.DB_DataSet.Item("NO_END_DATE") Then
-                                    sDATE = Convert.ToDateTime(sV.DATA.DB_DataSet.Item("END_DATE"))
+                                If Not sV.DATA.DB_Reader.Item("NO_END_DATE") Then
+                                    sDATE = Convert.ToDateTime(sV.DATA.DB_Reader.Item("END_DATE"))
                                     StrInterim = StrInterim & " " & modFUNC.pDisplayText("until", 186) & " " & sDATE.ToLongDateString
-                                    strDURATION = modFUNC.CalculateTimeSpanBetween2dates(Convert.ToDateTime(sV.DATA.DB_DataSet.Item("START_DATE")), Convert.ToDateTime(sV.DATA.DB_DataSet.Item("END_DATE")))
+                                    strDURATION = modFUNC.CalculateTimeSpanBetween2dates(Convert.ToDateTime(sV.DATA.DB_Reader.Item("START_DATE")), Convert.ToDateTime(sV.DATA.DB_Reader.Item("END_DATE")))
                                 End If
                                 StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Prescription duration", 545) & ": " & strDURATION
-                                If Not sV.DATA.DB_DataSet.Item("COMMENTS") Is DBNull.Value Then
-                                    If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_DataSet.Item("COMMENTS"))) Then
-                                        StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Comments", 95) & ": " & Decrypt(sV.DATA.DB_DataSet.Item("COMMENTS"))
+                                If Not sV.DATA.DB_Reader.Item("COMMENTS") Is DBNull.Value Then
+                                    If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_Reader.Item("COMMENTS"))) Then
+                                        StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Comments", 95) & ": " & Decrypt(sV.DATA.DB_Reader.Item("COMMENTS"))
                                     End If
                                 End If
-                                If Not sV.DATA.DB_DataSet.Item("UNIT") Is DBNull.Value Then
+                                If Not sV.DATA.DB_Reader.Item("UNIT") Is DBNull.Value Then
                                     StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Schedule", 94) & ": " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY")) & " " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("UNIT")) & " - " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("SCHEDULE"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("QUANTITY")) & " " & _
+                                    Decrypt(sV.DATA.DB_Reader.Item("UNIT")) & " - " & _
+                                    Decrypt(sV.DATA.DB_Reader.Item("SCHEDULE"))
                                 Else
                                     StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Schedule", 94) & ": " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY")) & " - " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("SCHEDULE"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("QUANTITY")) & " - " & _
+                                    Decrypt(sV.DATA.DB_Reader.Item("SCHEDULE"))
                                 End If
-                                oTOPIC_REC = dbCondition(New System.Guid(sV.DATA.DB_DataSet.Item("CONDITION_GUID").ToString))
+                                oTOPIC_REC = dbCondition(New System.Guid(sV.DATA.DB_Reader.Item("CONDITION_GUID").ToString))
                                 StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Topic", 81) & ": " & oTOPIC_REC.CONDITION_NAME
                                 oTOPIC_REC = Nothing
-                                oENTRY = dbEntry(New System.Guid(sV.DATA.DB_DataSet.Item("ENTRY_GUID").ToString))
+                                oENTRY = dbEntry(New System.Guid(sV.DATA.DB_Reader.Item("ENTRY_GUID").ToString))
                                 StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Entry", 51) & ": [" & oENTRY.eDATE.ToShortDateString & "] " & oENTRY.TITLE
                                 oPHYSICIAN_REC = dbPhysician(oENTRY.PHYSICIAN_GUID)
                                 oENTRY = Nothing
@@ -857,8 +857,8 @@ next_section:
                             End If
                         End If
                     Loop
-                    sV.DATA.DB_DataSet.Close()
-                    sV.DATA.DB_DataSet = Nothing
+                    sV.DATA.DB_Reader.Close()
+                    sV.DATA.DB_Reader = Nothing
                 End If
                 CurrentPageNumber += 1
                 totalPages += 1
@@ -899,21 +899,21 @@ next_section:
                 dbMedicineEntries_GetMedicineUseHistory(sV.CUR_GUID.SELECTED_PERSON_GUID)
                 'reset
                 intCURRENTREC = 0
-                If Not sV.DATA.DB_DataSet Is Nothing Then
-                    Do While sV.DATA.DB_DataSet.Read = True
+                If Not sV.DATA.DB_Reader Is Nothing Then
+                    Do While sV.DATA.DB_Reader.Read = True
                         If bGOTONEXTPAGE = False Then
                             intCURRENTREC += 1
                             If intCURRENTREC > sPRINT.CURRENT_MEDICINE_USAGE_EVENTS.CURRENT_MED_NUMBER Then
-                                MEDTITLE = Decrypt(sV.DATA.DB_DataSet.Item("NAME")) & " " & _
-                                Decrypt(sV.DATA.DB_DataSet.Item("CONCENTRATION"))
-                                If Not sV.DATA.DB_DataSet.Item("MEDTYPE") Is DBNull.Value Then
-                                    If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_DataSet.Item("MEDTYPE"))) Then
-                                        MEDTITLE = MEDTITLE & " (" & Decrypt(sV.DATA.DB_DataSet.Item("MEDTYPE")) & ")"
+                                MEDTITLE = Decrypt(sV.DATA.DB_Reader.Item("NAME")) & " " & _
+                                Decrypt(sV.DATA.DB_Reader.Item("CONCENTRATION"))
+                                If Not sV.DATA.DB_Reader.Item("MEDTYPE") Is DBNull.Value Then
+                                    If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_Reader.Item("MEDTYPE"))) Then
+                                        MEDTITLE = MEDTITLE & " (" & Decrypt(sV.DATA.DB_Reader.Item("MEDTYPE")) & ")"
                                     End If
                                 End If
                                 StrInterim = ""
                                 'START_DATE
-                                sDATE = Convert.ToDateTime(sV.DATA.DB_DataSet.Item("START_DATE"))
+                                sDATE = Convert.ToDateTime(sV.DATA.DB_Reader.Item("START_DATE"))
                                 If Date.Compare(sDATE, Date.Now) > 0 Then
                                     StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Prescription will start on date", 184) & _
                                     ": " & sDATE.ToLongDateString
@@ -924,31 +924,31 @@ next_section:
                                     strDURATION = modFUNC.CalculateTimeSpanBetween2dates(Date.Now, sDATE)
                                 End If
                                 'END_DATE
-                                If Not sV.DATA.DB_DataSet.Item("NO_END_DATE") Then
-                                    sDATE = Convert.ToDateTime(sV.DATA.DB_DataSet.Item("END_DATE"))
+                                If Not sV.DATA.DB_Reader.Item("NO_END_DATE") Then
+                                    sDATE = Convert.ToDateTime(sV.DATA.DB_Reader.Item("END_DATE"))
                                     StrInterim = StrInterim & " " & modFUNC.pDisplayText("until", 186) & " " & sDATE.ToLongDateString
-                                    strDURATION = modFUNC.CalculateTimeSpanBetween2dates(Convert.ToDateTime(sV.DATA.DB_DataSet.Item("START_DATE")), Convert.ToDateTime(sV.DATA.DB_DataSet.Item("END_DATE")))
+                                    strDURATION = modFUNC.CalculateTimeSpanBetween2dates(Convert.ToDateTime(sV.DATA.DB_Reader.Item("START_DATE")), Convert.ToDateTime(sV.DATA.DB_Reader.Item("END_DATE")))
                                 End If
                                 StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Prescription duration", 545) & ": " & strDURATION
-                                If Not sV.DATA.DB_DataSet.Item("COMMENTS") Is DBNull.Value Then
-                                    If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_DataSet.Item("COMMENTS"))) Then
-                                        StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Comments", 95) & ": " & Decrypt(sV.DATA.DB_DataSet.Item("COMMENTS"))
+                                If Not sV.DATA.DB_Reader.Item("COMMENTS") Is DBNull.Value Then
+                                    If Not String.IsNullOrEmpty(Decrypt(sV.DATA.DB_Reader.Item("COMMENTS"))) Then
+                                        StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Comments", 95) & ": " & Decrypt(sV.DATA.DB_Reader.Item("COMMENTS"))
                                     End If
                                 End If
-                                If Not sV.DATA.DB_DataSet.Item("UNIT") Is DBNull.Value Then
+                                If Not sV.DATA.DB_Reader.Item("UNIT") Is DBNull.Value Then
                                     StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Schedule", 94) & ": " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY")) & " " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("UNIT")) & " - " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("SCHEDULE"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("QUANTITY")) & " " & _
+                                    Decrypt(sV.DATA.DB_Reader.Item("UNIT")) & " - " & _
+                                    Decrypt(sV.DATA.DB_Reader.Item("SCHEDULE"))
                                 Else
                                     StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Schedule", 94) & ": " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("QUANTITY")) & " - " & _
-                                    Decrypt(sV.DATA.DB_DataSet.Item("SCHEDULE"))
+                                    Decrypt(sV.DATA.DB_Reader.Item("QUANTITY")) & " - " & _
+                                    Decrypt(sV.DATA.DB_Reader.Item("SCHEDULE"))
                                 End If
-                                oTOPIC_REC = dbCondition(New System.Guid(sV.DATA.DB_DataSet.Item("CONDITION_GUID").ToString))
+                                oTOPIC_REC = dbCondition(New System.Guid(sV.DATA.DB_Reader.Item("CONDITION_GUID").ToString))
                                 StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Topic", 81) & ": " & oTOPIC_REC.CONDITION_NAME
                                 oTOPIC_REC = Nothing
-                                oENTRY = dbEntry(New System.Guid(sV.DATA.DB_DataSet.Item("ENTRY_GUID").ToString))
+                                oENTRY = dbEntry(New System.Guid(sV.DATA.DB_Reader.Item("ENTRY_GUID").ToString))
                                 StrInterim = StrInterim & vbCrLf & modFUNC.pDisplayText("Entry", 51) & ": [" & oENTRY.eDATE.ToShortDateString & "] " & oENTRY.TITLE
                                 oPHYSICIAN_REC = dbPhysician(oENTRY.PHYSICIAN_GUID)
                                 oENTRY = Nothing
@@ -981,8 +981,8 @@ next_section:
                             End If
                         End If
                     Loop
-                    sV.DATA.DB_DataSet.Close()
-                    sV.DATA.DB_DataSet = Nothing
+                    sV.DATA.DB_Reader.Close()
+                    sV.DATA.DB_Reader = Nothing
                 End If
                 CurrentPageNumber += 1
                 totalPages += 1
@@ -1043,9 +1043,9 @@ topic_history_continued:
                 If dtGroup.Rows.Count = 0 Then
                     dbEntry_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID, eTABLETYPE_GUIDS.BY_CONDITION, sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS(intSELECTION_IDX))
                     ' DataTable.Load reads the whole reader, which is then closed and released.
-                    dtGroup.Load(sV.DATA.DB_DataSet)
-                    sV.DATA.DB_DataSet.Close()
-                    sV.DATA.DB_DataSet = Nothing
+                    dtGroup.Load(sV.DATA.DB_Reader)
+                    sV.DATA.DB_Reader.Close()
+                    sV.DATA.DB_Reader = Nothing
                     'reset
                     intROW_IDX = 0
                     sPRINT.TOPIC_HISTORY_EVENTS.SUBHEADER_DRAWED = False
@@ -1237,9 +1237,9 @@ physician_history_continued:
                 If dtGroup.Rows.Count = 0 Then
                     ' Entries for a physician come from the date-range query.
                     dbEntry_GetAllWithDateRange(sV.CUR_GUID.SELECTED_PERSON_GUID, eTABLETYPE_GUIDS.BY_PHYSICIAN, sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS(intSELECTION_IDX))
-                    dtGroup.Load(sV.DATA.DB_DataSet)
-                    sV.DATA.DB_DataSet.Close()
-                    sV.DATA.DB_DataSet = Nothing
+                    dtGroup.Load(sV.DATA.DB_Reader)
+                    sV.DATA.DB_Reader.Close()
+                    sV.DATA.DB_Reader = Nothing
                     'reset
                     intROW_IDX = 0
                     sPRINT.PHYSICIAN_HISTORY_EVENTS.SUBHEADER_DRAWED = False

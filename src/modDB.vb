@@ -590,10 +590,10 @@ Module modDB
                 If sV.DATA.DBCONN.State = ConnectionState.Open Then
 
                     'Empty dataset
-                    If Not sV.DATA.DB_DataSet Is Nothing Then
-                        sV.DATA.DB_DataSet.Close()
-                        sV.DATA.DB_DataSet.Dispose()
-                        sV.DATA.DB_DataSet = Nothing
+                    If Not sV.DATA.DB_Reader Is Nothing Then
+                        sV.DATA.DB_Reader.Close()
+                        sV.DATA.DB_Reader.Dispose()
+                        sV.DATA.DB_Reader = Nothing
                     End If
 
                     ' The connection is closed and disposed before encryption starts because
@@ -939,7 +939,7 @@ Module modDB
 
     ''' <summary>
     ''' Reads one row of TABLE by its GUID for the Get side of the dbX record properties. It uses a
-    ''' reader of its own, not sV.DATA.DB_DataSet, which callers may still be iterating. Returns
+    ''' reader of its own, not sV.DATA.DB_Reader, which callers may still be iterating. Returns
     ''' Nothing when no row is found or on an error.
     ''' </summary>
     Friend Function dbRecord_Get(ByVal TABLE As String, ByVal GUID As Guid) As DataRow

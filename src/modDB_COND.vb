@@ -97,9 +97,9 @@ Module modDB_COND
                 .Parameters.Add("@GUID", SqlDbType.UniqueIdentifier).Value = PERSON_GUID
                 ' The LEFT OUTER JOIN keeps conditions without a group. Their GROUP_NAME is NULL.
                 .CommandText = "SELECT CONDITIONS.*,TOPIC_GROUPS.GROUP_NAME FROM CONDITIONS LEFT OUTER JOIN TOPIC_GROUPS ON CONDITIONS.GROUP_GUID=TOPIC_GROUPS.GUID WHERE CONDITIONS.PERSON_GUID=@GUID"
-                ' The open reader is handed over through sV.DATA.DB_DataSet, and the caller reads
+                ' The open reader is handed over through sV.DATA.DB_Reader, and the caller reads
                 ' it after this method returns. On error it keeps its previous value.
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
             End With
             CMD.Dispose() : CMD = Nothing
         Catch ex As Exception
@@ -115,7 +115,7 @@ Module modDB_COND
                 .Parameters.Clear()
                 .Parameters.Add("@GUID", SqlDbType.UniqueIdentifier).Value = PERSON_GUID
                 .CommandText = "SELECT * FROM CONDITIONS WHERE PERSON_GUID=@GUID"
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
             End With
             CMD.Dispose() : CMD = Nothing
         Catch ex As Exception

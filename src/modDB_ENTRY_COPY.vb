@@ -14,7 +14,7 @@ Module modDB_ENTRY_COPY
 
 #Region "Count child records - SQL CE Database"
     ''' <summary>
-    ''' Counts the medicine entries of an entry. The query leaves its reader in sV.DATA.DB_DataSet,
+    ''' Counts the medicine entries of an entry. The query leaves its reader in sV.DATA.DB_Reader,
     ''' and this function consumes and closes it. Returns -1 on any exception, which callers treat
     ''' as "cannot start". If no reader is left, it returns 0, not an error.
     ''' </summary>
@@ -23,14 +23,14 @@ Module modDB_ENTRY_COPY
             dbMedicineEntry_GetAllByEntry(PERSON_GUID, ENTRY_GUID)
             'count rows
             Dim _ROWS As Integer = 0
-            If IsNothing(sV.DATA.DB_DataSet) = False Then
-                Do While sV.DATA.DB_DataSet.Read()
+            If IsNothing(sV.DATA.DB_Reader) = False Then
+                Do While sV.DATA.DB_Reader.Read()
                     _ROWS = _ROWS + 1
                 Loop
                 ' Close and clear the shared reader so the next query finds no open reader left
                 ' over from this one.
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
             Return _ROWS
         Catch ex As Exception
@@ -48,12 +48,12 @@ Module modDB_ENTRY_COPY
             dbFile_GetAll(PERSON_GUID, eTABLETYPE_GUIDS.BY_ENTRY, ENTRY_GUID)
             'count rows
             Dim _ROWS As Integer = 0
-            If IsNothing(sV.DATA.DB_DataSet) = False Then
-                Do While sV.DATA.DB_DataSet.Read()
+            If IsNothing(sV.DATA.DB_Reader) = False Then
+                Do While sV.DATA.DB_Reader.Read()
                     _ROWS = _ROWS + 1
                 Loop
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
             Return _ROWS
         Catch ex As Exception
@@ -71,12 +71,12 @@ Module modDB_ENTRY_COPY
             dbPIT_GetAll(ENTRY_GUID)
             'count rows
             Dim _ROWS As Integer = 0
-            If IsNothing(sV.DATA.DB_DataSet) = False Then
-                Do While sV.DATA.DB_DataSet.Read()
+            If IsNothing(sV.DATA.DB_Reader) = False Then
+                Do While sV.DATA.DB_Reader.Read()
                     _ROWS = _ROWS + 1
                 Loop
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
             Return _ROWS
         Catch ex As Exception
@@ -99,11 +99,11 @@ Module modDB_ENTRY_COPY
             'copy each child entry
             Dim _CHILDBREAK As Boolean = False
             dbMedicineEntry_GetAllByEntry(sV.CUR_GUID.SELECTED_PERSON_GUID, OLD_ENTRY_GUID)
-            If IsNothing(sV.DATA.DB_DataSet) = False Then
-                Do While sV.DATA.DB_DataSet.Read()
+            If IsNothing(sV.DATA.DB_Reader) = False Then
+                Do While sV.DATA.DB_Reader.Read()
                     ' A GUID column value that is not a valid GUID string throws here and ends the
                     ' copy through the Catch.
-                    _E_GUID = New Guid(sV.DATA.DB_DataSet.Item("GUID").ToString)
+                    _E_GUID = New Guid(sV.DATA.DB_Reader.Item("GUID").ToString)
                     'Get parent record
                     _MED = dbMedicineEntry(_E_GUID)
                     'change cond/entry-guids
@@ -117,8 +117,8 @@ Module modDB_ENTRY_COPY
                     End If
                 Loop
 
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
 
             _MED = Nothing
@@ -142,9 +142,9 @@ Module modDB_ENTRY_COPY
             'copy each child entry
             Dim _CHILDBREAK As Boolean = False
             dbFile_GetAll(sV.CUR_GUID.SELECTED_PERSON_GUID, eTABLETYPE_GUIDS.BY_ENTRY, OLD_ENTRY_GUID)
-            If IsNothing(sV.DATA.DB_DataSet) = False Then
-                Do While sV.DATA.DB_DataSet.Read()
-                    _F_GUID = New Guid(sV.DATA.DB_DataSet.Item("GUID").ToString)
+            If IsNothing(sV.DATA.DB_Reader) = False Then
+                Do While sV.DATA.DB_Reader.Read()
+                    _F_GUID = New Guid(sV.DATA.DB_Reader.Item("GUID").ToString)
 
                     'Get parent record
                     _FILE = dbFile(_F_GUID)
@@ -164,8 +164,8 @@ Module modDB_ENTRY_COPY
                     End If
                 Loop
 
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
 
             _FILE = Nothing
@@ -179,7 +179,7 @@ Module modDB_ENTRY_COPY
 
     ''' <summary>
     ''' Copies the sub-entries of one point in time, pointing each at the new point in time, entry
-    ''' and condition. Note that this replaces and finally clears sV.DATA.DB_DataSet.
+    ''' and condition. Note that this replaces and finally clears sV.DATA.DB_Reader.
     ''' </summary>
     Private Function pCOPY_CHILDREN_PIT_ENTRY(ByVal OLD_PIT_GUID As System.Guid, ByVal NEW_PIT_GUID As System.Guid, ByVal NEW_ENTRY_GUID As System.Guid, ByVal NEW_COND_GUID As System.Guid) As Boolean
         Dim _PIT As sPIT_ENTRY_TYPE = Nothing
@@ -189,9 +189,9 @@ Module modDB_ENTRY_COPY
             'copy each child entry
             Dim _CHILDBREAK As Boolean = False
             dbPIT_ENTRY_GetAll(OLD_PIT_GUID, eORDER.ASCENDING, False)
-            If IsNothing(sV.DATA.DB_DataSet) = False Then
-                Do While sV.DATA.DB_DataSet.Read()
-                    _E_GUID = New Guid(sV.DATA.DB_DataSet.Item("GUID").ToString)
+            If IsNothing(sV.DATA.DB_Reader) = False Then
+                Do While sV.DATA.DB_Reader.Read()
+                    _E_GUID = New Guid(sV.DATA.DB_Reader.Item("GUID").ToString)
                     'Get parent record
                     _PIT = dbPIT_ENTRY(_E_GUID)
                     'change cond/entry-guids
@@ -211,8 +211,8 @@ Module modDB_ENTRY_COPY
                     End If
                 Loop
 
-                sV.DATA.DB_DataSet.Close()
-                sV.DATA.DB_DataSet = Nothing
+                sV.DATA.DB_Reader.Close()
+                sV.DATA.DB_Reader = Nothing
             End If
 
             _PIT = Nothing
@@ -229,7 +229,7 @@ Module modDB_ENTRY_COPY
     ''' failure at either level.
     ''' </summary>
     Private Function pCOPY_CHILDREN_PIT(ByVal OLD_ENTRY_GUID As System.Guid, ByVal NEW_ENTRY_GUID As System.Guid, ByVal NEW_COND_GUID As System.Guid) As Boolean
-        Dim strDataSet As System.Data.SqlServerCe.SqlCeDataReader = Nothing
+        Dim PIT_READER As System.Data.SqlServerCe.SqlCeDataReader = Nothing
         Dim _P_GUID As System.Guid
         Dim _PIT As sPIT_TYPE = Nothing
         Dim _PIT_GUID As System.Guid
@@ -237,13 +237,13 @@ Module modDB_ENTRY_COPY
             'copy each child entry
             Dim _CHILDBREAK As Boolean = False
             dbPIT_GetAll(OLD_ENTRY_GUID)
-            If IsNothing(sV.DATA.DB_DataSet) = False Then
+            If IsNothing(sV.DATA.DB_Reader) = False Then
                 ' The outer reader is held in a local because pCOPY_CHILDREN_PIT_ENTRY runs its
-                ' own query through sV.DATA.DB_DataSet and sets it to Nothing. Reading the shared
+                ' own query through sV.DATA.DB_Reader and sets it to Nothing. Reading the shared
                 ' variable here would lose this loop's rows.
-                strDataSet = sV.DATA.DB_DataSet
-                Do While strDataSet.Read()
-                    _P_GUID = New Guid(strDataSet.Item("GUID").ToString)
+                PIT_READER = sV.DATA.DB_Reader
+                Do While PIT_READER.Read()
+                    _P_GUID = New Guid(PIT_READER.Item("GUID").ToString)
 
                     'Get parent record
                     _PIT = dbPIT(_P_GUID)
@@ -264,15 +264,15 @@ Module modDB_ENTRY_COPY
                     End If
                 Loop
 
-                strDataSet.Close()
-                strDataSet = Nothing
+                PIT_READER.Close()
+                PIT_READER = Nothing
             End If
 
             _PIT = Nothing
             If _CHILDBREAK Then Return False
             Return True
         Catch ex As Exception
-            If IsNothing(strDataSet) = False Then strDataSet.Close()
+            If IsNothing(PIT_READER) = False Then PIT_READER.Close()
             'return error condition
             Return False
         End Try

@@ -70,7 +70,7 @@ Module modDB_Entries
         End Set
     End Property
     ''' <summary>
-    ''' An unsupported BY_GUID value is reported in a message box and leaves DB_DataSet unchanged.
+    ''' An unsupported BY_GUID value is reported in a message box and leaves DB_Reader unchanged.
     ''' </summary>
     Sub dbEntry_GetAll(ByVal PERSON_GUID As Guid, ByVal BY_GUID As eTABLETYPE_GUIDS, ByVal GUID As Guid)
         'Gets All records for the specified parent guid value (BY_GUID)
@@ -98,9 +98,9 @@ Module modDB_Entries
                     Case Else
                         Throw New Exception("Parameter is not supported")
                 End Select
-                ' The reader stays open on the shared connection in sV.DATA.DB_DataSet for the
-                ' caller to read. On an error, DB_DataSet keeps whatever it held before.
-                sV.DATA.DB_DataSet = .ExecuteReader
+                ' The reader stays open on the shared connection in sV.DATA.DB_Reader for the
+                ' caller to read. On an error, DB_Reader keeps whatever it held before.
+                sV.DATA.DB_Reader = .ExecuteReader
                 .Dispose()
             End With
             SQLCMD = Nothing
@@ -154,7 +154,7 @@ Module modDB_Entries
                 End If
                 SSQL &= " ORDER BY DATE DESC"
                 .CommandText = SSQL
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
                 .Dispose()
             End With
             SQLCMD = Nothing
@@ -197,7 +197,7 @@ Module modDB_Entries
     End Function
     Sub dbEntry_GetAllEntriesFullInfoByPerson(ByVal PERSON_GUID As Guid)
         'Gets the Entry infomation from the Entry, Condition, and Physician table for ALL Entries
-        '--then places them into the sV.DATA.DB_DataSet table.
+        '--then places them into the sV.DATA.DB_Reader table.
         Dim SQLCMD As SqlCeCommand
         Try
             SQLCMD = New SqlCeCommand
@@ -208,7 +208,7 @@ Module modDB_Entries
                 ' The inner joins drop any entry whose condition or physician row is missing.
                 .CommandText = "SELECT ENTRIES.*, CONDITIONS.*,PHYSICIANS.* FROM ENTRIES INNER JOIN CONDITIONS" & _
                     " ON ENTRIES.CONDITION_GUID=CONDITIONS.GUID INNER JOIN PHYSICIANS ON ENTRIES.PHYSICIAN_GUID=PHYSICIANS.GUID WHERE ENTRIES.PERSON_GUID=@pGUID"
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
                 .Dispose()
             End With
             SQLCMD = Nothing
@@ -220,7 +220,7 @@ Module modDB_Entries
     End Sub
     Sub dbEntry_GetAllFutAppByPerson(PERSON_GUID As Guid)
         'Gets the Entry infomation from the Entry, Condition, and Physician table for ALL Entries with a 'future' Appointment date
-        '--then places them into the sV.DATA.DB_DataSet table.
+        '--then places them into the sV.DATA.DB_Reader table.
         Dim SQLCMD As SqlCeCommand
         Try
             SQLCMD = New SqlCeCommand
@@ -236,7 +236,7 @@ Module modDB_Entries
                 ' soonest first.
                 .CommandText = "SELECT ENTRIES.*, CONDITIONS.*,PHYSICIANS.* FROM ENTRIES INNER JOIN CONDITIONS" & _
                     " ON ENTRIES.CONDITION_GUID=CONDITIONS.GUID INNER JOIN PHYSICIANS ON ENTRIES.PHYSICIAN_GUID=PHYSICIANS.GUID WHERE ENTRIES.PERSON_GUID=@pGUID AND ENTRIES.DATE>=@DTTODAY ORDER BY ENTRIES.DATE ASC"
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
                 .Dispose()
             End With
             SQLCMD = Nothing
@@ -259,7 +259,7 @@ Module modDB_Entries
                 ' when the GUID is unknown.
                 .CommandText = "SELECT ENTRIES.*, CONDITIONS.*,PHYSICIANS.* FROM ENTRIES INNER JOIN CONDITIONS" & _
                     " ON ENTRIES.CONDITION_GUID=CONDITIONS.GUID INNER JOIN PHYSICIANS ON ENTRIES.PHYSICIAN_GUID=PHYSICIANS.GUID WHERE ENTRIES.GUID=@eGUID"
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
                 .Dispose()
             End With
             SQLCMD = Nothing

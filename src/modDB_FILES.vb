@@ -307,7 +307,7 @@ Module modDB_FILES
 #Region "DB_FILES - Get Methods"
     ''' <summary>
     ''' Lists a person's files for one entry or one condition, chosen by BY_GUID. The open reader is
-    ''' handed over through sV.DATA.DB_DataSet. The caller must read and close it.
+    ''' handed over through sV.DATA.DB_Reader. The caller must read and close it.
     ''' </summary>
     Public Sub dbFile_GetAll(ByVal PERSON_GUID As Guid, ByVal BY_GUID As eTABLETYPE_GUIDS, ByVal GUID As Guid)
         Try
@@ -332,7 +332,7 @@ Module modDB_FILES
                         TMP_CMD &= "CONDITION_GUID"
                     Case eTABLETYPE_GUIDS.BY_PERSON
                         ' Filtering by person alone is refused. The exception goes to the Catch,
-                        ' so DB_DataSet is not assigned and keeps its previous value.
+                        ' so DB_Reader is not assigned and keeps its previous value.
                         Throw New Exception("Case is not supported.")
                 End Select
 
@@ -340,7 +340,7 @@ Module modDB_FILES
 
                 .CommandText = TMP_CMD
 
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
 
                 .Dispose()
             End With
@@ -358,8 +358,8 @@ Module modDB_FILES
     End Sub
 
     ''' <summary>
-    ''' Hands the open reader over through sV.DATA.DB_DataSet, like dbFile_GetAll. On failure
-    ''' DB_DataSet keeps its previous value.
+    ''' Hands the open reader over through sV.DATA.DB_Reader, like dbFile_GetAll. On failure
+    ''' DB_Reader keeps its previous value.
     ''' </summary>
     Public Sub dbFile_GetAllFilesFullInfoByPerson(ByVal PERSON_GUID As Guid)
         Try
@@ -376,7 +376,7 @@ Module modDB_FILES
                                 "INNER JOIN ENTRIES ON FILES.ENTRY_GUID=ENTRIES.GUID " & _
                                 "WHERE FILES.PERSON_GUID=@pGUID"
 
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
 
                 .Dispose()
             End With

@@ -14,9 +14,9 @@ Module modDB_MEDICINE
                 .Parameters.Clear()
                 .Parameters.Add("@perGUID", SqlDbType.UniqueIdentifier).Value = PERSON_GUID
                 .CommandText = "SELECT * FROM MEDICINE WHERE PERSON_GUID=@perGUID"
-                ' The reader stays open in sV.DATA.DB_DataSet after the command is disposed, so
+                ' The reader stays open in sV.DATA.DB_Reader after the command is disposed, so
                 ' the caller reads it and must close it before the connection runs another reader.
-                sV.DATA.DB_DataSet = .ExecuteReader()
+                sV.DATA.DB_Reader = .ExecuteReader()
             End With
 
             db_command.Dispose()
@@ -45,7 +45,7 @@ Module modDB_MEDICINE
         ' no entry references.
         .CommandText = "SELECT MEDICINE.* FROM MEDICINE LEFT JOIN MEDICINE_ENTRIES ON MEDICINE.GUID=MEDICINE_ENTRIES.MEDICINE_GUID WHERE MEDICINE.PERSON_GUID=@pGUID AND MEDICINE_ENTRIES.GUID IS NULL"
         ' The reader is handed over open, as in dbMedicine_GetAll, and the caller closes it.
-        sV.DATA.DB_DataSet = .ExecuteReader()
+        sV.DATA.DB_Reader = .ExecuteReader()
       End With
 
       db_command.Dispose()

@@ -99,7 +99,7 @@ Module modDB_MEDICINE_ENTRY
     End Property
 
     ''' <summary>
-    ''' Results are handed over as an open reader in sV.DATA.DB_DataSet rather than returned. The
+    ''' Results are handed over as an open reader in sV.DATA.DB_Reader rather than returned. The
     ''' caller reads from there.
     ''' </summary>
     Public Sub dbMedicineEntry_GetAllByEntry(PERSON_GUID As Guid, ENTRY_GUID As Guid)
@@ -115,7 +115,7 @@ Module modDB_MEDICINE_ENTRY
                 ' Both tables have GUID and PERSON_GUID columns, so these names appear twice in
                 ' the result and a lookup by name does not tell the tables apart.
                 .CommandText = "SELECT * FROM MEDICINE_ENTRIES INNER JOIN MEDICINE ON MEDICINE_ENTRIES.MEDICINE_GUID=MEDICINE.GUID WHERE MEDICINE_ENTRIES.PERSON_GUID=@perGUID AND ENTRY_GUID=@entGUID"
-                sV.DATA.DB_DataSet = .ExecuteReader()
+                sV.DATA.DB_Reader = .ExecuteReader()
             End With
 
             cmd.Dispose()
@@ -312,7 +312,7 @@ Module modDB_MEDICINE_ENTRY
                 .Parameters.Add("@pGUID", SqlDbType.UniqueIdentifier).Value = PERSON_GUID
                 .CommandText = "SELECT MEDICINE_ENTRIES.*,MEDICINE.*,CONDITIONS.*,ENTRIES.* FROM MEDICINE_ENTRIES INNER JOIN MEDICINE ON MEDICINE_ENTRIES.MEDICINE_GUID=MEDICINE.GUID INNER JOIN CONDITIONS ON MEDICINE_ENTRIES.CONDITION_GUID=CONDITIONS.GUID INNER JOIN ENTRIES ON MEDICINE_ENTRIES.ENTRY_GUID=ENTRIES.GUID WHERE MEDICINE_ENTRIES.PERSON_GUID=@pGUID"
 
-                sV.DATA.DB_DataSet = .ExecuteReader()
+                sV.DATA.DB_Reader = .ExecuteReader()
             End With
 
             cmd.Dispose()
@@ -341,7 +341,7 @@ Module modDB_MEDICINE_ENTRY
                 ' latest prescriptions at the top.
                 .CommandText = "SELECT MEDICINE_ENTRIES.*,MEDICINE.* FROM MEDICINE_ENTRIES INNER JOIN MEDICINE ON MEDICINE_ENTRIES.MEDICINE_GUID=MEDICINE.GUID WHERE MEDICINE_ENTRIES.PERSON_GUID=@pGUID AND (MEDICINE_ENTRIES.NO_END_DATE=1 OR MEDICINE_ENTRIES.END_DATE>=@DTTODAY) ORDER BY MEDICINE_ENTRIES.START_DATE DESC"
 
-                sV.DATA.DB_DataSet = .ExecuteReader()
+                sV.DATA.DB_Reader = .ExecuteReader()
             End With
 
             cmd.Dispose()
@@ -405,7 +405,7 @@ Module modDB_MEDICINE_ENTRY
                 'SORTING
 
                 .CommandText = SQLstr
-                sV.DATA.DB_DataSet = .ExecuteReader()
+                sV.DATA.DB_Reader = .ExecuteReader()
             End With
 
             cmd.Dispose()

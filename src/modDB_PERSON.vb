@@ -13,15 +13,15 @@ Dim strAdvView_Cols As String
         With sqlcmd
             .Connection = sV.DATA.DBCONN
             .CommandText = "SELECT * FROM PERSONS"
-            sV.DATA.DB_DataSet = (.ExecuteReader())
+            sV.DATA.DB_Reader = (.ExecuteReader())
             .Dispose()
         End With
         sqlcmd = Nothing
 
-        While sV.DATA.DB_DataSet.Read()
+        While sV.DATA.DB_Reader.Read()
             ' A NULL DEFAULTUSR counts as not default.
-            If Not sV.DATA.DB_DataSet.Item("DEFAULTUSR") Is DBNull.Value Then
-                If System.Convert.ToBoolean((sV.DATA.DB_DataSet.Item("DEFAULTUSR"))) Then
+            If Not sV.DATA.DB_Reader.Item("DEFAULTUSR") Is DBNull.Value Then
+                If System.Convert.ToBoolean((sV.DATA.DB_Reader.Item("DEFAULTUSR"))) Then
                     bDefault = True
                 Else
                     bDefault = False
@@ -29,22 +29,22 @@ Dim strAdvView_Cols As String
             Else
                 bDefault = False
             End If
-            If Not sV.DATA.DB_DataSet.Item("ADVVIEW_COLS") Is DBNull.Value Then
+            If Not sV.DATA.DB_Reader.Item("ADVVIEW_COLS") Is DBNull.Value Then
                 ' A NULL column comes back as an empty string, matching how the save methods write
                 ' NULL for empty input.
-                strAdvView_Cols = Decrypt(sV.DATA.DB_DataSet.Item("ADVVIEW_COLS"))
+                strAdvView_Cols = Decrypt(sV.DATA.DB_Reader.Item("ADVVIEW_COLS"))
             Else
                 strAdvView_Cols = String.Empty
             End If
 
             ' NAME is decrypted here, while NAME_P is passed on still hashed.
             lstPerson.Add( _
-                New clsDB_PersonItem(New Guid(sV.DATA.DB_DataSet.Item("GUID").ToString),
-                                     Decrypt(sV.DATA.DB_DataSet.Item("NAME")), sV.DATA.DB_DataSet.Item("NAME_P"),
+                New clsDB_PersonItem(New Guid(sV.DATA.DB_Reader.Item("GUID").ToString),
+                                     Decrypt(sV.DATA.DB_Reader.Item("NAME")), sV.DATA.DB_Reader.Item("NAME_P"),
                 bDefault, strAdvView_Cols) _
             )
         End While
-        sV.DATA.DB_DataSet.Close()
+        sV.DATA.DB_Reader.Close()
 
         ' Sorting happens after decryption because NAME is stored encrypted and cannot be ordered
         ' by the query.
@@ -54,8 +54,8 @@ Dim strAdvView_Cols As String
         sV.PERSONS = lstPerson
         lstPerson = Nothing
     Catch ex As Exception
-        If sV.DATA.DB_DataSet IsNot Nothing Then
-            sV.DATA.DB_DataSet.Close()
+        If sV.DATA.DB_Reader IsNot Nothing Then
+            sV.DATA.DB_Reader.Close()
         End If
         MessageBox.Show(ex.Message & ControlChars.NewLine & ControlChars.NewLine & "[" & ex.Source & "/" & ex.TargetSite.Name & "]",
                         System.Reflection.MethodInfo.GetCurrentMethod().DeclaringType.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name,

@@ -82,9 +82,9 @@ Module modDB_PHYSICIANS
                 .Parameters.Clear()
                 .Parameters.Add("@perGUID", SqlDbType.UniqueIdentifier).Value = PERSON_GUID
                 .CommandText = "SELECT * FROM PHYSICIANS WHERE PERSON_GUID=@perGUID"
-                ' No value is returned. The reader is left in sV.DATA.DB_DataSet for the caller,
+                ' No value is returned. The reader is left in sV.DATA.DB_Reader for the caller,
                 ' and on error the previous value stays there unchanged.
-                sV.DATA.DB_DataSet = .ExecuteReader()
+                sV.DATA.DB_Reader = .ExecuteReader()
             End With
             PCMD.Dispose()
             PCMD = Nothing

@@ -73,16 +73,16 @@ Module modDB_PIT
 
     Public Sub dbPIT_GetAll(ByVal ENTRY_GUID As System.Guid)
         Try
-            sV.DATA.DB_DataSet = Nothing
+            sV.DATA.DB_Reader = Nothing
             Dim cmd As New SqlCeCommand
             With cmd
                 .Connection = sV.DATA.DBCONN
                 .Parameters.Clear()
                 .Parameters.Add("@entGUID", SqlDbType.UniqueIdentifier).Value = ENTRY_GUID
                 .CommandText = "SELECT * FROM PIT WHERE ENTRY_GUID=@entGUID"
-                ' The open reader goes into sV.DATA.DB_DataSet, and the caller reads its rows from
+                ' The open reader goes into sV.DATA.DB_Reader, and the caller reads its rows from
                 ' there.
-                sV.DATA.DB_DataSet = .ExecuteReader()
+                sV.DATA.DB_Reader = .ExecuteReader()
             End With
             cmd.Dispose()
             cmd = Nothing
@@ -96,7 +96,7 @@ Module modDB_PIT
 
     Public Sub dbPIT_GetAllByPerson(ByVal PERSON_GUID As System.Guid)
         Try
-            sV.DATA.DB_DataSet = Nothing
+            sV.DATA.DB_Reader = Nothing
             Dim cmd As New SqlCeCommand
             With cmd
                 .Connection = sV.DATA.DBCONN
@@ -104,7 +104,7 @@ Module modDB_PIT
                 .Parameters.Add("@pGUID", SqlDbType.UniqueIdentifier).Value = PERSON_GUID
                 ' Inner joins leave out any item whose condition or entry row is missing.
                 .CommandText = "SELECT PIT.*,CONDITIONS.*,ENTRIES.* FROM PIT INNER JOIN CONDITIONS ON PIT.CONDITION_GUID=CONDITIONS.GUID INNER JOIN ENTRIES ON PIT.ENTRY_GUID=ENTRIES.GUID WHERE PIT.PERSON_GUID=@pGUID"
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
             End With
             cmd.Dispose()
             cmd = Nothing
@@ -118,7 +118,7 @@ Module modDB_PIT
 
     Public Sub dbPIT_GetAllActiveByPerson(ByVal PERSON_GUID As System.Guid)
         Try
-            sV.DATA.DB_DataSet = Nothing
+            sV.DATA.DB_Reader = Nothing
             Dim cmd As New SqlCeCommand
             With cmd
                 .Connection = sV.DATA.DBCONN
@@ -128,7 +128,7 @@ Module modDB_PIT
                 ' returned.
                 .Parameters.Add("@PITACTIVE_1", SqlDbType.Bit).Value = 1
                 .CommandText = "SELECT PIT.*,CONDITIONS.*,ENTRIES.* FROM PIT INNER JOIN CONDITIONS ON PIT.CONDITION_GUID=CONDITIONS.GUID INNER JOIN ENTRIES ON PIT.ENTRY_GUID=ENTRIES.GUID WHERE PIT.PERSON_GUID=@pGUID AND PIT_ACTIVE=@PITACTIVE_1"
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
             End With
             cmd.Dispose()
             cmd = Nothing
@@ -142,7 +142,7 @@ Module modDB_PIT
 
     Public Sub dbFile_GetAllPITSFullInfoByPerson(ByVal PERSON_GUID As System.Guid)
         Try
-            sV.DATA.DB_DataSet = Nothing
+            sV.DATA.DB_Reader = Nothing
             Dim cmd As New SqlCeCommand
             With cmd
                 .Connection = sV.DATA.DBCONN
@@ -150,7 +150,7 @@ Module modDB_PIT
                 .Parameters.Add("@pGUID", SqlDbType.UniqueIdentifier).Value = PERSON_GUID
                 ' This query and the filter are the same as in dbPIT_GetAllByPerson.
                 .CommandText = "SELECT PIT.*,CONDITIONS.*,ENTRIES.* FROM PIT INNER JOIN CONDITIONS ON PIT.CONDITION_GUID=CONDITIONS.GUID INNER JOIN ENTRIES ON PIT.ENTRY_GUID=ENTRIES.GUID WHERE PIT.PERSON_GUID=@pGUID"
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
             End With
             cmd.Dispose()
             cmd = Nothing

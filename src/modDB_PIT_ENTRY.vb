@@ -62,7 +62,7 @@ Module modDB_PIT_ENTRY
         End Set
     End Property
     ''' <summary>
-    ''' Nothing is returned here; the result is the open reader left in sV.DATA.DB_DataSet.
+    ''' Nothing is returned here; the result is the open reader left in sV.DATA.DB_Reader.
     ''' </summary>
     Public Sub dbPIT_ENTRY_GetAll(ByVal PIT_GUID As Guid, ByVal DATAORDER As eOrder, ByVal LASTYEARONLY As Boolean)
         Try
@@ -92,7 +92,7 @@ Module modDB_PIT_ENTRY
                 .CommandText = TMPSQL
                 ' The reader is handed over unread and is not closed here. Disposing the command
                 ' afterwards leaves the reader in place.
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
             End With
             CMD.Dispose()
             CMD = Nothing

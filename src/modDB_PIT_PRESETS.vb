@@ -50,7 +50,7 @@ Module modDB_PIT_PRESETS
         End Set
     End Property
     ''' <summary>
-    ''' The open reader is left in sV.DATA.DB_DataSet for the caller, with no ordering applied. It
+    ''' The open reader is left in sV.DATA.DB_Reader for the caller, with no ordering applied. It
     ''' is not closed here.
     ''' </summary>
     Public Sub dbPIT_ENTRY_PRESET_GetAll(ByVal PIT_GUID As Guid)
@@ -61,7 +61,7 @@ Module modDB_PIT_PRESETS
                 .Parameters.Clear()
                 .Parameters.Add("@GUID", SqlDbType.UniqueIdentifier).Value = PIT_GUID
                 .CommandText = "SELECT * FROM PIT_ENTRIES_PRESETS WHERE PIT_GUID=@GUID"
-                sV.DATA.DB_DataSet = .ExecuteReader
+                sV.DATA.DB_Reader = .ExecuteReader
             End With
             CMD.Dispose()
             CMD = Nothing

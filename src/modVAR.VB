@@ -119,7 +119,7 @@ Module modVAR
         Dim DBCONN As SqlCeConnection
         Dim DB_REQUIRED_VERSION As Integer
         Dim DBPWD As String
-        Dim DB_DataSet As SqlCeDataReader
+        Dim DB_Reader As SqlCeDataReader
         Dim DATA_REFRESH As Boolean
     End Structure
 

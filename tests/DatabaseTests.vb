@@ -42,8 +42,8 @@ Public Class DatabaseTests
                  For Each t As eEVENT_DATESELECTIONTYPE In {eEVENT_DATESELECTIONTYPE.BY_DATE_ONLY, eEVENT_DATESELECTIONTYPE.BY_DATE_ENDING, eEVENT_DATESELECTIONTYPE.BY_DATE_RANGE}
                      sV.OVERVIEW.DTSEL_DATESELTYPE = t
                      dbEntry_GetAllWithDateRange(person, eTABLETYPE_GUIDS.BY_CONDITION, topic)
-                     Assert.True(sV.DATA.DB_DataSet.Read(), t.ToString)
-                     sV.DATA.DB_DataSet.Close()
+                     Assert.True(sV.DATA.DB_Reader.Read(), t.ToString)
+                     sV.DATA.DB_Reader.Close()
                  Next
              End Sub)
     End Sub

@@ -255,13 +255,13 @@ Public Class DialogTests
                      Assert.Contains(d.Seen, Function(s) s.Contains("Number of records copied: 1"))
                  End Using
                  dbMedicine_GetAll(b)
-                 Assert.True(sV.DATA.DB_DataSet.Read())
-                 Assert.Equal("Aspirin", Decrypt(sV.DATA.DB_DataSet("NAME")))
-                 sV.DATA.DB_DataSet.Close()
+                 Assert.True(sV.DATA.DB_Reader.Read())
+                 Assert.Equal("Aspirin", Decrypt(sV.DATA.DB_Reader("NAME")))
+                 sV.DATA.DB_Reader.Close()
                  dbPhysician_GetAll(b)
-                 Assert.True(sV.DATA.DB_DataSet.Read())
-                 Assert.Equal("Dr Who", Decrypt(sV.DATA.DB_DataSet("NAME")))
-                 sV.DATA.DB_DataSet.Close()
+                 Assert.True(sV.DATA.DB_Reader.Read())
+                 Assert.Equal("Dr Who", Decrypt(sV.DATA.DB_Reader("NAME")))
+                 sV.DATA.DB_Reader.Close()
              End Sub)
     End Sub
 
