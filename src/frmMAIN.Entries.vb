@@ -129,7 +129,7 @@ Partial Public Class frmMAIN
                     ' so its length always equals the number of items added. For example, three
                     ' other conditions give a length of 3, not 4.
                     If varMNUS(0) IsNot Nothing Then ReDim Preserve varMNUS(varMNUS.GetUpperBound(0) + 1)
-                    itm = New System.Windows.Forms.ToolStripMenuItem(New String(Me.lstCONDITIONS.Items(i).Text.ToCharArray))
+                    itm = New System.Windows.Forms.ToolStripMenuItem(Me.lstCONDITIONS.Items(i).Text)
 
                     itm.Name = "CONDNAME"
                     itm.Tag = Me.lstCONDITIONS.Items(i).Tag
@@ -213,7 +213,7 @@ Partial Public Class frmMAIN
 
                 If gCOND <> sV.CUR_GUID.SELECTED_CONDITION_GUID Then
                     If varMNUS(0) IsNot Nothing Then ReDim Preserve varMNUS(varMNUS.GetUpperBound(0) + 1)
-                    itm = New System.Windows.Forms.ToolStripMenuItem(New String(Me.lstCONDITIONS.Items(i).Text.ToCharArray))
+                    itm = New System.Windows.Forms.ToolStripMenuItem(Me.lstCONDITIONS.Items(i).Text)
                     itm.Name = "CONDNAME"
                     itm.Tag = Me.lstCONDITIONS.Items(i).Tag
                     varMNUS(varMNUS.GetUpperBound(0)) = itm
@@ -286,7 +286,7 @@ Partial Public Class frmMAIN
                         End If
 
 
-                        itm = New System.Windows.Forms.ListViewItem(New String(dMAIN.ToShortDateString.ToString.ToCharArray))
+                        itm = New System.Windows.Forms.ListViewItem(dMAIN.ToShortDateString)
                         itm.Name = "ENTRY"
 
                         If bISUPCOMING Then
@@ -320,7 +320,7 @@ Partial Public Class frmMAIN
                         If varITMS(0) IsNot Nothing Then ReDim Preserve varITMS(varITMS.GetUpperBound(0) + 1)
 
                         dtFILEDATE = Convert.ToDateTime(sV.DATA.DB_Reader("FILEDATE"))
-                        itm = New System.Windows.Forms.ListViewItem(New String(dtFILEDATE.ToString(CultureInfo.CurrentUICulture.DateTimeFormat.ShortDatePattern).ToCharArray))
+                        itm = New System.Windows.Forms.ListViewItem(dtFILEDATE.ToString(CultureInfo.CurrentUICulture.DateTimeFormat.ShortDatePattern))
 
                         itm.Name = "FILE"
                         ' Files always go to GRP_FILES, whatever their date.
