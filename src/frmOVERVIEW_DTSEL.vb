@@ -69,8 +69,8 @@ Public Class frmOVERVIEW_DTSEL
                         Case eTABLETYPE_GUIDS.BY_MEDICINE
                             cLV = New ListViewItem(Decrypt(sV.DATA.DB_Reader("NAME")))
                             cLV.Tag = sV.DATA.DB_Reader("GUID")
-                            ' NULL columns add no subitem, so such a row has fewer subitems than
-                            ' the list has columns.
+                            ' A NULL concentration before a stored type adds an empty subitem, so
+                            ' the type stays in its column; other NULL columns add no subitem.
                             If sV.DATA.DB_Reader("CONCENTRATION") IsNot DBNull.Value Then
                                 cLV.SubItems.Add(Decrypt(sV.DATA.DB_Reader("CONCENTRATION")))
                             ElseIf sV.DATA.DB_Reader("MEDTYPE") IsNot DBNull.Value Then
