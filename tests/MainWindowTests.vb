@@ -60,6 +60,15 @@ Public Class MainWindowTests
         Next
     End Sub
 
+    ''' <summary>Gives the entry Visit the title, for OnMain's prepare.</summary>
+    Private Shared Function Titled(title As String) As Action
+        Return Sub()
+                   Dim r As sENTRY_TYPE = dbEntry(E)
+                   r.TITLE = title
+                   dbEntry(E) = r
+               End Sub
+    End Function
+
     Private Shared Function RowText(lst As ListView, text As String) As ListViewItem
         Return lst.Items.Cast(Of ListViewItem).First(Function(i) i.Text.StartsWith(text))
     End Function
@@ -223,11 +232,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub Search_ForTextWithBracketsOrAnAsterisk_FindsIt()
-        OnMain(Sub()
-                   Dim r As sENTRY_TYPE = dbEntry(E)
-                   r.TITLE = "Visit [left] *"
-                   dbEntry(E) = r
-               End Sub,
+        OnMain(Titled("Visit [left] *"),
                Sub(f, d)
                    f.tst_MAN_SEARCH.PerformClick()
                    f.txtSEARCH.Text = "[left] *"
@@ -329,11 +334,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub AdvancedOverview_ExportToCsv_WritesEveryRow_QuotingASeparator()
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".csv")
-        OnMain(Sub()
-                   Dim r As sENTRY_TYPE = dbEntry(E)
-                   r.TITLE = "Visit, check-up"
-                   dbEntry(E) = r
-               End Sub,
+        OnMain(Titled("Visit, check-up"),
                Sub(f, d)
                    AdvancedFilter(f, 0)
                    f.tst_OV_EXP.PerformClick()
