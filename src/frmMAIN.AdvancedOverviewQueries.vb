@@ -35,7 +35,7 @@ Partial Public Class frmMAIN
                         ' aliasing a key column would leave it visible.
                         If oNOD.Checked = True Then
                             '## WORKAROUND FIX FOR SQL SERVER CE CZECH AND FRENCH LOCALIZATION ISSUES!
-                            insSQL = "SELECT CONDITIONS.GUID,CONDITIONS.PERSON_GUID,CONDITIONS.CONDITION as """ & modFUNC.pDisplayText("Topic", 81) & """,ENTRIES.TITLE as """ & modFUNC.pDisplayText("Entry", 51) & """,ENTRIES.GUID,ENTRIES.CONDITION_GUID,ENTRIES.PERSON_GUID,ENTRIES.PHYSICIAN_GUID,ENTRIES.DATE as """ & modFUNC.pDisplayText("Date", 44) & """,PHYSICIANS.GUID,PHYSICIANS.NAME as """ & modFUNC.pDisplayText("Physician", 45) & """,COUNT(MEDICINE_ENTRIES.ENTRY_GUID) as """ & modFUNC.pDisplayText("Medicine", 86) & " #"",COUNT(FILES.ENTRY_GUID) as """ & modFUNC.pDisplayText("Files", 13) & " #"",COUNT(PIT.ENTRY_GUID) as """ & modFUNC.pDisplayText("PITs", 428) & " #"",ENTRIES.CONTENT as """ & modFUNC.pDisplayText("Content", 95) & """ FROM CONDITIONS INNER JOIN ENTRIES ON CONDITIONS.GUID=ENTRIES.CONDITION_GUID INNER JOIN PHYSICIANS ON ENTRIES.PHYSICIAN_GUID=PHYSICIANS.GUID LEFT OUTER JOIN MEDICINE_ENTRIES ON ENTRIES.GUID=MEDICINE_ENTRIES.ENTRY_GUID LEFT OUTER JOIN FILES ON ENTRIES.GUID=FILES.ENTRY_GUID LEFT OUTER JOIN PIT ON ENTRIES.GUID=PIT.ENTRY_GUID WHERE CONDITIONS.PERSON_GUID=@perGUID"
+                            insSQL = "SELECT CONDITIONS.GUID,CONDITIONS.PERSON_GUID,CONDITIONS.CONDITION as """ & modFUNC.pDisplayText("Topic", 81) & """,ENTRIES.TITLE as """ & modFUNC.pDisplayText("Entry", 51) & """,ENTRIES.GUID,ENTRIES.CONDITION_GUID,ENTRIES.PERSON_GUID,ENTRIES.PHYSICIAN_GUID,ENTRIES.DATE as """ & modFUNC.pDisplayText("Date", 44) & """,PHYSICIANS.GUID,PHYSICIANS.NAME as """ & modFUNC.pDisplayText("Physician", 45) & """,COALESCE(MAX(MEDICINE_ENTRIES.N),0) as """ & modFUNC.pDisplayText("Medicine", 86) & " #"",COALESCE(MAX(FILES.N),0) as """ & modFUNC.pDisplayText("Files", 13) & " #"",COALESCE(MAX(PIT.N),0) as """ & modFUNC.pDisplayText("PITs", 428) & " #"",ENTRIES.CONTENT as """ & modFUNC.pDisplayText("Content", 95) & """ FROM CONDITIONS INNER JOIN ENTRIES ON CONDITIONS.GUID=ENTRIES.CONDITION_GUID INNER JOIN PHYSICIANS ON ENTRIES.PHYSICIAN_GUID=PHYSICIANS.GUID LEFT OUTER JOIN (SELECT ENTRY_GUID,COUNT(*) AS N FROM MEDICINE_ENTRIES GROUP BY ENTRY_GUID) AS MEDICINE_ENTRIES ON ENTRIES.GUID=MEDICINE_ENTRIES.ENTRY_GUID LEFT OUTER JOIN (SELECT ENTRY_GUID,COUNT(*) AS N FROM FILES GROUP BY ENTRY_GUID) AS FILES ON ENTRIES.GUID=FILES.ENTRY_GUID LEFT OUTER JOIN (SELECT ENTRY_GUID,COUNT(*) AS N FROM PIT GROUP BY ENTRY_GUID) AS PIT ON ENTRIES.GUID=PIT.ENTRY_GUID WHERE CONDITIONS.PERSON_GUID=@perGUID"
 
                             Dim i As Integer = 0
 
@@ -57,6 +57,9 @@ Partial Public Class frmMAIN
                                     ' AfterCheck events. Unchecking the node drops this filter
                                     ' from the query built now and from later loads.
                                     oNOD.Nodes(0).Checked = False
+                                    ' The cancel belongs to this filter alone and is cleared, so
+                                    ' the checked filters below keep their stored selections.
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS IsNot Nothing Then
                                     ' With nothing chosen the selection is Nothing and the
                                     ' filter is left out.
@@ -93,6 +96,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(1).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES.GetUpperBound(0)
                                         If i = 0 Then
@@ -116,6 +120,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(2).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS.GetUpperBound(0)
                                         If i = 0 Then
@@ -139,6 +144,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(3).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 Else
                                     sCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1
                                     ' Times of day count: the end of a day is the start of the next one.
@@ -187,14 +193,15 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(0).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE.GetUpperBound(0)
                                         If i = 0 Then
-                                            sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE(i)
-                                            insSQL &= " AND (MEDICINE_ENTRIES.MEDICINE_GUID=@condGUID_" & i
+                                            sCMD.Parameters.Add("@medGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE(i)
+                                            insSQL &= " AND (MEDICINE_ENTRIES.MEDICINE_GUID=@medGUID_" & i
                                         Else
-                                            sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE(i)
-                                            insSQL &= " OR MEDICINE_ENTRIES.MEDICINE_GUID=@condGUID_" & i
+                                            sCMD.Parameters.Add("@medGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_MEDICINE(i)
+                                            insSQL &= " OR MEDICINE_ENTRIES.MEDICINE_GUID=@medGUID_" & i
                                         End If
                                     Next
                                     If i > 0 Then insSQL &= ")"
@@ -210,6 +217,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(1).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS.GetUpperBound(0)
                                         If i = 0 Then
@@ -233,14 +241,15 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(2).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES.GetUpperBound(0)
                                         If i = 0 Then
-                                            sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
-                                            insSQL &= " AND (MEDICINE_ENTRIES.ENTRY_GUID=@phyGUID_" & i
+                                            sCMD.Parameters.Add("@entGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
+                                            insSQL &= " AND (MEDICINE_ENTRIES.ENTRY_GUID=@entGUID_" & i
                                         Else
-                                            sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
-                                            insSQL &= " OR MEDICINE_ENTRIES.ENTRY_GUID=@phyGUID_" & i
+                                            sCMD.Parameters.Add("@entGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
+                                            insSQL &= " OR MEDICINE_ENTRIES.ENTRY_GUID=@entGUID_" & i
                                         End If
                                     Next
                                     If i > 0 Then insSQL &= ")"
@@ -256,6 +265,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(3).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS.GetUpperBound(0)
                                         If i = 0 Then
@@ -279,6 +289,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(4).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 Else
                                     sCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.ToString("yyyy-MM-dd")
                                     ' Times of day count: the end of a day is the start of the next one.
@@ -316,7 +327,7 @@ Partial Public Class frmMAIN
                             insSQL = "SELECT PHYSICIANS.GUID,PHYSICIANS.PERSON_GUID,PHYSICIANS.NAME AS """ & modFUNC.pDisplayText("Physician", 45) & """,PHYSICIANS.SPECIALIZATION as """ & modFUNC.pDisplayText("Specialization", 149) & """,PHYSICIANS.MEDINSTITUTE_NAME as """ & modFUNC.pDisplayText("Med. institution", 147) & """,CONDITIONS.GUID,CONDITIONS.CONDITION AS """ & modFUNC.pDisplayText("Topic", 81) & """,ENTRIES.GUID,ENTRIES.PHYSICIAN_GUID,ENTRIES.TITLE AS """ & modFUNC.pDisplayText("Entry", 51) & """,ENTRIES.DATE AS """ & modFUNC.pDisplayText("Entry date", 499) & """,PHYSICIANS.ADDRESS as """ & modFUNC.pDisplayText("Address", 325) & """,PHYSICIANS.TEL as """ & modFUNC.pDisplayText("Tel.", 326) & """,PHYSICIANS.EMAIL as """ & modFUNC.pDisplayText("E-mail", 327) & """,PHYSICIANS.COMMENTS as """ & modFUNC.pDisplayText("Comments", 431) & """"
 
                             '## WORKAROUND FIX FOR VIEW MISSING ENTRIES FOR CONDITIONS THAT HAVE NO SUBGROUPINGS!
-                            insSQL &= " FROM PHYSICIANS LEFT OUTER JOIN ENTRIES ON PHYSICIANS.GUID=ENTRIES.PHYSICIAN_GUID INNER JOIN CONDITIONS ON ENTRIES.CONDITION_GUID=CONDITIONS.GUID WHERE PHYSICIANS.PERSON_GUID=@perGUID"
+                            insSQL &= " FROM PHYSICIANS LEFT OUTER JOIN ENTRIES ON PHYSICIANS.GUID=ENTRIES.PHYSICIAN_GUID LEFT OUTER JOIN CONDITIONS ON ENTRIES.CONDITION_GUID=CONDITIONS.GUID WHERE PHYSICIANS.PERSON_GUID=@perGUID"
 
                             Dim i As Integer = 0
 
@@ -329,14 +340,15 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(0).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS.GetUpperBound(0)
                                         If i = 0 Then
-                                            sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS(i)
-                                            insSQL &= " AND (PHYSICIANS.GUID=@condGUID_" & i
+                                            sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS(i)
+                                            insSQL &= " AND (PHYSICIANS.GUID=@phyGUID_" & i
                                         Else
-                                            sCMD.Parameters.Add("@condGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS(i)
-                                            insSQL &= " OR PHYSICIANS.GUID=@condGUID_" & i
+                                            sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_PHYSICIANS(i)
+                                            insSQL &= " OR PHYSICIANS.GUID=@phyGUID_" & i
                                         End If
                                     Next
                                     If i > 0 Then insSQL &= ")"
@@ -352,6 +364,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(1).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS.GetUpperBound(0)
                                         If i = 0 Then
@@ -375,14 +388,15 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(2).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES.GetUpperBound(0)
                                         If i = 0 Then
-                                            sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
-                                            insSQL &= " AND (ENTRIES.GUID=@phyGUID_" & i
+                                            sCMD.Parameters.Add("@entGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
+                                            insSQL &= " AND (ENTRIES.GUID=@entGUID_" & i
                                         Else
-                                            sCMD.Parameters.Add("@phyGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
-                                            insSQL &= " OR ENTRIES.GUID=@phyGUID_" & i
+                                            sCMD.Parameters.Add("@entGUID_" & i, SqlDbType.UniqueIdentifier).Value = sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES(i)
+                                            insSQL &= " OR ENTRIES.GUID=@entGUID_" & i
                                         End If
                                     Next
                                     If i > 0 Then insSQL &= ")"
@@ -398,6 +412,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(3).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 Else
                                     sCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.ToString("yyyy-MM-dd")
                                     ' Times of day count: the end of a day is the start of the next one.
@@ -440,6 +455,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(0).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_TOPICS.GetUpperBound(0)
                                         If i = 0 Then
@@ -463,6 +479,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(1).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 ElseIf sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES IsNot Nothing Then
                                     For i = 0 To sV.OVERVIEW.DTSEL_TBL_SELECTION_ENTRIES.GetUpperBound(0)
                                         If i = 0 Then
@@ -487,6 +504,7 @@ Partial Public Class frmMAIN
 
                                 If sV.OVERVIEW.DTSEL_TBL_CANCEL = True Then
                                     oNOD.Nodes(2).Checked = False
+                                    sV.OVERVIEW.DTSEL_TBL_CANCEL = False
                                 Else
                                     sCMD.Parameters.Add("@DATE1", SqlDbType.DateTime).Value = sV.OVERVIEW.DTSEL_DATE1.ToString("yyyy-MM-dd")
                                     ' Times of day count: the end of a day is the start of the next one.

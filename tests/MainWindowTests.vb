@@ -332,6 +332,44 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AdvancedOverview_FiltersTogether_EachKeepsItsOwnSelection_AndCountsAreRight()
+        Dim cancelTopics As Boolean = True
+        OnMain(Sub()
+                   TwoPointsInTime()
+                   Dim med As Guid = dbMedicine_Create(New sMEDICINE_TYPE With {.PERSON_GUID = P, .NAME = "Aspirin"}, True)
+                   dbMedicineEntry_Create(New sMEDICINEENTRY_TYPE With {.PERSON_GUID = P, .MEDICINE_GUID = med, .ENTRY_GUID = E, .CONDITION_GUID = C, .STARTDATE = Date.Today, .ENDDATE = Date.Today, .QUANTITY = "1"}, True)
+                   dbPhysician_Create(New sPHYSICIAN_TYPE With {.PERSON_GUID = P, .NAME = "Dr Zed"}, True)
+               End Sub,
+               Sub(f, d)
+                   ' A cancelled topic filter leaves the entry filter checked before it.
+                   AdvancedFilter(f, 1)
+                   f.trvOVERVIEW.Nodes(0).Nodes(0).Checked = True
+                   Assert.Equal({False, True}, {f.trvOVERVIEW.Nodes(0).Nodes(0).Checked, f.trvOVERVIEW.Nodes(0).Nodes(1).Checked})
+                   Assert.Equal({"1", "0", "2"}, {"Medicine #", "Files #", "PITs #"}.Select(Function(c) f.dgvOVERVIEW(c, 0).Value.ToString))
+                   For Each k As Integer In {0, 1, 2, 3}
+                       f.trvOVERVIEW_p1.Nodes(0).Nodes(k).Checked = True
+                   Next
+                   Assert.Equal(1, GridRows(f))
+                   ' A physician without entries is listed until a topic is asked for.
+                   f.trvOVERVIEW_p2.Nodes(0).Nodes(0).Checked = True
+                   Assert.Equal(2, GridRows(f))
+                   f.trvOVERVIEW_p2.Nodes(0).Nodes(1).Checked = True
+                   Assert.Equal(1, GridRows(f))
+               End Sub,
+               Function(frm)
+                   Dim dt = TryCast(frm, frmOVERVIEW_DTSEL)
+                   If dt Is Nothing Then Return False
+                   If cancelTopics And sV.OVERVIEW.DTSEL_TBL = eTABLETYPE_GUIDS.BY_CONDITION Then
+                       cancelTopics = False
+                       Return False
+                   End If
+                   dt.btnSEL_ALL.PerformClick()
+                   dt.btnOK.PerformClick()
+                   Return True
+               End Function)
+    End Sub
+
+    <Fact>
     Public Sub AdvancedOverview_ExportToCsv_WritesEveryRow_QuotingASeparator()
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".csv")
         OnMain(Titled("Visit, check-up"),
