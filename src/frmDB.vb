@@ -549,14 +549,15 @@ Public Class frmDB
                     End If
                 End If
             End If   ' dialog result ok
-            ' On any failure, including a cancelled dialog, a new connection to the previous
-            ' database is opened with sV.DATA.DBPWD.
+            ' On any failure, including a cancelled dialog, the current connection is closed and a
+            ' new connection to the previous database is opened with sV.DATA.DBPWD.
             If Not blnSUCCESS Then
                 If Not String.IsNullOrEmpty(strCURDB) Then
                     sV.DATA.DBFULLPATH = strCURDB
                     sV.DATA.DBCONN_STR = "Data Source=" & Chr(34) & strCURDB & Chr(34) _
                                     & ";Password=" & Chr(34) & sV.DATA.DBPWD & Chr(34) _
                                     & ";Persist Security Info=False;"
+                    If sV.DATA.DBCONN IsNot Nothing Then sV.DATA.DBCONN.Close()
                     sV.DATA.DBCONN = New SqlCeConnection(sV.DATA.DBCONN_STR)
                     sV.DATA.DBCONN.Open()
                 End If

@@ -63,7 +63,8 @@ Public Class frmDB_EXPORT
             lblEXP_STATUS.Text = pDisplayText("Exporting, one moment please...", 271)
             ' Lets the status label and the wait cursor paint before the worker starts.
             Application.DoEvents()
-            BackGW.RunWorkerAsync()
+            ' The folder is handed to the worker, which touches no control.
+            BackGW.RunWorkerAsync(txtPATH.Text)
         End If
     End Sub
 
@@ -320,7 +321,7 @@ Public Class frmDB_EXPORT
                     ' The file name is the chosen folder, the person's name and the table's
                     ' display name, so the name follows the display language. For example, folder
                     ' C:\Export, person X and "Medicine" give C:\Export\X.Medicine.csv.
-                    EXPORT_PATH = txtPATH.Text & "\" & dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID).NAME & "." & EXPORTLST(i).eNAME & ".csv"
+                    EXPORT_PATH = CStr(e.Argument) & "\" & dbPerson(sV.CUR_GUID.SELECTED_PERSON_GUID).NAME & "." & EXPORTLST(i).eNAME & ".csv"
 
                     'Check if file exists 
                     If DoesFileExists(EXPORT_PATH) Then

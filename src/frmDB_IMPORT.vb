@@ -141,7 +141,13 @@ Public Class frmDB_IMPORT
     End Sub
     Private Sub frmDB_IMPORT_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        IMPORTCOL = Nothing
+        ' A running import is cancelled and the form stays open until the worker has ended.
+        If BackGW.IsBusy Then
+            BackGW.CancelAsync()
+            e.Cancel = True
+        Else
+            IMPORTCOL = Nothing
+        End If
 
     End Sub
     Private Sub frmDB_IMPORT_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

@@ -37,6 +37,19 @@ Public Class ClassTests
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "medrec-cls-" & Guid.NewGuid.ToString("N"))).FullName
     End Function
 
+    ''' <summary>Every table of the selected person, exported through frmDB_EXPORT into a new folder, which is returned.</summary>
+    Private Shared Function Exported() As String
+        Dim dir As String = TempFolder()
+        Dim ex As New frmDB_EXPORT
+        Drive(ex, Sub()
+                      ex.btnSEL_ALL.PerformClick()
+                      ex.btnNEXT.PerformClick()
+                      ex.txtPATH.Text = dir
+                      ex.btnNEXT.PerformClick()
+                  End Sub, "Export finished.")
+        Return dir
+    End Function
+
     <Fact>
     Public Sub CsvExport_IsReadBackByTheImport_IntoANewDatabase()
         OnUI(Sub()
@@ -45,14 +58,7 @@ Public Class ClassTests
                  Dim c As Guid = dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = p, .CONDITION_NAME = "Asthma"}, True)
                  Dim ph As Guid = dbPhysician_Create(New sPHYSICIAN_TYPE With {.PERSON_GUID = p, .NAME = "Dr Who", .ADDRESS = "1 Main St" & vbCrLf & "Town", .COMMENTS = "a, b; c"}, True)
                  Dim e As Guid = dbEntry_Create(New sENTRY_TYPE With {.PERSON_GUID = p, .CONDITION_GUID = c, .PHYSICIAN_GUID = ph, .TITLE = "Visit", .eDATE = New Date(2024, 3, 5, 14, 30, 0), .CONTENT = "x"}, True)
-                 Dim dir As String = TempFolder()
-                 Dim ex As New frmDB_EXPORT
-                 Drive(ex, Sub()
-                               ex.btnSEL_ALL.PerformClick()
-                               ex.btnNEXT.PerformClick()
-                               ex.txtPATH.Text = dir
-                               ex.btnNEXT.PerformClick()
-                           End Sub, "Export finished.")
+                 Dim dir As String = Exported()
                  ' Error paths: a row that does not parse, an entry whose topic is missing, an empty file.
                  Dim f As String = Path.Combine(dir, "Ann.Entries.csv")
                  Dim lines As String() = File.ReadAllLines(f)
@@ -93,6 +99,33 @@ Public Class ClassTests
                  Dim en As sENTRY_TYPE = dbEntry(e)
                  Assert.Equal({c, ph}, {en.CONDITION_GUID, en.PHYSICIAN_GUID})
                  Assert.Equal(New Date(2024, 3, 5, 14, 30, 0), en.eDATE)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CsvImport_ClosedWhileRunning_StaysOpenUntilItHasStopped()
+        OnUI(Sub()
+                 NewDatabase()
+                 Dim p As Guid = NewPerson("Ann")
+                 dbPhysician_Create(New sPHYSICIAN_TYPE With {.PERSON_GUID = p, .NAME = "Dr Who"}, True)
+                 dbCondition_Create(New sTOPIC_TYPE With {.PERSON_GUID = p, .CONDITION_NAME = "Asthma"}, True)
+                 Dim dir As String = Exported()
+                 NewDatabase()
+                 NewPerson("Bob")
+                 MedRec.My.Settings.LastOpenFilePath = dir
+                 Dim im As New frmDB_IMPORT
+                 Dim seen = Drive(im, Sub()
+                                          Dim lst = CType(GetType(frmDB_IMPORT).GetProperty("lstTABLES", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(im), ListView)
+                                          For Each i As ListViewItem In lst.Items
+                                              i.Checked = i.SubItems(1).Tag.ToString <> "SEL_TABLE"
+                                          Next
+                                          For n = 1 To 3
+                                              im.btnNEXT.PerformClick()
+                                          Next
+                                          im.Close()
+                                          Assert.True(im.Visible)
+                                      End Sub, "Import finished.")
+                 Assert.DoesNotContain(seen, Function(s) s.Contains("["))
              End Sub)
     End Sub
 

@@ -12,6 +12,23 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub NewDatabaseCancelled_KeepsTheOpenOne_OnOneConnection()
+        OnUI(Sub()
+                 Dim file As String = NewDatabase()
+                 Dim before As SqlServerCe.SqlCeConnection = sV.DATA.DBCONN
+                 ' The driver cancels the save dialog of the database window's New button.
+                 Using New DialogDriver()
+                     Dim f As New frmDB
+                     f.Show()
+                     f.tstDB_NEW.PerformClick()
+                     f.Close()
+                 End Using
+                 Assert.Equal(file, sV.DATA.DBFULLPATH)
+                 Assert.Equal({ConnectionState.Closed, ConnectionState.Open}, {before.State, sV.DATA.DBCONN.State})
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RecordIsCreatedReadBackAndUpdated()
         OnUI(Sub()
                  NewDatabase()
