@@ -392,6 +392,7 @@ Partial Public Class frmPIT_AE_EXT
                 chartPIT.Printing.PrintPaint(ev.Graphics, position)
             Finally
                 ev.Graphics.Restore(state)
+                stream.Position = 0
                 chartPIT.Serializer.Load(stream)
             End Try
         End Using

@@ -250,8 +250,10 @@ Public Class frmPIT_AE_EXT_DS
             Dim lvi As New ListViewItem(lstPITDS_ALL.Items(iCNT).Text)
             lvi.Tag = lstPITDS_ALL.Items(iCNT).Tag
             lvi.SubItems.Add(lstPITDS_ALL.Items(iCNT).SubItems(1).Text)
-            ' The person column shows the person selected when the set is added.
+            ' The person column shows the person selected when the set is added, and the
+            ' item's Name keeps that person's GUID for OK.
             lvi.SubItems.Add(cboPERSON.Text)
+            lvi.Name = cboPERSON.SelectedValue.ToString
             lstPITDS.Items.Add(lvi)
             lvi = Nothing
 
@@ -297,10 +299,9 @@ Public Class frmPIT_AE_EXT_DS
             sTMP.PIT_GUID = New Guid(lstPITDS.Items(iCNT).Tag.ToString)
             sTMP.PIT_NAME = lstPITDS.Items(iCNT).SubItems(0).Text
             sTMP.PIT_UNIT = lstPITDS.Items(iCNT).SubItems(1).Text
-            ' The owner GUID and name are taken from the combo's selection at the time OK is
-            ' pressed.
-            sTMP.PERSON_OWNER_GUID = New Guid(cboPERSON.SelectedValue.ToString)
-            sTMP.PERSON_OWNER_NAME = cboPERSON.Text
+            ' The owner GUID and name are those of the person selected when the set was added.
+            sTMP.PERSON_OWNER_GUID = New Guid(lstPITDS.Items(iCNT).Name)
+            sTMP.PERSON_OWNER_NAME = lstPITDS.Items(iCNT).SubItems(2).Text
             sTbs(sTbs.Count - 1) = sTMP
             sTMP = Nothing
 

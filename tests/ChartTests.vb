@@ -125,4 +125,19 @@ Public Class ChartTests
                  Assert.Equal("Selected: " & d0.AddDays(20).ToShortDateString & " / 6 Weight (Ann)", pick)
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub AdvancedView_Printed_GoesToThePrinter_AndKeepsItsLinesOnScreen()
+        OnUI(Sub()
+                 NewPit(Tuple.Create(New Date(2023, 1, 1), 4.0), Tuple.Create(New Date(2023, 2, 1), 6.0))
+                 Dim widths As String = ""
+                 ' As tst_EPIT_PRT does once the print dialog is confirmed.
+                 Dim seen = Open(Of frmPIT_AE_EXT)(Sub(x)
+                                                       x.chartPIT.Printing.PrintDocument.Print()
+                                                       widths = String.Join(",", x.chartPIT.Series.Select(Function(s) s.BorderWidth))
+                                                   End Sub)
+                 Assert.Empty(seen)
+                 Assert.StartsWith("3", widths)
+             End Sub)
+    End Sub
 End Class

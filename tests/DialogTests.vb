@@ -266,7 +266,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub PitAdvancedView_ReopensWithItsAddedDataSet_AndDropsARemovedOne()
+    Public Sub PitAdvancedView_ReopensWithItsAddedDataSet_OfItsOwner_AndDropsARemovedOne()
         OnUI(Sub()
                  Dim ent As Guid = NewEntry()
                  Dim e As sENTRY_TYPE = dbEntry(ent)
@@ -275,15 +275,18 @@ Public Class DialogTests
                      pits(i) = dbPIT_Create(New sPIT_TYPE With {.ENTRY_GUID = ent, .PERSON_GUID = e.PERSON_GUID, .CONDITION_GUID = e.CONDITION_GUID, .PIT_NAME = "Pit" & i, .PIT_UNIT = "kg", .PIT_ACTIVE = True}, True)
                      dbPIT_ENTRY_Create(New sPIT_ENTRY_TYPE With {.PIT_GUID = pits(i), .ENTRY_GUID = ent, .PERSON_GUID = e.PERSON_GUID, .CONDITION_GUID = e.CONDITION_GUID, .PIT_VALUE = 70 + i, .PIT_DATETIME = Date.Now}, True)
                  Next
+                 Dim bob As Guid = dbPerson_Create("Bob", "", "")
+                 Dim bobs As Guid = dbPIT_Create(New sPIT_TYPE With {.ENTRY_GUID = ent, .PERSON_GUID = bob, .CONDITION_GUID = e.CONDITION_GUID, .PIT_NAME = "PitB", .PIT_UNIT = "kg", .PIT_ACTIVE = True}, True)
+                 dbPIT_ENTRY_Create(New sPIT_ENTRY_TYPE With {.PIT_GUID = bobs, .ENTRY_GUID = ent, .PERSON_GUID = bob, .CONDITION_GUID = e.CONDITION_GUID, .PIT_VALUE = 80, .PIT_DATETIME = Date.Now}, True)
                  Global.MedRec.My.Settings.PITAdvSavePreset = True
                  sV.PIT_EVENTS.PIT_CUR_GUID = pits(0)
-                 Dim counts As New List(Of Integer)
+                 Dim shown As New List(Of String)
                  ' Opened as frmPIT_AE.tst_PIT_ADV_Click does; data sets chosen through tstEPIT_PITDS.
                  Dim view = Sub(pick As Action(Of frmPIT_AE_EXT_DS))
                                 Using Driving(Function(f) As Action
                                                   If TypeOf f Is frmPIT_AE_EXT Then Return Sub()
                                                                                                 DirectCast(f, frmPIT_AE_EXT).tstEPIT_PITDS.PerformClick()
-                                                                                                counts.Add(DirectCast(f, frmPIT_AE_EXT).chartPIT.Series.Count)
+                                                                                                shown.Add(String.Join(",", DirectCast(f, frmPIT_AE_EXT).chartPIT.Series.Select(Function(s) s.Name)))
                                                                                                 f.DialogResult = DialogResult.Cancel
                                                                                             End Sub
                                                   If TypeOf f Is frmPIT_AE_EXT_DS Then Return Sub()
@@ -303,7 +306,14 @@ Public Class DialogTests
                           ds.lstPITDS.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Pit1").Selected = True
                           ds.btnREM.PerformClick()
                       End Sub)
-                 Assert.Equal({2, 1}, counts)
+                 ' A set added from another person keeps that person as its owner.
+                 view(Sub(ds)
+                          ds.cboPERSON.SelectedValue = bob
+                          ds.lstPITDS_ALL.Items(0).Selected = True
+                          ds.btnADD.PerformClick()
+                          ds.cboPERSON.SelectedValue = e.PERSON_GUID
+                      End Sub)
+                 Assert.Equal({"Pit0 (Ann),Pit1 (Ann)", "Pit0 (Ann)", "Pit0 (Ann),PitB (Bob)"}, shown)
              End Sub)
     End Sub
 End Class

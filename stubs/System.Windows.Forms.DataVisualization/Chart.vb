@@ -403,7 +403,6 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End Using
         End Sub
         Public Sub Load(stream As Stream)
-            If stream.CanSeek Then stream.Position = 0
             Using r As New BinaryReader(stream, Global.System.Text.Encoding.UTF8, True)
                 Dim col = Function() As Color
                               Dim e = r.ReadBoolean(), v = r.ReadInt32()
