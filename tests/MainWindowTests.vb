@@ -338,6 +338,7 @@ Public Class MainWindowTests
                    TwoPointsInTime()
                    Dim med As Guid = dbMedicine_Create(New sMEDICINE_TYPE With {.PERSON_GUID = P, .NAME = "Aspirin"}, True)
                    dbMedicineEntry_Create(New sMEDICINEENTRY_TYPE With {.PERSON_GUID = P, .MEDICINE_GUID = med, .ENTRY_GUID = E, .CONDITION_GUID = C, .STARTDATE = Date.Today, .ENDDATE = Date.Today, .QUANTITY = "1"}, True)
+                   ' Sorted after Dr Who, so a topic bound to a physician's parameter name would drop Dr Who's row.
                    dbPhysician_Create(New sPHYSICIAN_TYPE With {.PERSON_GUID = P, .NAME = "Dr Zed"}, True)
                End Sub,
                Sub(f, d)
